@@ -342,7 +342,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirla2
                           "Devam etmek istiyormusunuz?"
         ' The confirmation text depends on the scanning mode. In Tumu mode the whole note goes;
         ' otherwise only lines scanned under this user's code.
-        If pbytParamSipOkutma = eParamSipOkutmaTipi.Tumu Then
+        If pbytParamSipOkutma = SiparisOkumaParametresi.Tamami Then
             strMessage = "İrsaliye tümüyle silinecektir!" & vbNewLine & _
             "Devam etmek istiyormusunuz?"
         End If
@@ -357,7 +357,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirla2
             ' Both the depot-deletion table and the status table must be prepared before the
             ' service call. Each preparation shows its own error and stops the deletion.
             If DatasetTabloHazirlaIrsDepoFisSil() Then
-                If SiparisDurumHazirlik(eDurumSiparis.IrsaliyeIptal) Then
+                If SiparisDurumHazirlik(IrsaliyeDurum.Silindi) Then
                     Dim strSonuc As String = ""
                     strSonuc = mod_Genel.SiparisIrsaliyeSil_1(dsDepoFisSil, dsSipDurum)
 
@@ -366,7 +366,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirla2
                     ' The service reports failure as a result string starting with "Hata".
                     If strSonuc.StartsWith("Hata") = False Then
                         pnlIrsaliyeIslemler.Enabled = False
-                        If pbytParamSipOkutma = eParamSipOkutmaTipi.Tumu Then
+                        If pbytParamSipOkutma = SiparisOkumaParametresi.Tamami Then
                             MsgBox("İrsaliye tümüyle silindi.", MsgBoxStyle.Information, "İRSALİYE İPTAL")
                         Else
                             MsgBox("İrsaliyeden sizin okuttuklarınız silindi.", MsgBoxStyle.Information, "İRSALİYE İPTAL")
@@ -543,7 +543,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirla2
     Private Sub Button_RaporSil()
         ' Confirmation is asked only in Tumu mode, where every section's scan report for the order
         ' is removed. Other modes delete without asking.
-        If pbytParamSipOkutma = eParamSipOkutmaTipi.Tumu Then
+        If pbytParamSipOkutma = SiparisOkumaParametresi.Tamami Then
             If MsgBox("Bu sipariş için tüm bölümlerin okutma raporu silincektir. Devam etmek istiyor musunuz?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "RAPOR SİL") = MsgBoxResult.No Then
                 Exit Sub
             End If
@@ -556,7 +556,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirla2
             objParamValues(1) = pintUserNo
             objParamValues(2) = pbytParamSipOkutma
             Dim dsSonuc As DataSet
-            dsSonuc = mod_Genel.WebServisIslem(eWebServisTipi.ExecNonQuery, "sp_EB_FenbedorSiparisRaporSil", strParamNames, objParamValues)
+            dsSonuc = mod_Genel.WebServisIslem(1, "sp_EB_FenbedorSiparisRaporSil", strParamNames, objParamValues)
 
             ' Success requires a result whose first cell is 0. AndAlso keeps a Nothing result from
             ' being indexed.

@@ -451,13 +451,13 @@ Public Class frm_UretimPlanli
 
     Private Delegate Sub MyDelegate(ByVal strSonuc As String)
     Private Sub UretimCallback(ByVal ar As System.IAsyncResult)
-        Dim MyService As FENBEDOR.EWS.Service
+        Dim MyService As TORTALIX.EWS.Service
         ' The result starts as "*" so that every failure path reaches IslemTamamlandi marked as an
         ' error. IslemTamamlandi treats a leading "*" as failure.
         Dim strSonuc As String = "*"
-        MyService = New FENBEDOR.EWS.Service
+        MyService = New TORTALIX.EWS.Service
         Try
-            MyService = CType(ar.AsyncState, FENBEDOR.EWS.Service)
+            MyService = CType(ar.AsyncState, TORTALIX.EWS.Service)
         Catch MyEx As System.Net.WebException
             frmStatusMessage.Hide()
             MsgBox(MyEx.Message, MsgBoxStyle.Exclamation, "UYARI")

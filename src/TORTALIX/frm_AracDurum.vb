@@ -109,7 +109,7 @@ Public Class frm_AracDurum
         ReDim strDeger(0)
         strDeger(0) = txtSipBarkod.Text.Trim
 
-        dsBarkod = WebServisIslem(EnumWebServisIslem.Sec, _
+        dsBarkod = WebServisIslem(0, _
         "sp_EB_FenbedorSiparisBaslik_1_SecBarkoddan_1", _
         strAlan, strDeger)
 
@@ -123,7 +123,7 @@ Public Class frm_AracDurum
                 strDeger(1) = dsBarkod.Tables(0).Rows(0)("EVRAKNO")
 
                 Dim DSLocal As DataSet
-                DSLocal = WebServisIslem(EnumWebServisIslem.Sec, _
+                DSLocal = WebServisIslem(0, _
                "sp_EB_FenbedorSiparisAracDurumSec", _
                "@EVRAKSERI|@EVRAKNO", strDeger)
 

@@ -22,7 +22,7 @@ Public Class frm_BarkodKontrol
     End Sub
     Private Sub BarkoddanStokGetir()
         Dim ds As DataSet
-        ds = WebServisIslem(ksILETISIM.SPSEC, "sp_EB_BarkoddanStokSec", "@BARKOD", txtBarkod.Text)
+        ds = WebServisIslem(0, "sp_EB_BarkoddanStokSec", "@BARKOD", txtBarkod.Text)
 
         If Not ds Is Nothing Then
             If ds.Tables(0).Rows.Count > 0 Then

@@ -135,7 +135,7 @@ Partial Public Class frm_CariListe
 
         ' If the service returns nothing the grid is left empty.
         grdCari.DataSource = Nothing
-        ds = WebServisIslem(ClsDataNetIslem.enmIslemTipi.SpSecim, "sp_EB_CariSec_1", vParams, myParam)
+        ds = WebServisIslem(0, "sp_EB_CariSec_1", vParams, myParam)
         If Not ds Is Nothing Then
             ds.Tables(0).TableName = "CARI"
             Dim DtView As DataView = ds.Tables(0).DefaultView

@@ -15,7 +15,7 @@ Partial Public Class frm_ReceteliUretimOnayli_MINEVAN
         mstrStokKodu = ""
 
         Dim ds As DataSet
-        ds = WebServisIslem(EWSEnum.StoredAdiIleGetir, "sp_EB_BarkoddanStokSec", "@BARKOD", txtBarkod.Text)
+        ds = WebServisIslem(0, "sp_EB_BarkoddanStokSec", "@BARKOD", txtBarkod.Text)
 
         ' When the service returns no DataSet, no message is shown here and the barcode is simply
         ' cleared.
@@ -135,7 +135,7 @@ SonBarkodTemizle:
             Dim dr As DataRow
             dr = mdsListe.Tables(0).Rows(i)
             Dim ds As DataSet
-            ds = WebServisIslem(EWSEnum.StoredAdiIleGetir, "sp_EB_StokPartiKontrol", "@STOKKODU|@PARTIKODU", dr.Item("STOK KODU"), dr.Item("PARTI KODU"))
+            ds = WebServisIslem(0, "sp_EB_StokPartiKontrol", "@STOKKODU|@PARTIKODU", dr.Item("STOK KODU"), dr.Item("PARTI KODU"))
 
             If Not (ds Is Nothing) Then
                 If ds.Tables(0).Rows.Count > 0 Then
@@ -307,7 +307,7 @@ DevamEt:
             ' A failure while recording the document movement is ignored, so the success screen
             ' still completes.
             Try
-                EvrakHareketleri(EvrakHareketTipi.UretimEvrakKontrol, 0, lblTxtIsEmri.Text, CStr(CInt(lblTxtEvrakNo.Text)), lblTxtEvrakSeri.Text, "")
+                EvrakHareketleri(5, 0, lblTxtIsEmri.Text, CStr(CInt(lblTxtEvrakNo.Text)), lblTxtEvrakSeri.Text, "")
             Catch ex As Exception
             End Try
             UrunGirisGetir()

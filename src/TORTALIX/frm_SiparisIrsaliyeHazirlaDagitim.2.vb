@@ -133,7 +133,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaDagitim
     ''' EkranDuzenle. dsBarkod keeps the call's result even when 1 is returned.
     ''' </summary>
     Private Function FarkKontrol() As Byte
-        dsBarkod = WebServisIslem(VeriAl.Getir, "sp_EB_FenbedorSiparisBaslik_1_SecBarkoddan", "@BARKOD", New Object() {txtSipBarkod.Text.Trim})
+        dsBarkod = WebServisIslem(0, "sp_EB_FenbedorSiparisBaslik_1_SecBarkoddan", "@BARKOD", New Object() {txtSipBarkod.Text.Trim})
         If dsBarkod Is Nothing Then Return 1
         If dsBarkod.Tables(0).Rows.Count = 0 Then Return 1
 
@@ -167,7 +167,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaDagitim
         ' showing the old list.
         cmb.DataSource = Nothing
         Try
-            dsDepolar = WebServisIslem(VeriAl.Getir, "sp_EB_DepoSecNodan", strParamIsim, objParamDeger)
+            dsDepolar = WebServisIslem(0, "sp_EB_DepoSecNodan", strParamIsim, objParamDeger)
             If Not dsDepolar Is Nothing Then
                 With cmb
                     .DataSource = dsDepolar.Tables(0)
@@ -189,7 +189,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaDagitim
         cmbIrsDoviz.DataSource = Nothing
 
         Try
-            Dim dsDoviz As DataSet = WebServisIslem(VeriAl.Getir, "sp_EB_DovizGetir_1", "", Nothing)
+            Dim dsDoviz As DataSet = WebServisIslem(0, "sp_EB_DovizGetir_1", "", Nothing)
             If Not dsDoviz Is Nothing Then
                 With cmbIrsDoviz
                     .DataSource = dsDoviz.Tables(0)

@@ -88,7 +88,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaDagitim
                 EkranDuzenle()
 
                 'sipariş hazırlanıyor yap _______________________________________________________________
-                SiparisDurumHazirlik(SiparisHazirlikDurum.Hazirlaniyor)
+                SiparisDurumHazirlik(IrsaliyeDurum.Hazirlaniyor)
                 txtBarkod.Focus()
             Else 'KAYIT BULUNAMADI
                 Cursor.Current = Cursors.Default

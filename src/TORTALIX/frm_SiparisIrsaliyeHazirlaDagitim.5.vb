@@ -264,16 +264,16 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaDagitim
                     drNewSipDurum("@REVIZYONID") = .Item("REVIZYONID")
                     drNewSipDurum("@DURUM") = bytDurum
                     Select Case bytDurum
-                        Case SiparisDurum.IrsaliyeHazirlaniyor
+                        Case IrsaliyeDurum.Hazirlaniyor
                             drNewSipDurum("@ACIKLAMA") = String.Format("İrsaliye hazırlanıyor.")
-                        Case SiparisDurum.IrsaliyeSilindi
+                        Case IrsaliyeDurum.Silindi
                             ' CInt on an empty note number throws here, so these two statuses need
                             ' txtIrsNo filled. Statuses outside the four cases leave @ACIKLAMA
                             ' empty.
                             drNewSipDurum("@ACIKLAMA") = String.Format("İrsaliye silindi. No:{0}-{1}", txtIrsSeri.Text, CInt(txtIrsNo.Text))
-                        Case SiparisDurum.IrsaliyeHazir
+                        Case IrsaliyeDurum.Hazirlandi
                             drNewSipDurum("@ACIKLAMA") = String.Format("İrsaliye hazır. No:{0}-{1}", txtIrsSeri.Text, CInt(txtIrsNo.Text))
-                        Case SiparisDurum.SiparisKapandi
+                        Case SiparisDurum.Kapandi
                             drNewSipDurum("@ACIKLAMA") = String.Format("Sipariş kapandı.")
                     End Select
                     drNewSipDurum("@KULLANICI") = pintUserNo
@@ -322,7 +322,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaDagitim
                 prmValue(2) = 12
         End Select
 
-        dsIrsaliye = WebServisIslem(WebServisSonuc.DataSet, "sp_EB_SiparistenIrsaliyeSec_3", strParamName, prmValue)
+        dsIrsaliye = WebServisIslem(0, "sp_EB_SiparistenIrsaliyeSec_3", strParamName, prmValue)
         'web servisten al
         If dsIrsaliye Is Nothing = True Then
             Return False
@@ -354,7 +354,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaDagitim
 
             Dim dsIrsaliyeMiktar As DataSet
             'sp çağır
-            dsIrsaliyeMiktar = WebServisIslem(WebServisSonuc.DataSet, "sp_EB_SiparistenIrsaliyeMiktarSec", strParamName, prmValue)
+            dsIrsaliyeMiktar = WebServisIslem(0, "sp_EB_SiparistenIrsaliyeMiktarSec", strParamName, prmValue)
             If Not dsIrsaliyeMiktar Is Nothing Then
                 ' Merge pairs tables by name, so this name decides which table of dsListe receives
                 ' the quantity rows.

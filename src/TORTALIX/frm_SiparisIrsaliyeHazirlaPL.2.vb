@@ -178,7 +178,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPL
     Private Function FarkKontrol() As Byte
         Dim prms(0) As Object
         prms(0) = "" & Me.txtSipBarkod.Text.Trim & ""
-        dsBarkod = mod_Genel.WebServisIslem(ENM_WS_TIP.PARAMETRELI, "sp_EB_FenbedorSiparisBaslik_1_SecBarkoddan", "@BARKOD", prms)
+        dsBarkod = mod_Genel.WebServisIslem(0, "sp_EB_FenbedorSiparisBaslik_1_SecBarkoddan", "@BARKOD", prms)
 
         If dsBarkod Is Nothing Then
             Return 1
@@ -213,7 +213,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPL
         ' items rather than a stale list.
         cmb.DataSource = Nothing
         Try
-            dsDepolar = mod_Genel.WebServisIslem(ENM_WS_TIP.PARAMETRELI, "sp_EB_DepoSecNodan", "@DEPOLAR", prms)
+            dsDepolar = mod_Genel.WebServisIslem(0, "sp_EB_DepoSecNodan", "@DEPOLAR", prms)
             If dsDepolar Is Nothing = False Then
                 With cmb
                     .DataSource = dsDepolar.Tables(0)
@@ -236,7 +236,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPL
         cmbIrsDoviz.DataSource = Nothing
         Try
             Dim dsDoviz As DataSet
-            dsDoviz = mod_Genel.WebServisIslem(ENM_WS_TIP.PARAMETRELI, "sp_EB_DovizGetir_1", "", Nothing)
+            dsDoviz = mod_Genel.WebServisIslem(0, "sp_EB_DovizGetir_1", "", Nothing)
             If dsDoviz Is Nothing = False Then
                 ' Both currency combos are bound to the same DataTable instance.
                 With cmbSipDoviz

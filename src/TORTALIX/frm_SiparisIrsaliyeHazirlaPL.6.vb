@@ -301,15 +301,15 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPL
                     dr.Item("@DURUM") = bytDurum
                     ' Statuses other than these four keep the empty default description.
                     Select Case bytDurum
-                        Case SiparisDurumlar.IrsaliyeHazirlaniyor
+                        Case IrsaliyeDurum.Hazirlaniyor
                             dr.Item("@ACIKLAMA") = String.Format("İrsaliye hazırlanıyor.")
-                        Case SiparisDurumlar.IrsaliyeSilindi
+                        Case IrsaliyeDurum.Silindi
                             ' CInt on the note number throws when the box is empty or non-numeric,
                             ' which ends in the Catch and returns False.
                             dr.Item("@ACIKLAMA") = String.Format("İrsaliye silindi. No:{0}-{1}", txtIrsSeri.Text.Trim, CInt(txtIrsNo.Text))
-                        Case SiparisDurumlar.IrsaliyeHazir
+                        Case IrsaliyeDurum.Hazirlandi
                             dr.Item("@ACIKLAMA") = String.Format("İrsaliye hazır. No:{0}-{1}", txtIrsSeri.Text.Trim, CInt(txtIrsNo.Text))
-                        Case SiparisDurumlar.SiparisKapandi
+                        Case SiparisDurum.Kapandi
                             dr.Item("@ACIKLAMA") = String.Format("Sipariş kapandı.")
                     End Select
                     dr.Item("@KULLANICI") = pintUserNo
@@ -499,7 +499,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPL
         Dim strUyari As String = "Sadece sizin kodunuzla okutulanlar silinecektir!" & vbCrLf & "Devam etmek istiyormusunuz?"
         ' With the "all" scanning setting the whole note is deleted. Otherwise only lines scanned
         ' under this user's code are deleted.
-        If pbytParamSipOkutma = SiparisBelgeIcerik.Tum Then strUyari = "İrsaliye tümüyle silinecektir!" & vbCrLf & "Devam etmek istiyormusunuz?"
+        If pbytParamSipOkutma = SiparisOkumaParametresi.Tamami Then strUyari = "İrsaliye tümüyle silinecektir!" & vbCrLf & "Devam etmek istiyormusunuz?"
         If MsgBox(strUyari, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "İRSALİYE SİL") = MsgBoxResult.Yes Then
             System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
             ' The delete runs only when both the transfer-delete rows and the status rows were
@@ -507,7 +507,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPL
             If DatasetTabloHazirlaIrsDepoFisSil() Then
 
 
-                If SiparisDurumHazirlik(SiparisDurumlar.IrsaliyeSilindi) Then
+                If SiparisDurumHazirlik(IrsaliyeDurum.Silindi) Then
 
 
                     strSonuc = ""
@@ -517,7 +517,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPL
                     If Not strSonuc.StartsWith("Hata") Then
                         pnlIrsaliyeIslemler.Enabled = False
 
-                        If pbytParamSipOkutma = SiparisBelgeIcerik.Tum Then
+                        If pbytParamSipOkutma = SiparisOkumaParametresi.Tamami Then
                             MsgBox("İrsaliye tümüyle silindi.", MsgBoxStyle.Information, "İRSALİYE SİL")
                         Else
                             MsgBox("İrsaliyeden sizin okuttuklarınız silindi.", MsgBoxStyle.Information, "İRSALİYE SİL")

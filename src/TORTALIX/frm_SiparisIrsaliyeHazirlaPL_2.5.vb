@@ -143,7 +143,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPL_2
 #Region "BARKOD OKUT"
     Private Sub BarkoddanSiparisGetir()
         Cursor.Current = Cursors.WaitCursor
-        dsBarkod = WebServisIslem(tip.MobilSatis, "sp_EB_SiparisSecBarkoddan", "@BARKOD", txtSipBarkod.Text.Trim)
+        dsBarkod = WebServisIslem(0, "sp_EB_SiparisSecBarkoddan", "@BARKOD", txtSipBarkod.Text.Trim)
         If dsBarkod Is Nothing Then
             Cursor.Current = Cursors.Default
             Exit Sub
@@ -204,15 +204,15 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPL_2
             If Not blnSiparisKapandi Then
 
                 Select Case FarkKontrol()
-                    Case BarkodDurum.Iptal
+                    Case FarkSonuc.Hata
                         Cursor.Current = Cursors.Default
                         Temizle()
                         txtSipBarkod.Text = ""
                         Exit Sub
-                    Case BarkodDurum.Tamam
+                    Case FarkSonuc.FarkYok
                     ' Bekle leaves the order loaded and skips the screen setup and status update
                     ' that follow.
-                    Case BarkodDurum.Bekle
+                    Case FarkSonuc.FarkTamamlandi
                         Exit Sub
                 End Select
             End If
@@ -420,7 +420,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPL_2
         Dim dsStok As DataSet
         Dim sparam(0) As Object
         sparam(0) = strStokBarkodu
-        dsStok = WebServisIslem(tip.MobilSatis, "sp_EB_BarkoddanStokSec", "@BARKOD", sparam)
+        dsStok = WebServisIslem(0, "sp_EB_BarkoddanStokSec", "@BARKOD", sparam)
 
         If dsStok Is Nothing Then
             GoTo Hata

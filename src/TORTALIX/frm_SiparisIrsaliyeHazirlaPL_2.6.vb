@@ -256,11 +256,10 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPL_2
 
         'MiktarFarkKontrolü Yapılıyor.
         Select Case FarkKontrol()
-            Case enmGeriDonus.Cikiliyor
+            Case FarkSonuc.Hata
                 Exit Sub
-            ' Hata matches no action, so processing continues as if the check had passed.
-            Case enmGeriDonus.Hata
-            Case enmGeriDonus.Temizleniyor
+            Case FarkSonuc.FarkYok
+            Case FarkSonuc.FarkTamamlandi
                 BarkodTemizle()
                 Exit Sub
         End Select
@@ -313,10 +312,10 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPL_2
 
         'MiktarFarkKontrolü Yapılıyor.
         Select Case FarkKontrol()
-            Case enmGeriDonus.Cikiliyor
+            Case FarkSonuc.Hata
                 Exit Sub
-            Case enmGeriDonus.Hata
-            Case enmGeriDonus.Temizleniyor
+            Case FarkSonuc.FarkYok
+            Case FarkSonuc.FarkTamamlandi
                 BarkodTemizle()
                 Exit Sub
         End Select
@@ -462,10 +461,10 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPL_2
         If Not IrsaliyeTarihGuncelle() Then Exit Sub
 
         Select Case FarkKontrol()
-            Case enmGeriDonus.Cikiliyor
+            Case FarkSonuc.Hata
                 Exit Sub
-            Case enmGeriDonus.Hata
-            Case enmGeriDonus.Temizleniyor
+            Case FarkSonuc.FarkYok
+            Case FarkSonuc.FarkTamamlandi
                 ' Unlike adding and removing, Temizleniyor here leaves without clearing the
                 ' barcode.
                 Exit Sub
@@ -477,7 +476,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPL_2
 
             ' Both datasets must be prepared before SiparisIrsaliyeGrupSil is called.
             If DatasetTabloHazirlaIrsDepoGrupSil() Then
-                If SiparisDurumHazirlik(enmSipDurumNo.Grup_Sil) Then
+                If SiparisDurumHazirlik(IrsaliyeDurum.Silindi) Then
 
 
                     Dim strSilHata As String = ""

@@ -375,7 +375,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPaketten
             ' Depot slip rows and status rows are both filled before the single delete call. If
             ' either preparation fails, nothing is sent.
             If DatasetTabloHazirlaIrsDepoFisSil() Then
-                If SiparisDurumHazirlik(SiparisDurumu.Silindi) Then
+                If SiparisDurumHazirlik(IrsaliyeDurum.Silindi) Then
                     strSonuc = ""
                     strSonuc = SiparisIrsaliyeSil_1(dsDepoFisSil, dsSipDurum)
                     Cursor.Current = Cursors.Default

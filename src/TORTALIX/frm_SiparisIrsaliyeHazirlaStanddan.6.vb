@@ -169,13 +169,13 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaStanddan
                     ' ready states, a non-numeric note number makes CInt throw, and the method
                     ' returns False.
                     Select Case bytDurum
-                        Case TORTALIX.mod_Genel.SiparisDurumu.IrsaliyeHazirlaniyor
+                        Case TORTALIX.mod_Genel.IrsaliyeDurum.Hazirlaniyor
                             drSD.Item("@ACIKLAMA") = String.Format("İrsaliye hazırlanıyor.")
-                        Case TORTALIX.mod_Genel.SiparisDurumu.IrsaliyeSilindi
+                        Case TORTALIX.mod_Genel.IrsaliyeDurum.Silindi
                             drSD.Item("@ACIKLAMA") = String.Format("İrsaliye silindi. No:{0}-{1}", txtIrsSeri.Text.Trim, CInt(txtIrsNo.Text))
-                        Case TORTALIX.mod_Genel.SiparisDurumu.IrsaliyeHazir
+                        Case TORTALIX.mod_Genel.IrsaliyeDurum.Hazirlandi
                             drSD.Item("@ACIKLAMA") = String.Format("İrsaliye hazır. No:{0}-{1}", txtIrsSeri.Text.Trim, CInt(txtIrsNo.Text))
-                        Case TORTALIX.mod_Genel.SiparisDurumu.IrsaliyeToplandi
+                        Case TORTALIX.mod_Genel.SiparisDurum.Kapandi
                             drSD.Item("@ACIKLAMA") = String.Format("Sipariş kapandı.")
                     End Select
 
@@ -388,7 +388,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaStanddan
             ' Both preparers hide the status window, reset the cursor and show their own message
             ' on failure, so an early exit needs no further cleanup.
             If DatasetTabloHazirlaIrsDepoFisSil() = False Then Exit Sub
-            If SiparisDurumHazirlik(TORTALIX.mod_Genel.SiparisDurumu.IrsaliyeSilindi) = False Then Exit Sub
+            If SiparisDurumHazirlik(TORTALIX.mod_Genel.IrsaliyeDurum.Silindi) = False Then Exit Sub
             Dim strHata As String = ""
 
             strHata = TORTALIX.mod_Genel.SiparisIrsaliyeSil_1(dsDepoFisSil, dsSipDurum)

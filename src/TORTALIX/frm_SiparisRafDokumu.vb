@@ -70,7 +70,7 @@ Public Class frm_SiparisRafDokumu
 
         Dim ds As DataSet
         Cursor.Current = Cursors.WaitCursor
-        ds = WebServisIslem(ServisEnum.Select_, "sp_EB_FenbedorSiparisBaslik_1_SecBarkoddan", "@BARKOD", txtSipBarkod.Text.Trim)
+        ds = WebServisIslem(0, "sp_EB_FenbedorSiparisBaslik_1_SecBarkoddan", "@BARKOD", txtSipBarkod.Text.Trim)
         ' When the service returns no DataSet, no message is shown and the screen is left as it
         ' was.
         If ds Is Nothing = False Then
@@ -113,7 +113,7 @@ Public Class frm_SiparisRafDokumu
         blc(0) = strSeri
         blc(1) = intNo
         dsRaf.Clear()
-        dsRaf = WebServisIslem(ServisEnum.Select_, "sp_EB_SiparisRafDokümü", strVeri, blc)
+        dsRaf = WebServisIslem(0, "sp_EB_SiparisRafDokümü", strVeri, blc)
         If dsRaf Is Nothing = False Then
             ' Renames the result table so that it matches the "RAF" table style built in
             ' GridKolonHazirla.

@@ -1,4 +1,5 @@
 Namespace TORTALIX
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class frm_Update
     Inherits System.Windows.Forms.Form
 

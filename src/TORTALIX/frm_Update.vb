@@ -127,22 +127,14 @@ Public Class frm_Update
             intLeft = (System.Windows.Forms.Screen.PrimaryScreen.WorkingArea.Width - realSize.Width * 2) / 2
             intTop = (System.Windows.Forms.Screen.PrimaryScreen.WorkingArea.Height - realSize.Height * 2) / 2 + System.Windows.Forms.Screen.PrimaryScreen.WorkingArea.Top
 
-            Capture = True 'get capture to main window
-            intHWND = GetCapture() 'store capture handle
-            Capture = False 'release capture from main window
-
-            SetWindowLong(intHWND, GWL_STYLE, GetWindowLong(intHWND, GWL_STYLE) Or WS_CAPTION)
-
-            MoveWindow(intHWND, intLeft, intTop, realSize.Width * 2, realSize.Height * 2, True)
+            ' The device's window calls (coredll) are not on a desktop: the form moves itself.
+            Me.Bounds = New Rectangle(intLeft, intTop, realSize.Width * 2, realSize.Height * 2)
         Else
             intLeft = (System.Windows.Forms.Screen.PrimaryScreen.WorkingArea.Width - realSize.Width) / 2
             intTop = (System.Windows.Forms.Screen.PrimaryScreen.WorkingArea.Height - realSize.Height) / 2 + System.Windows.Forms.Screen.PrimaryScreen.WorkingArea.Top
 
-            Capture = True 'get capture to main window
-            intHWND = GetCapture() 'store capture handle
-            Capture = False 'release capture from main window
-            SetWindowLong(intHWND, GWL_STYLE, GetWindowLong(intHWND, GWL_STYLE) Or WS_CAPTION)
-            MoveWindow(intHWND, intLeft, intTop, realSize.Width, realSize.Height, True)
+            ' The device's window calls (coredll) are not on a desktop: the form moves itself.
+            Me.Bounds = New Rectangle(intLeft, intTop, realSize.Width, realSize.Height)
 
         End If
 

@@ -25,6 +25,7 @@ Module mod_Genel
     Public pbytParamSipOkutma As Byte = 3
     Public pstrParamSipCari As String = ""
     Public pstrParamSipSeri As String = ""
+    Public pstrParamSipIrsSeri As String = "IRS"
     Public pstrParamVerSipDepo As String = ""
     Public pstrParamVerSipCari As String = ""
     Public pstrParamVerSipSeri As String = ""
@@ -74,6 +75,16 @@ Module mod_Genel
         IhracKayitli = 1
         Ihracat = 2
         Ozel = 3
+    End Enum
+
+    Public Enum IrsaliyeCins As Byte
+        Normal = 0
+        IhracKayitli = 2
+        Ihracat = 12
+    End Enum
+
+    Public Enum SiparisOkumaParametresi As Byte
+        Tamami = 0
     End Enum
 
     Public pstrGnParUrtSureTkpDepo As String = ""
@@ -981,7 +992,7 @@ Module mod_Genel
         End Try
 
     End Sub
-    Public Function WebServisIslem(ByVal bytTur As Byte, ByVal strSpName As String, ByVal strParamName As String, ByVal objParam() As Object) As DataSet
+    Public Function WebServisIslem(ByVal bytTur As Byte, ByVal strSpName As String, ByVal strParamName As String, ByVal ParamArray objParam() As Object) As DataSet
         Dim dsTemp As DataSet
 
         Try
@@ -1495,6 +1506,39 @@ Module mod_Genel
             End If
         End Try
     End Function
+    Public Function DepoSevkEKLStokHarKaydet(ByVal strSp As String, ByVal dsHar As DataSet, ByVal blnEvrakSil As Boolean) As String
+        Dim strResult As String = ""
+        Try
+            strResult = FenbedorWebService.DepoSevkEKLStokHarKaydet(strSp, dsHar, blnEvrakSil)
+        Catch exc As Exception
+            If Not pstrURL2 = "" Then
+                Select Case pintEWS
+                    Case 1
+                        pintEWS = 2
+                    Case 2
+                        pintEWS = 1
+                End Select
+                WebServiceTanimla()
+                Try
+                    strResult = FenbedorWebService.DepoSevkEKLStokHarKaydet(strSp, dsHar, blnEvrakSil)
+                    Return strResult
+                Catch ex As Exception
+                    frmStatusMessage.Hide()
+                    Cursor.Current = Cursors.Default
+                    MsgBox("Sunucuya ulaşılamadı.", MsgBoxStyle.Exclamation, "DepoSevkEKLStokHarKaydet")
+                    Return "Hata"
+                End Try
+            Else
+                frmStatusMessage.Hide()
+                Cursor.Current = Cursors.Default
+                MsgBox("Sunucuya ulaşılamadı.", MsgBoxStyle.Exclamation, "DepoSevkEKLStokHarKaydet")
+                Return "Hata"
+            End If
+        End Try
+
+        Return strResult
+    End Function
+
     Public Function DepoSevkOnay(ByVal dsStokHar As DataSet, ByVal dsMikroStokHar As DataSet, ByVal dsFlag As DataSet, ByVal blnTeslimAlinacak As Boolean) As String
         Dim strResult As String = ""
         Try
@@ -2247,7 +2291,7 @@ Module mod_Genel
 
         Return strDepolar
     End Function
-    Public Function BirimFiyatHesapla(ByVal strStokKodu As String, ByVal dTarih As Date) As Double
+    Public Function BirimFiyatHesapla(ByVal strStokKodu As String, ByVal dTarih As Date, Optional ByVal strDepo As String = "") As Double
         Dim dsTemp As DataSet
         Dim objParam(1) As Object
         Dim strParam As String = ""

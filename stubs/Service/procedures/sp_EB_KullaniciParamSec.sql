@@ -1,0 +1,25 @@
+-- stand-in of stored procedure sp_EB_KullaniciParamSec: terminal parameters of user @USERNO (printer, depot lists,
+-- order series and flags); no row = the client keeps its defaults.
+SELECT printer AS YAZICI,
+       source_depots AS "KAYNAK DEPO",
+       target_depots AS "HEDEF DEPO",
+       ship_depots AS "SEVK DEPO",
+       exit_depots AS "CIKIS DEPO",
+       work_depots AS "CALISTIGI DEPO",
+       seen_depots AS "GORDUGU DEPO",
+       order_depots AS "SIPARIS DEPO",
+       order_account AS "SIPARIS CARI",
+       order_series AS "SIPARIS SERI",
+       purchase_order_depots AS "VERILEN SIPARIS DEPO",
+       purchase_order_account AS "VERILEN SIPARIS CARI",
+       purchase_order_series AS "VERILEN SIPARIS SERI",
+       choose_account AS "CARI SEC",
+       purchase_choose_account AS "VERILEN SIPARIS CARI SEC",
+       production_date_enabled AS "URETIM TARIH ENABLED",
+       transfer_date_enabled AS "SEVK TARIH ENABLED",
+       print_enabled AS YAZDIR,
+       production_can_delete AS "URETIM SILEBILIR",
+       order_scan_mode AS "SIPARIS OKUTMA",
+       email AS EMAIL
+FROM user_params
+WHERE user_no = @USERNO;

@@ -1,0 +1,178 @@
+' Test harness: starts the stand-in service (stubs/Service) with a fresh database, signs in through the
+' program's own frm_Giris, opens screens from frm_Main1's menu, answers and records message boxes.
+Imports System.Reflection
+Imports Mono.Data.Sqlite
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+Public Module TestOrtam
+    Public VeriKlasoru As String
+    Public ServisUrl As String
+    ''' <summary>Texts of the message boxes the program showed, in order.</summary>
+    Public ReadOnly Mesajlar As New List(Of String)
+    ''' <summary>Answers for the next message boxes; when empty, Yes or OK.</summary>
+    Public ReadOnly Cevaplar As New Queue(Of DialogResult)
+    Private ReadOnly mobjModal As New Dictionary(Of String, Action(Of Form))
+    Private mobjServis As Process
+    Private WithEvents mobjZamanlayici As Timer
+
+    ''' <summary>Starts a fresh stand-in service and points the program at it (as EBI.ini's URL1 does).</summary>
+    Public Sub ServisBaslat()
+        ServisDurdur()
+        Dim kok As String = IO.Path.GetDirectoryName(GetType(TestOrtam).Assembly.Location)
+        Do Until IO.Directory.Exists(IO.Path.Combine(kok, "stubs"))
+            kok = IO.Path.GetDirectoryName(kok)
+        Loop
+        Dim dinleyici As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        dinleyici.Start()
+        Dim intPort As Integer = CType(dinleyici.LocalEndpoint, Net.IPEndPoint).Port
+        dinleyici.Stop()
+        VeriKlasoru = IO.Path.Combine(IO.Path.GetTempPath(), "standin-" & intPort)
+        Dim psi As New ProcessStartInfo("mono", String.Format("""{0}/stubs/Service/bin/ServiceHost.exe"" {1} ""{2}""", kok, intPort, VeriKlasoru))
+        psi.UseShellExecute = False : psi.RedirectStandardOutput = True : psi.RedirectStandardError = True
+        mobjServis = Process.Start(psi)
+        Dim hazir As New Threading.ManualResetEvent(False)
+        AddHandler mobjServis.OutputDataReceived, Sub(s, e) If e.Data IsNot Nothing AndAlso e.Data.StartsWith("listening") Then hazir.Set()
+        AddHandler mobjServis.ErrorDataReceived, Sub(s, e) If e.Data IsNot Nothing Then Console.Error.WriteLine("service: " & e.Data)
+        mobjServis.BeginOutputReadLine() : mobjServis.BeginErrorReadLine()
+        If Not hazir.WaitOne(30000) Then Throw New Exception("stand-in service did not start")
+
+        ServisUrl = String.Format("http://127.0.0.1:{0}/FENBEDOR_WS/Service.asmx", intPort)
+        ' The program is installed where it looks for itself (\BACKUP\FENBEDOR\FENBEDOR.EXE) to read its version.
+        IO.Directory.CreateDirectory(GetCurrentDirectory())
+        IO.File.Copy(GetType(frm_Main1).Assembly.Location, pstrAppPath, True)
+        pstrIniFirma = "FENBEDOR" : pstrURL1 = ServisUrl : pstrURL2 = "" : pintEWS = 1
+        FenbedorWebService.Url = ServisUrl
+        For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
+            If Not TypeOf frm Is frm_Status AndAlso Not TypeOf frm Is frm_Status2 Then frm.Dispose()
+        Next
+        Mesajlar.Clear() : Cevaplar.Clear() : mobjModal.Clear()
+        mobjZamanlayici = New Timer With {.Interval = 50}
+        mobjZamanlayici.Start()
+    End Sub
+
+    Public Sub ServisDurdur()
+        If mobjServis Is Nothing Then Return
+        If Not mobjServis.HasExited Then mobjServis.Kill() : mobjServis.WaitForExit()
+        mobjServis = Nothing
+        If mobjZamanlayici IsNot Nothing Then mobjZamanlayici.Dispose()
+    End Sub
+
+    ''' <summary>Starts the program's main screen; frm_Giris is answered with this user and password.</summary>
+    Public Function GirisYap(Optional ByVal strKullanici As String = "ADMIN", Optional ByVal strSifre As String = "1234") As frm_Main1
+        ServisBaslat()
+        Modal("frm_Giris", Sub(f)
+                               Kontrol(f, "txtKullanici").Text = strKullanici
+                               Kontrol(f, "txtSifre").Text = strSifre
+                               Tikla(Kontrol(f, "btnTamam"))
+                           End Sub)
+        Dim frm As New frm_Main1
+        frm.Show()
+        Application.DoEvents()
+        Return frm
+    End Function
+
+    ''' <summary>Clicks the menu button of this name (the ACIKLAMA of the menu row) and returns the screen it opened.</summary>
+    Public Function MenudenAc(ByVal frmMain As frm_Main1, ByVal strMenu As String) As Form
+        Dim onceki As List(Of Form) = Application.OpenForms.Cast(Of Form).ToList()
+        Tikla(Kontrol(frmMain, strMenu))
+        Application.DoEvents()
+        Return Application.OpenForms.Cast(Of Form).Last(Function(f) Not onceki.Contains(f))
+    End Function
+
+    ''' <summary>Runs the action on the next modal form of this type name when it appears.</summary>
+    Public Sub Modal(ByVal strFormAdi As String, ByVal islem As Action(Of Form))
+        mobjModal(strFormAdi) = islem
+    End Sub
+
+    ''' <summary>The control of this name anywhere on the form.</summary>
+    Public Function Kontrol(ByVal ust As Control, ByVal strAd As String) As Control
+        Dim bulunan As Control() = ust.Controls.Find(strAd, True)
+        If bulunan.Length = 0 Then Throw New ArgumentException(strAd & " not on " & ust.Name)
+        Return bulunan(0)
+    End Function
+
+    ''' <summary>Raises the control's Click as a tap does (also for hidden or disabled-looking menu panels).</summary>
+    Public Sub Tikla(ByVal ctl As Control)
+        Korunan(ctl, "OnClick", EventArgs.Empty)
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>A key press on the control: KeyDown, and KeyPress for keys that type a character (Enter too).</summary>
+    Public Sub Tus(ByVal ctl As Control, ByVal tus As Keys)
+        Dim frm As Form = ctl.FindForm()
+        Dim e As New KeyEventArgs(tus)
+        If frm IsNot Nothing AndAlso frm IsNot ctl AndAlso frm.KeyPreview Then Korunan(frm, "OnKeyDown", e)
+        If Not e.Handled Then Korunan(ctl, "OnKeyDown", e)
+        If tus = Keys.Enter Then Korunan(ctl, "OnKeyPress", New KeyPressEventArgs(ChrW(13)))
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Types the text into the box and presses Enter, as the barcode scanner does.</summary>
+    Public Sub Okut(ByVal ctl As Control, ByVal strMetin As String)
+        ctl.Text = strMetin
+        Tus(ctl, Keys.Enter)
+    End Sub
+
+    Private Sub Korunan(ByVal nesne As Object, ByVal strMetot As String, ByVal arg As Object)
+        Dim m As MethodInfo = nesne.GetType().GetMethod(strMetot, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public, Nothing, New Type() {arg.GetType()}, Nothing)
+        Try
+            m.Invoke(nesne, New Object() {arg})
+        Catch ex As TargetInvocationException
+            Throw ex.InnerException
+        End Try
+    End Sub
+
+    ''' <summary>Rows of a query on the stand-in's database.</summary>
+    Public Function Sorgu(ByVal strSql As String, ByVal ParamArray degerler() As Object) As DataTable
+        Using cn As New SqliteConnection("Data Source=" & IO.Path.Combine(VeriKlasoru, "stand-in.db"))
+            cn.Open()
+            Using cmd As New SqliteCommand(strSql, cn)
+                For i As Integer = 0 To degerler.Length - 1 Step 2
+                    cmd.Parameters.AddWithValue(CStr(degerler(i)), degerler(i + 1))
+                Next
+                Dim dt As New DataTable
+                Using da As New SqliteDataAdapter(cmd)
+                    da.Fill(dt)
+                End Using
+                Return dt
+            End Using
+        End Using
+    End Function
+
+    ''' <summary>Texts of the files the stand-in wrote under output/&lt;tur&gt; (print, mail, upload), in order.</summary>
+    Public Function Ciktilar(ByVal strTur As String) As List(Of String)
+        Dim klasor As String = IO.Path.Combine(VeriKlasoru, "output", strTur)
+        If Not IO.Directory.Exists(klasor) Then Return New List(Of String)
+        Return IO.Directory.GetFiles(klasor).OrderBy(Function(f) f).Select(Function(f) IO.File.ReadAllText(f)).ToList()
+    End Function
+
+    ' Message boxes and modal screens run their own loop; this timer ticks inside it.
+    Private Sub mobjZamanlayici_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles mobjZamanlayici.Tick
+        For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
+            If Not frm.Visible Then Continue For
+            Dim strAd As String = frm.GetType().Name
+            If strAd = "MessageBoxForm" Then
+                MesajKutusuKapat(frm)
+            ElseIf mobjModal.ContainsKey(strAd) AndAlso frm.Modal Then
+                Dim islem As Action(Of Form) = mobjModal(strAd)
+                mobjModal.Remove(strAd)
+                ' Run after this tick: a timer does not tick again while its own Tick runs.
+                frm.BeginInvoke(islem, frm)
+            End If
+        Next
+    End Sub
+
+    Private Sub MesajKutusuKapat(ByVal frm As Form)
+        Dim alan As FieldInfo = frm.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
+        Mesajlar.Add(CStr(alan.GetValue(frm)))
+        Console.WriteLine("MsgBox: " & Mesajlar.Last())
+        Dim cevap As DialogResult = If(Cevaplar.Count > 0, Cevaplar.Dequeue(), DialogResult.None)
+        Dim dugmeler As List(Of Button) = frm.Controls.OfType(Of Button)().ToList()
+        Dim dugme As Button = dugmeler.FirstOrDefault(Function(b) b.DialogResult = cevap)
+        If dugme Is Nothing Then dugme = dugmeler.FirstOrDefault(Function(b) b.DialogResult = DialogResult.Yes OrElse b.DialogResult = DialogResult.OK)
+        If dugme Is Nothing Then dugme = dugmeler.First()
+        frm.DialogResult = dugme.DialogResult
+        frm.Close()
+    End Sub
+End Module
