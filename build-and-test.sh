@@ -4,6 +4,7 @@ set -euo pipefail
 cd "$(dirname "$0")"
 dotnet build src/App.vbproj -nologo -v:q
 dotnet build stubs/Service/ServiceHost.vbproj -nologo -v:q
+dotnet build stubs/Updater/Updater.vbproj -nologo -v:q
 dotnet build tests/Tests.vbproj -nologo -v:q
 runner=$(find ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472 -name xunit.console.exe | head -1)
 export MONO_IOMAP=all

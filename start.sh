@@ -6,6 +6,7 @@ cd "$(dirname "$0")"
 port=${PORT:-18080}
 dotnet build src/App.vbproj -nologo -v:q
 dotnet build stubs/Service/ServiceHost.vbproj -nologo -v:q
+dotnet build stubs/Updater/Updater.vbproj -nologo -v:q
 mkdir -p /BACKUP/FENBEDOR
 cp src/bin/Debug/net48/* /BACKUP/FENBEDOR/
 mono stubs/Service/bin/ServiceHost.exe "$port" > /tmp/stand-in-service.log 2>&1 &

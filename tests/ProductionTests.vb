@@ -6,7 +6,7 @@ Public Class ProductionTests
     Private Shared Sub Bekle(ByVal kosul As Func(Of Boolean))
         Dim bitis As Date = Now.AddSeconds(30)
         Do Until kosul()
-            If Now > bitis Then Throw New TimeoutException("the screen did not finish")
+            If Now > bitis Then Throw New TimeoutException("the screen did not finish: " & String.Join(" / ", Mesajlar) & " " & VeriKlasoru)
             Application.DoEvents()
             Threading.Thread.Sleep(20)
         Loop
@@ -35,6 +35,117 @@ Public Class ProductionTests
         Assert.Equal(100.0, CDbl(defter.Rows(0)("qty_in")))
         Assert.Equal(2.0, CDbl(defter.Rows(1)("qty_out")), 6)
         Assert.Equal(100.0, CDbl(defter.Rows(3)("qty_out")))
+        frmMain.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub ApprovedRecipeProductionIsSentWithMachineStaffAndScrap()
+        Dim frmMain As frm_Main1 = GirisYap()
+        Okut(Kontrol(MenudenAc(frmMain, "ReceteliUretimOnayliPL"), "txtIsEmriNo"), "2602000012")
+        Dim frm As frm_ReceteliUretimOnayli_MINEVAN = Ekran(Of frm_ReceteliUretimOnayli_MINEVAN)()
+        Assert.True(frm.pnlUretimBilgileri.Enabled)
+        frm.cmbMakine.SelectedValue = "M02"
+        frm.cmbPersonel.SelectedValue = "P001"
+        Tikla(frm.btnUrtEkle)
+        Tikla(frm.btnUrtKaydet)
+        Bekle(Function() Mesajlar.Contains("Üretim bilgileri kaydedildi!"))
+        Tikla(frm.btnSakla)
+        Bekle(Function() Mesajlar.Contains("Üretim onaya gönderildi!"))
+
+        frm.TabControl1.SelectedTab = frm.tbPgFire
+        Application.DoEvents()
+        frm.grdFireStok.CurrentRowIndex = 2
+        frm.txtFireMiktar.Text = "3"
+        frm.cmbNeden.SelectedValue = "F02"
+        Tikla(frm.btnFireEkle)
+
+        Assert.Equal("M02 P001", Sorgu("SELECT machine_code || ' ' || staff_code AS x FROM production_info WHERE work_order_code = '2602000012'").Rows(0)(0))
+        Assert.Equal(28, CInt(Sorgu("SELECT depot_no FROM production_slips WHERE work_order_code = '2602000012' AND approval = 1").Rows(0)(0)))
+        Dim fire As DataTable = Sorgu("SELECT item_code, qty, depot_no, reason_code FROM production_scrap WHERE work_order_code = '2602000012'")
+        Assert.Equal("151.01.001 3 2 F02", String.Join(" ", fire.Rows(0).ItemArray.Select(Function(o) Convert.ToString(o, Globalization.CultureInfo.InvariantCulture))))
+        frmMain.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub RecipeProductionIsSavedAndCancelled()
+        Dim frmMain As frm_Main1 = GirisYap()
+        Okut(Kontrol(MenudenAc(frmMain, "ReceteliUretim"), "txtIsEmriNo"), "2602000013")
+        Dim frm As frm_ReceteliUretim = Ekran(Of frm_ReceteliUretim)()
+        Tikla(frm.btnSakla)
+        Bekle(Function() Mesajlar.Contains("Yazıcıya gönderildi."))
+        Assert.Contains("RAPOR: rpt_UrunTeslim.rpt", Ciktilar("print").Last())
+        Dim fis As DataTable = Sorgu("SELECT series, slip_no, qty FROM production_slips WHERE work_order_code = '2602000013' AND approval = 0")
+        Assert.Equal(60.0, CDbl(fis.Rows(0)("qty")))
+        Assert.Equal(4, Sorgu("SELECT id FROM stock_movements WHERE doc_type = 5 AND doc_series = @S AND doc_no = @N", "@S", fis.Rows(0)("series"), "@N", fis.Rows(0)("slip_no")).Rows.Count)
+
+        Tikla(frm.btnIptal)
+        Assert.Contains("2602000013 no'lu iş emrine bağlı üretim iptal edildi.", Mesajlar)
+        Assert.Equal(0, Sorgu("SELECT id FROM production_slips WHERE work_order_code = '2602000013'").Rows.Count)
+        Assert.Equal(0, Sorgu("SELECT id FROM stock_movements WHERE doc_type = 5 AND doc_series = @S AND doc_no = @N", "@S", fis.Rows(0)("series"), "@N", fis.Rows(0)("slip_no")).Rows.Count)
+        frmMain.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub ProductionListShowsTheSlipsAndF3ClosesIt()
+        Dim frmMain As frm_Main1 = GirisYap()
+        Dim frm As frm_UretimListe = CType(MenudenAc(frmMain, "UretimListe"), frm_UretimListe)
+        Dim liste As DataView = CType(frm.grdListe.DataSource, DataView)
+        Assert.Equal(1, liste.Count)
+        Assert.Equal("2601000009", liste(0)("ISEMRI"))
+        Assert.Equal("0302", frm.grdListe(0, 0))
+        Tus(frm, Keys.F3)
+        Assert.True(frm.IsDisposed)
+        frmMain.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub ProductionReportPrintsForTheChosenDepot()
+        Dim frmMain As frm_Main1 = GirisYap()
+        Dim frm As frm_UretimRapor = CType(MenudenAc(frmMain, "UretimRapor"), frm_UretimRapor)
+        Tikla(frm.btnRapor)
+        Assert.Equal("Depo seçiniz!", Mesajlar.Last())
+        Assert.Empty(Ciktilar("print"))
+        frm.cmbDepo.SelectedValue = 2
+        Tikla(frm.btnRapor)
+        Dim rapor As String = Ciktilar("print").Single()
+        Assert.Contains("RAPOR: rpt_Uretim_1.rpt", rapor)
+        Assert.Contains("PARAMETRE @DEPO = 2", rapor)
+        frmMain.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub UnknownWorkOrderBarcodeIsRefused()
+        Dim frmMain As frm_Main1 = GirisYap()
+        Dim frmGiris As frm_UretimOnayliGiris = CType(MenudenAc(frmMain, "UretimOnayli"), frm_UretimOnayliGiris)
+        Okut(frmGiris.txtIsEmriNoBar, "2699999999994")
+        Assert.Equal("9999999999 no'lu iş emri bulunamadı.", Mesajlar.Last())
+        Assert.Empty(Application.OpenForms.OfType(Of frm_UretimOnayli)())
+        frmMain.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub SendIsRefusedWhenAMaterialIsShortAndNothingIsStored()
+        Dim frmMain As frm_Main1 = GirisYap()
+        Sorgu("UPDATE work_orders SET qty = 100000 WHERE code = '2602000011'")
+        Okut(Kontrol(MenudenAc(frmMain, "UretimOnayli"), "txtIsEmriNo"), "2602000011")
+        Dim frm As frm_UretimOnayli = Ekran(Of frm_UretimOnayli)()
+        Tikla(frm.btnSakla)
+        Bekle(Function() Mesajlar.Contains("*GLİSERİN için depoda yeterli miktar bulunmuyor!"))
+        Assert.Equal(0, frm.grdListe.CurrentRowIndex)
+        Assert.Equal(0, Sorgu("SELECT id FROM production_slips WHERE work_order_code = '2602000011'").Rows.Count)
+        Assert.Equal(0, Sorgu("SELECT id FROM stock_movements WHERE note = '2602000011'").Rows.Count)
+        frmMain.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub ApprovedSlipCannotBeChanged()
+        Dim frmMain As frm_Main1 = GirisYap()
+        Okut(Kontrol(MenudenAc(frmMain, "UretimOnayli"), "txtIsEmriNo"), "2601000009")
+        Dim frm As frm_UretimOnayli = Ekran(Of frm_UretimOnayli)()
+        Assert.Equal("Üretim onaylanmıştır.", frm.lblDurum.Text)
+        Tikla(frm.btnSakla)
+        Bekle(Function() Mesajlar.Contains("*Onaylanmış üretim değiştirilemez!"))
+        Assert.Equal(48.0, CDbl(Sorgu("SELECT SUM(qty_in) FROM stock_movements WHERE doc_type = 5 AND doc_series = '0302'").Rows(0)(0)))
         frmMain.Dispose()
     End Sub
 

@@ -1,6 +1,7 @@
 ' Sales orders and vehicle status (jobs J19, J23): frm_AlinanSiparis / frm_AlinanSiparis2 (customer order entry, pickers
-' frm_CariListe, frm_SiparisListe2, frm_MailSec) and frm_AracDurum, opened from the menu. Seed: users SATIS and SATIS2
-' (password 1234, no mail address of their own; SATIS2's default customer 120.09.999 no longer exists), orders SA-801
+' frm_CariListe, frm_SiparisListe2, frm_MailSec) and frm_AracDurum, opened from the menu. Seed: users SATIS (default
+' customer 120.01.001 ANKA) and SATIS2 (default customer 120.09.999, no longer in the accounts), password 1234, no mail
+' address of their own (the order mail goes to the addresses picked in frm_MailSec); orders SA-801
 ' (no vehicle yet), SA-802 (vehicle arrived and loaded), SA-803 (partly delivered).
 Public Class SalesTests
 
@@ -10,13 +11,10 @@ Public Class SalesTests
         Application.DoEvents()
     End Sub
 
-    ' Opens the order screen, takes the series' next number and picks the first customer (120.01.001 ANKA) in frm_CariListe.
+    ' Opens the order screen as SATIS and takes the series' next number.
     Private Function SiparisAc(ByVal strMenu As String) As Form
         Dim frm As Form = MenudenAc(GirisYap("SATIS", "1234"), strMenu)
         Odak(Kontrol(frm, "txtEvrakSeri"), "OnLostFocus")
-        Modal("frm_CariListe", Sub(f) Tikla(Kontrol(f, "btnSec")))
-        Tikla(Kontrol(frm, "btnCari"))
-        CType(Kontrol(frm, "TabControl1"), TabControl).SelectedIndex = 1
         Return frm
     End Function
 
@@ -28,12 +26,18 @@ Public Class SalesTests
     <Fact>
     Public Sub J19SalesOrderWithALotIsSavedReopenedALineRemovedAndMailed()
         Dim frm As Form = SiparisAc("AlinanSiparisPL")
+        Modal("frm_CariListe", Sub(f)
+                                   CType(Kontrol(f, "grdCari"), DataGrid).CurrentRowIndex = 1     ' 120.01.002 BEYAZ ECZA
+                                   Tikla(Kontrol(f, "btnSec"))
+                               End Sub)
+        Tikla(Kontrol(frm, "btnCari"))
+        CType(Kontrol(frm, "TabControl1"), TabControl).SelectedIndex = 1
         Okut(Kontrol(frm, "txtBarkod"), "8690001000035")
         Okut(Kontrol(frm, "txtMiktar"), "12")
         Okut(Kontrol(frm, "txtBarkod"), "8690001000011NK2601")           ' lot item: barcode + batch
         Okut(Kontrol(frm, "txtMiktar"), "24")
         Dim dt As DataTable = SiparisSatirlari("SS")
-        Assert.Equal({"1", "120.01.001", "150.01.001", "NK2601", "1", "24"}, dt.Rows(1).ItemArray.Select(Function(v) CStr(v)))
+        Assert.Equal({"1", "120.01.002", "150.01.001", "NK2601", "1", "24"}, dt.Rows(1).ItemArray.Select(Function(v) CStr(v)))
         Assert.Equal(2, dt.Rows.Count)
 
         Tikla(Kontrol(frm, "btnYeni"))
@@ -47,21 +51,24 @@ Public Class SalesTests
 
         Modal("frm_MailSec", Sub(f)
                                  Dim grd As DataGrid = CType(Kontrol(f, "grdListe"), DataGrid)
-                                 grd.CurrentRowIndex = 4                       ' siparis@anka.example (addresses by name)
+                                 grd.CurrentRowIndex = 3                       ' satinalma@beyazecza.example (addresses sorted)
                                  Tus(grd, Keys.Enter)
                                  Tikla(Kontrol(f, "btnSec"))
                              End Sub)
         Tikla(Kontrol(frm, "btnMail"))
         Dim strMail As String = Ciktilar("mail").Last()
-        Assert.Contains("TO: siparis@anka.example" & vbLf, strMail.Replace(vbCr, ""))
+        Assert.Contains("TO: satinalma@beyazecza.example" & vbLf, strMail.Replace(vbCr, ""))
         Assert.Contains("SUBJECT: SS - 1", strMail)
         Assert.Contains("NK2601", strMail)
         frm.Dispose()
     End Sub
 
     <Fact>
-    Public Sub J19OrderScreenSavesALineAndDeletesTheWholeOrder()
+    Public Sub J19OrderScreenTakesTheDefaultCustomerSavesALineAndDeletesTheOrder()
         Dim frm As Form = SiparisAc("AlinanSiparis")
+        Assert.Equal("ANKA KOZMETİK LTD. ŞTİ.", Kontrol(frm, "txtCariAdi").Text)
+        Assert.Equal(0, CType(Kontrol(frm, "cmbDoviz"), ComboBox).SelectedIndex)
+        CType(Kontrol(frm, "TabControl1"), TabControl).SelectedIndex = 1
         Okut(Kontrol(frm, "txtBarkod"), "8690002000041")                 ' ŞAMPUAN PAKET (4 pieces)
         Okut(Kontrol(frm, "txtMiktar"), "3")
         Assert.Equal(12.0, CDbl(SiparisSatirlari("SS").Rows(0)("qty")))

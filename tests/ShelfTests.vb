@@ -135,7 +135,11 @@ Public Class ShelfTests
         Dim frm As frm_RafSevk = YeniRafFisi(frmMain)
         RafSatiri(frm, "RAF-A01-001", "10")
         CType(Kontrol(frm, "optCikis"), RadioButton).Checked = True
-        RafSatiri(frm, "RAF-A01-001", "4")
+        Okut(Kontrol(frm, "txtBarkod"), "8690001000097")
+        Modal("frm_RafListe", Sub(f) Tikla(Kontrol(f, "btnSec")))    ' first shelf holding the item
+        Tikla(Kontrol(frm, "btnRaf"))
+        Assert.Equal("RAF-A01-001", Kontrol(frm, "txtRaf").Text)
+        Okut(Kontrol(frm, "txtMiktar"), "4")
         Assert.Equal(6.0, RafMiktari("RAF-A01-001"))
         Assert.Equal(234.0, RafMiktari(""))
         Dim strEvrakNo As String = Kontrol(frm, "lblTxtEvrakNo").Text
@@ -202,7 +206,13 @@ Public Class ShelfTests
         Assert.Equal({30.0, 240.0}, {RafMiktari("RAF-A01-002"), RafMiktari("")})
         frm.Dispose()
 
-        Okut(Kontrol(MenudenAc(frmMain, "RafSayim"), "txtEvrakNo"), strEvrakNo)
+        Dim strSecilen As String = ""
+        Modal("frm_DepoPLRSayimListe", Sub(f)
+                                           strSecilen = CType(Kontrol(f, "grdListe"), DataGrid).Item(0, 2).ToString()
+                                           Tikla(Kontrol(f, "btnSec"))
+                                       End Sub)
+        Tikla(Kontrol(MenudenAc(frmMain, "RafSayim"), "btnEvrakNo"))
+        Assert.Equal(strEvrakNo, strSecilen)
         Dim frmFis As frm_DepoPLRSayim = Application.OpenForms.OfType(Of frm_DepoPLRSayim)().Single()
         Assert.Equal(2, GridSatirSayisi(frmFis, "grdListe"))
         Assert.Equal("RAF-A01-002", Kontrol(frmFis, "txtRaf").Text)

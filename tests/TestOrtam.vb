@@ -30,6 +30,8 @@ Public Module TestOrtam
         VeriKlasoru = IO.Path.Combine(IO.Path.GetTempPath(), "standin-" & intPort)
         Dim psi As New ProcessStartInfo("mono", String.Format("""{0}/stubs/Service/bin/ServiceHost.exe"" {1} ""{2}""", kok, intPort, VeriKlasoru))
         psi.UseShellExecute = False : psi.RedirectStandardOutput = True : psi.RedirectStandardError = True
+        psi.EnvironmentVariables("MONO_MANAGED_WATCHER") = "disabled"
+        If mobjServis Is Nothing Then AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() ServisDurdur()
         mobjServis = Process.Start(psi)
         Dim hazir As New Threading.ManualResetEvent(False)
         AddHandler mobjServis.OutputDataReceived, Sub(s, e) If e.Data IsNot Nothing AndAlso e.Data.StartsWith("listening") Then hazir.Set()
@@ -46,6 +48,10 @@ Public Module TestOrtam
         For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
             If Not TypeOf frm Is frm_Status AndAlso Not TypeOf frm Is frm_Status2 Then frm.Dispose()
         Next
+        ' A test that reached Application.Exit closed the program's status screens too.
+        If frmStatusMessage.IsDisposed Then frmStatusMessage = New frm_Status
+        If frmStatusMessage2.IsDisposed Then frmStatusMessage2 = New frm_Status2
+        Application.DoEvents()
         Mesajlar.Clear() : Cevaplar.Clear() : mobjModal.Clear()
         mobjZamanlayici = New Timer With {.Interval = 50}
         mobjZamanlayici.Start()
@@ -168,11 +174,11 @@ Public Module TestOrtam
         Mesajlar.Add(CStr(alan.GetValue(frm)))
         Console.WriteLine("MsgBox: " & Mesajlar.Last())
         Dim cevap As DialogResult = If(Cevaplar.Count > 0, Cevaplar.Dequeue(), DialogResult.None)
+        ' Mono's message box buttons carry no DialogResult: they are told apart by their text.
         Dim dugmeler As List(Of Button) = frm.Controls.OfType(Of Button)().ToList()
-        Dim dugme As Button = dugmeler.FirstOrDefault(Function(b) b.DialogResult = cevap)
-        If dugme Is Nothing Then dugme = dugmeler.FirstOrDefault(Function(b) b.DialogResult = DialogResult.Yes OrElse b.DialogResult = DialogResult.OK)
-        If dugme Is Nothing Then dugme = dugmeler.First()
-        frm.DialogResult = dugme.DialogResult
-        frm.Close()
+        Dim strMetin As String = If(cevap = DialogResult.No, "No", If(cevap = DialogResult.Cancel, "Cancel", ""))
+        Dim secilen As Button = dugmeler.FirstOrDefault(Function(b) strMetin <> "" AndAlso b.Text = strMetin)
+        If secilen Is Nothing Then secilen = dugmeler.First()
+        secilen.PerformClick()
     End Sub
 End Module

@@ -353,10 +353,13 @@ Public Class frm_AlinanSiparis
 
         'Eðer genel parametre dosyasýnda cari kodu varsa açýlýþta cari bilgileri otomatik geliyor
         If pstrParamSipCari <> "" Then
-            If CariAdiGetir(Me.txtCariKodu.Text.Trim, 0, Me.txtCariAdi.Text, Me.cmbDoviz.SelectedValue, Me.intCariOpNo) = False Then
+            Dim strDoviz As String = Me.cmbDoviz.SelectedValue
+            If CariAdiGetir(Me.txtCariKodu.Text.Trim, 0, Me.txtCariAdi.Text, strDoviz, Me.intCariOpNo) = False Then
                 Me.txtCariAdi.Text = ""
                 Me.txtCariKodu.Text = ""
                 Me.cmbDoviz.SelectedIndex = -1
+            Else
+                Me.cmbDoviz.SelectedValue = CInt(strDoviz)
             End If
         End If
 

@@ -258,7 +258,7 @@ Public Class frm_AlinanSiparis2
             Dim strCariAdi As String = txtCariAdi.Text
             Dim strDoviz As String = cmbDoviz.SelectedValue
             Dim blnResult As Boolean = CariAdiGetir(strCariKod, 0, strCariAdi, strDoviz, mintCariOpNo)
-            cmbDoviz.SelectedValue = strDoviz
+            If blnResult Then cmbDoviz.SelectedValue = CInt(strDoviz)
             txtCariAdi.Text = strCariAdi
             If Not blnResult Then
                 txtCariAdi.Text = ""

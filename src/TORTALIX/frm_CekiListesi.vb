@@ -21,6 +21,7 @@ Public Class frm_CekiListesi
     Private dsBarkod As DataSet
     Private bytSatisTipi As Byte = 3
     Friend strSipBarkod As String = ""
+    Private dgcSeciliHucre As DataGridCell
 
 #Region "Form Kontrolleri"
 
@@ -1036,6 +1037,9 @@ Public Class frm_CekiListesi
 #Region "grdListe Fonksiyonları"
 
     Private Sub grdListe_CurrentCellChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles grdListe.CurrentCellChanged
+        ' Mono raises this also when the first row is added and the current cell stays where it was.
+        If grdListe.CurrentCell.Equals(dgcSeciliHucre) Then Exit Sub
+        dgcSeciliHucre = grdListe.CurrentCell
         ' Rows cannot be picked in Tümü mode.
         If cmbTip.SelectedIndex = 0 Then Exit Sub
 

@@ -571,9 +571,9 @@ EvrakSil_Hata:
 
         If (Not dsTmp Is Nothing) Then
 
-            cmb.DataSource = dsTmp.Tables(0)
             cmb.DisplayMember = "DEPO ADI"
             cmb.ValueMember = "DEPO NO"
+            cmb.DataSource = dsTmp.Tables(0)
             ' No warehouse is preselected after filling.
             cmb.SelectedIndex = -1
 

@@ -1067,7 +1067,7 @@ Public Class frm_MalKabul
                 If boolBulundu = True Then
                     intSatirNo = dr.Item("SATIR NO")
                     dblm = dr.Item("MIKTAR") - dblm
-                    If dr.Item("SIP REC NO") > 0 Then
+                    If dr.Item("REC NO") > 0 Then
                         If dblm <= ((dr.Item("SIPARIS MIKTAR") - dr.Item("KARSILANAN MIKTAR")) * pdblParamSipKabul) Then
                             dr.Item("MIKTAR") = dblm
                         Else
@@ -1076,6 +1076,8 @@ Public Class frm_MalKabul
                             Cursor.Current = Cursors.Default
                             Exit Sub
                         End If
+                    Else
+                        dr.Item("MIKTAR") = dblm
                     End If
                 End If
 

@@ -210,7 +210,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPL_2
                         txtSipBarkod.Text = ""
                         Exit Sub
                     Case FarkSonuc.FarkYok
-                    ' Bekle leaves the order loaded and skips the screen setup and status update
+                    ' FarkTamamlandi leaves the order loaded and skips the screen setup and status update
                     ' that follow.
                     Case FarkSonuc.FarkTamamlandi
                         Exit Sub

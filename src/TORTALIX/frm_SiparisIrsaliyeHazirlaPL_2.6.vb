@@ -465,7 +465,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPL_2
                 Exit Sub
             Case FarkSonuc.FarkYok
             Case FarkSonuc.FarkTamamlandi
-                ' Unlike adding and removing, Temizleniyor here leaves without clearing the
+                ' Unlike adding and removing, FarkTamamlandi here leaves without clearing the
                 ' barcode.
                 Exit Sub
         End Select

@@ -212,16 +212,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPakettenParti
 
     Private Sub BarkodOkundu()
 
-        Dim strStokBarkodu As String = ""
-        Dim strStokKodu As String = ""
-        Dim strStokAdi As String = ""
-        Dim strPartiKodu As String = ""
-        Dim strRaf As String = ""
-        Dim strStokAnaGrup As String = ""
-        Dim strStokAltGrup As String = ""
-
         Dim intSonBirimPntr As Integer = 0
-        Dim blnSonStokParti As Boolean = False
         Dim intSonLotNo As Integer = 0
 
         Call BarkodTemizle1()
@@ -252,11 +243,11 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPakettenParti
         ' strPartiKodu.
         txtBarkod.Text = strStokBarkodu
 
-        If BarkoddanStokGetir(strStokBarkodu, strStokKodu, strStokAdi, intSonBirimPntr, blnSonStokParti, strPartiKodu, intSonLotNo, strRaf, strStokAnaGrup, strStokAltGrup) Then
+        If BarkoddanStokGetir(strStokBarkodu, strStokKodu, strStokAdi, intSonBirimPntr, blnStokPartiLotTakip, strPartiKodu, intSonLotNo, strRaf, strStokAnaGrup, strStokAltGrup) Then
 
             ' Batch-tracked stock is only auto-added when the scan carried a batch code; otherwise
             ' the operator fills in the batch field.
-            If blnSonStokParti Then
+            If blnStokPartiLotTakip Then
 
                 pnlPartiLot.Enabled = True
                 txtParti.Focus()
@@ -265,7 +256,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPakettenParti
                 txtParti.Tag = 0
 
                 If strPartiKodu <> "" And blnMiktarOtomatik Then
-                    Call Button_Ekle(strStokBarkodu, strStokKodu, strStokAdi, intSonBirimPntr, blnSonStokParti, strPartiKodu, intSonLotNo, strRaf, strStokAnaGrup, strStokAltGrup)
+                    Call Button_Ekle(strStokBarkodu, strStokKodu, strStokAdi, intSonBirimPntr, blnStokPartiLotTakip, strPartiKodu, intSonLotNo, strRaf, strStokAnaGrup, strStokAltGrup)
                 End If
 
             Else
@@ -273,7 +264,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPakettenParti
                 pnlPartiLot.Enabled = False
 
                 If blnMiktarOtomatik Then
-                    Call Button_Ekle(strStokBarkodu, strStokKodu, strStokAdi, intSonBirimPntr, blnSonStokParti, strPartiKodu, intSonLotNo, strRaf, strStokAnaGrup, strStokAltGrup)
+                    Call Button_Ekle(strStokBarkodu, strStokKodu, strStokAdi, intSonBirimPntr, blnStokPartiLotTakip, strPartiKodu, intSonLotNo, strRaf, strStokAnaGrup, strStokAltGrup)
                 Else
                     pnlMiktar.Visible = True
                     pnlMiktar.Enabled = True
@@ -455,7 +446,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPakettenParti
 
                         Next
 
-                        cmbBirim.SelectedValue = intBirimPntr
+                        cmbBirim.SelectedValue = CInt(intBirimPntr)
                         ' Batch and lot tracking is on only when DETAY TAKIP is 2.
                         blnStokPartiLotTakip = (.Item("DETAY TAKIP") = 2)
                         blnStokPartiLotTakip = blnStokPartiLotTakip

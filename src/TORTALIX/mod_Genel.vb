@@ -2313,7 +2313,7 @@ Module mod_Genel
 
         Return 0
     End Function
-    Public Function CariAdiGetir(ByVal strCariKodu As String, ByVal intTip As Integer, ByRef strCariAdi As String, ByRef intDvzCinsi As String, ByRef intOpNo As Integer) As Boolean
+    Public Function CariAdiGetir(ByVal strCariKodu As String, ByVal intTip As Integer, ByRef strCariAdi As String, ByRef intDvzCinsi As Integer, ByRef intOpNo As Integer) As Boolean
         Dim dsTemp As DataSet
         Dim objParam(1) As Object
         Dim strParam As String = ""

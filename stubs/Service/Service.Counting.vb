@@ -63,16 +63,16 @@ Namespace StandIn
                         Return "Hata! " & Convert.ToString(row("@DEPO")) & " no'lu depo bulunamadı."
                     End If
                     SqlCalistir(cn, "INSERT INTO count_lines (doc_no, source, depot_no, shelf_code, count_no, barcode, item_code, lot_code, lot_no, unit_index, counted_qty, base_qty, user_no, created) " &
-                                    "VALUES (@EVRAKNO, @KAYNAK, @DEPO, IFNULL(@RAFKODU, ''), @SAYIMNO, @BARKOD, @STOKKODU, IFNULL(@PARTIKODU, ''), IFNULL(@LOTNO, 0), " &
+                                    "VALUES (@BELGENO, @KAYNAK, @DEPO, IFNULL(@RAFKODU, ''), @SAYIMNO, @BARKOD, @STOKKODU, IFNULL(@PARTIKODU, ''), IFNULL(@LOTNO, 0), " &
                                     "@SAYIMBIRIM, @SAYIMMIKTAR, @MIKTAR1, @USERNO, IFNULL(@CRDATE, datetime('now', 'localtime')))",
-                                SayimParametreleri(row, "@EVRAKNO", evrakNo, "@KAYNAK", strKaynak))
+                                SayimParametreleri(row, "@BELGENO", evrakNo, "@KAYNAK", strKaynak))
                 Next
                 Dim sonuclar As List(Of DataRow) = SayimSatirlari(dsSayimMikro)
                 For i As Integer = 0 To sonuclar.Count - 1
                     SqlCalistir(cn, "INSERT INTO count_results (doc_no, line_no, count_date, depot_no, shelf_code, item_code, lot_code, lot_no, qty, user_no) " &
-                                    "VALUES (@EVRAKNO, @SIRA, IFNULL(@SAYIMTARIHI, date('now', 'localtime')), @DEPONO, IFNULL(@RAFKODU, ''), @STOKKODU, IFNULL(@PARTIKODU, ''), " &
+                                    "VALUES (@BELGENO, @SIRA, IFNULL(@SAYIMTARIHI, date('now', 'localtime')), @DEPONO, IFNULL(@RAFKODU, ''), @STOKKODU, IFNULL(@PARTIKODU, ''), " &
                                     "IFNULL(@LOTNO, 0), @MIKTAR, @USERNO)",
-                                SayimParametreleri(sonuclar(i), "@EVRAKNO", evrakNo, "@SIRA", i + 1))
+                                SayimParametreleri(sonuclar(i), "@BELGENO", evrakNo, "@SIRA", i + 1))
                 Next
                 tr.Commit()
                 Return evrakNo.ToString()
@@ -85,14 +85,14 @@ Namespace StandIn
             Return ds.Tables(0).Rows.Cast(Of DataRow)().Where(Function(r) r.RowState <> DataRowState.Deleted).ToList()
         End Function
 
-        ' The row's values as name, value pairs under their column names ("@DEPO", or "DEPO" bound as @DEPO), then the extra pairs.
+        ' The extra pairs, then the row's values as name, value pairs under their column names ("@DEPO", or "DEPO" bound as
+        ' @DEPO); a name given twice binds its first value.
         Private Shared Function SayimParametreleri(ByVal row As DataRow, ByVal ParamArray ekler() As Object) As Object()
-            Dim pairs As New List(Of Object)
+            Dim pairs As New List(Of Object)(ekler)
             For Each column As DataColumn In row.Table.Columns
                 pairs.Add(column.ColumnName)
                 pairs.Add(If(IsDBNull(row(column)), Nothing, row(column)))
             Next
-            pairs.AddRange(ekler)
             Return pairs.ToArray()
         End Function
 

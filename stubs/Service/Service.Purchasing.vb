@@ -103,6 +103,43 @@ Namespace StandIn
             Return CStr(row("@EVRAKNO"))
         End Function
 
+        ' After customer order strSipSeri/intSipNo changed: rewrites each waybill line of dsIrsMiktar (IRSALIYE: IRS REC NO =
+        ' waybill line, MIKTAR = its quantity now) and its stock movement, posts the depot difference transfer of dsDepo
+        ' (STOKHAR: @MIKTAR of @STOKKODU from @KAYNAKDEPO into @HEDEFDEPO), and sets the order's delivered quantities of the
+        ' items on its waybills to what they hold. Both DataSets may be Nothing. Answers "OK", or "Hata..." (no such order).
+        <WebMethod()>
+        Public Function IrsaliyeSiparisGuncelle(ByVal dsIrsMiktar As DataSet, ByVal dsDepo As DataSet, ByVal strSipSeri As String, ByVal intSipNo As Integer, ByVal intUserNo As Integer) As String
+            Using cn As SqliteConnection = Baglan(), tr As SqliteTransaction = cn.BeginTransaction()
+                Dim siparisId As Object = SqlDeger(cn, "SELECT id FROM orders WHERE order_type = 0 AND series = @SERI AND order_no = @NO", "@SERI", strSipSeri, "@NO", intSipNo)
+                If siparisId Is Nothing Then Return String.Format("Hata! {0} - {1} no'lu sipariş bulunamadı.", strSipSeri, intSipNo)
+                If dsIrsMiktar IsNot Nothing AndAlso dsIrsMiktar.Tables.Count > 0 Then
+                    For Each row As DataRow In dsIrsMiktar.Tables(0).Rows
+                        SqlCalistir(cn, "UPDATE waybill_lines SET qty = @MIKTAR WHERE id = @ID", "@MIKTAR", row("MIKTAR"), "@ID", row("IRS REC NO"))
+                        SqlCalistir(cn, "UPDATE stock_movements SET qty_out = @MIKTAR WHERE doc_type = 6 AND qty_out > 0 AND note = 'SİPARİŞ İRSALİYESİ' AND line_no = @ID",
+                                    "@MIKTAR", row("MIKTAR"), "@ID", row("IRS REC NO"))
+                    Next
+                End If
+                If dsDepo IsNot Nothing AndAlso dsDepo.Tables.Count > 0 Then
+                    For Each row As DataRow In dsDepo.Tables(0).Rows
+                        Dim miktar As Double = CDbl(row("@MIKTAR"))
+                        Dim cikis As Object = If(miktar >= 0, row("@KAYNAKDEPO"), row("@HEDEFDEPO"))
+                        Dim giris As Object = If(miktar >= 0, row("@HEDEFDEPO"), row("@KAYNAKDEPO"))
+                        If miktar = 0 Then Continue For
+                        SqlCalistir(cn, "INSERT INTO stock_movements (move_date, item_code, depot_no, qty_in, qty_out, doc_type, doc_series, doc_no, line_no, user_no, note) " &
+                                        "VALUES (@TARIH, @STOK, @CIKIS, 0, @MIKTAR, 1, @SERI, @NO, @SATIR, @USERNO, 'SİPARİŞ FARK TRANSFERİ'), " &
+                                        "(@TARIH, @STOK, @GIRIS, @MIKTAR, 0, 1, @SERI, @NO, @SATIR, @USERNO, 'SİPARİŞ FARK TRANSFERİ')",
+                                    "@TARIH", row("@HARTARIH"), "@STOK", row("@STOKKODU"), "@CIKIS", cikis, "@GIRIS", giris, "@MIKTAR", Math.Abs(miktar),
+                                    "@SERI", row("@SERI"), "@NO", row("@EVRAKNO"), "@SATIR", row("@SATIRNO"), "@USERNO", intUserNo)
+                    Next
+                End If
+                SqlCalistir(cn, "UPDATE order_lines SET delivered_qty = (SELECT IFNULL(SUM(w.qty), 0) FROM waybill_lines w WHERE w.order_id = order_lines.order_id " &
+                                "AND w.item_code = order_lines.item_code AND w.doc_kind = 1) WHERE order_id = @ID AND EXISTS (SELECT 1 FROM waybill_lines w " &
+                                "WHERE w.order_id = order_lines.order_id AND w.item_code = order_lines.item_code AND w.doc_kind = 1)", "@ID", siparisId)
+                tr.Commit()
+            End Using
+            Return "OK"
+        End Function
+
         Private Const IrsaliyeAnahtari As String = "doc_kind = @TIP AND kind = @CINS AND normal_return = @NORMALIADE AND doc_type = @EVRAKTIP AND series = @SERI AND doc_no = @EVRAKNO"
 
         Private Shared Function IrsaliyeParametreleri(ByVal row As DataRow) As Object()

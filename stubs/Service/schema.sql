@@ -821,3 +821,131 @@ CREATE TABLE order_vehicle_log (
     user_no         INT     NOT NULL,
     logged_at       DATETIME NOT NULL
 );
+
+-- == Product breakdown and PLC ==
+-- Product breakdown slips (ürün bozma / virman, series VRM) saved by UrunBozma: line 0 the product broken down (@TIP 1,
+-- out of its depot), lines 1.. the parts it gives back (@TIP 0, into the depot). Every line also stands in stock_movements
+-- (doc_type 6, doc_series/doc_no of the slip, line_no = line, note 'URUN BOZMA'); sp_EB_VirmanGeriAl deletes the slip.
+CREATE TABLE breakdown_lines (
+    series          TEXT    NOT NULL,
+    doc_no          INT     NOT NULL,
+    line_no         INT     NOT NULL,               -- @SATIRNO
+    doc_date        DATETIME NOT NULL,
+    direction       INT     NOT NULL,               -- @TIP: 1 out (the product), 0 in (a part)
+    depot_no        INT     NOT NULL,
+    item_code       TEXT    NOT NULL,
+    lot_code        TEXT    NOT NULL DEFAULT '',
+    lot_no          INT     NOT NULL DEFAULT 0,
+    qty             DOUBLE  NOT NULL,               -- base unit
+    amount          DOUBLE  NOT NULL DEFAULT 0,     -- @TUTAR
+    user_no         INT     NOT NULL DEFAULT 0,
+    PRIMARY KEY (series, doc_no, line_no)
+);
+
+-- Accounting lines (MUHFIS) of a breakdown slip, in the order sent.
+CREATE TABLE breakdown_accounting (
+    series          TEXT    NOT NULL,
+    doc_no          INT     NOT NULL,
+    line_no         INT     NOT NULL,
+    account         TEXT    NOT NULL,               -- @HESAP
+    item_code       TEXT    NOT NULL,
+    qty             DOUBLE  NOT NULL,
+    amount          DOUBLE  NOT NULL,
+    PRIMARY KEY (series, doc_no, line_no)
+);
+
+-- Small helper for procedures that must answer a computed Byte column (e.g. CINS): join on v and select val.
+CREATE TABLE byte_values (
+    v           INT     NOT NULL PRIMARY KEY,
+    val         TINYINT NOT NULL
+);
+
+-- PLCs the server writes job data to: filling lines (kind 'DOLUM', frm_PLC's machine list, addressed by IP) and injection
+-- machines (kind 'ENJ', found by their barcode; status_address = ADRDURUM, the PLC's status word).
+CREATE TABLE plc_machines (
+    code            INT     NOT NULL PRIMARY KEY,
+    name            TEXT    NOT NULL,
+    kind            TEXT    NOT NULL,
+    ip              TEXT    NOT NULL,
+    barcode         TEXT    NOT NULL DEFAULT '',
+    status_address  INT     NOT NULL DEFAULT 0,
+    active          BOOLEAN NOT NULL DEFAULT 1
+);
+
+-- Staff badges read at the PLC screens (KODU is sent to the PLC).
+CREATE TABLE plc_staff (
+    code            INT     NOT NULL PRIMARY KEY,
+    name            TEXT    NOT NULL,
+    barcode         TEXT    NOT NULL UNIQUE
+);
+
+-- A product's numbers on the filling-line PLC (URUNKODU, RENKKODU).
+CREATE TABLE plc_products (
+    item_code       TEXT    NOT NULL PRIMARY KEY,
+    product_no      INT     NOT NULL,
+    color_no        INT     NOT NULL
+);
+
+-- What the server wrote to a PLC (PLCVeriYaz: filling line; PLCENJVeriYaz: injection machine), one row per send.
+CREATE TABLE plc_writes (
+    id              INTEGER PRIMARY KEY AUTOINCREMENT,
+    written_at      DATETIME NOT NULL,
+    ip              TEXT    NOT NULL,
+    machine_code    INT     NOT NULL,
+    work_order      TEXT    NOT NULL DEFAULT '',    -- PLCVeriYaz strIsemri
+    product_no      INT     NOT NULL DEFAULT 0,
+    color_no        INT     NOT NULL DEFAULT 0,
+    item_code       TEXT    NOT NULL DEFAULT '',    -- PLCENJVeriYaz strStokKodu
+    status_address  INT     NOT NULL DEFAULT 0,
+    staff1          INT     NOT NULL DEFAULT 0,
+    staff2          INT     NOT NULL DEFAULT 0,
+    total_cavities  INT     NOT NULL DEFAULT 0,
+    working_cavities INT    NOT NULL DEFAULT 0
+);
+
+-- == Order picking from packages and stands, Modula matching, packing lists ==
+-- Orders matched to a Modula station box (sp_EB_ModulaEkle / Sil / Sec): a box holds one order; the order is its barcode.
+CREATE TABLE modula_matches (
+    id              INTEGER PRIMARY KEY AUTOINCREMENT,
+    station         TEXT    NOT NULL,
+    box             TEXT    NOT NULL,
+    order_barcode   TEXT    NOT NULL,
+    user_no         INT     NOT NULL DEFAULT 0,
+    matched_at      DATETIME NOT NULL DEFAULT (datetime('now','localtime')),
+    UNIQUE (station, box)
+);
+
+-- Packing list (çeki listesi) lines of a sales order, per list type (TIP 1 Koli, 2 Paket, 3 Stand/Tester, 4 Roxanne):
+-- line no, box range first_box..last_box, the invoice code (stock_items.invoice_code) packed, total qty, qty per box,
+-- box count, total gross/net weight and the box dimensions.
+CREATE TABLE packing_list_lines (
+    id              INTEGER PRIMARY KEY AUTOINCREMENT,
+    order_series    TEXT    NOT NULL,
+    order_no        INT     NOT NULL,
+    list_type       INT     NOT NULL,
+    line_no         INT     NOT NULL,
+    first_box       INT     NOT NULL,
+    last_box        INT     NOT NULL,
+    invoice_code    TEXT    NOT NULL,
+    qty             DOUBLE  NOT NULL DEFAULT 0,
+    per_box         DOUBLE  NOT NULL DEFAULT 0,
+    box_count       DOUBLE  NOT NULL DEFAULT 0,
+    gross           DOUBLE  NOT NULL DEFAULT 0,
+    net             DOUBLE  NOT NULL DEFAULT 0,
+    width           DOUBLE  NOT NULL DEFAULT 0,
+    length          DOUBLE  NOT NULL DEFAULT 0,
+    height          DOUBLE  NOT NULL DEFAULT 0,
+    box_barcode     TEXT    NOT NULL DEFAULT '',
+    weight_entered  BOOLEAN NOT NULL DEFAULT 0,
+    user_no         INT     NOT NULL DEFAULT 0,
+    UNIQUE (order_series, order_no, list_type, line_no)
+);
+
+-- Box (koli) barcodes with their dimensions (sp_EB_KoliSec); a product's own box barcode (in barcodes) names its contents.
+CREATE TABLE packing_boxes (
+    barcode         TEXT    NOT NULL PRIMARY KEY,
+    name            TEXT    NOT NULL DEFAULT '',
+    width           DOUBLE  NOT NULL DEFAULT 0,
+    length          DOUBLE  NOT NULL DEFAULT 0,
+    height          DOUBLE  NOT NULL DEFAULT 0
+);

@@ -267,7 +267,8 @@ INSERT INTO recipes (product_code, kind, color, size, line_no, material_code, qt
 
 -- == Order picking (waybills) ==
 -- Customer orders ready for picking from depot 3 (SEVKİYAT), one per picking test: 101 (PL), 102 (PL_2), 103 (Dağıtım);
--- 104 closed, 105 deleted; 106 has a waybill ISP-106 begun on an earlier day (its date is offered for update).
+-- 104 closed, 105 deleted; 106 has a waybill ISP-106 begun on an earlier day (its date is offered for update);
+-- 107 group delete, 108 taking back.
 INSERT INTO orders (id, order_type, kind, series, order_no, barcode, order_date, delivery_date, account_code,
     real_account_code, depot_no, currency_no, payment_plan, salesman_code, price_list_no, export_code, sales_type,
     status, delivery_status, vehicle_status, revision_id, update_count, note, user_no) VALUES
@@ -282,7 +283,11 @@ INSERT INTO orders (id, order_type, kind, series, order_no, barcode, order_date,
     (105, 0, 0, 'SP', 105, '2000000001059', '2026-02-09 09:00:00', '2026-02-12 00:00:00', '120.01.001', '120.01.001',
         3, 0, 0, 'S01', 1, '', 0, 2, 0, 0, 1, 0, 'SİLİNMİŞ SİPARİŞ', 1),
     (106, 0, 0, 'SP', 106, '2000000001066', '2026-02-09 09:00:00', '2026-02-12 00:00:00', '120.01.001', '120.01.001',
-        3, 0, 0, 'S01', 1, '', 0, 5, 11, 0, 1, 0, 'DÜNDEN KALAN İRSALİYE', 1);
+        3, 0, 0, 'S01', 1, '', 0, 5, 11, 0, 1, 0, 'DÜNDEN KALAN İRSALİYE', 1),
+    (107, 0, 0, 'SP', 107, '2000000001073', '2026-02-09 09:00:00', '2026-02-12 00:00:00', '120.01.001', '120.01.001',
+        3, 0, 0, 'S01', 1, '', 0, 5, 0, 0, 1, 0, 'GRUP SİLME', 1),
+    (108, 0, 0, 'SP', 108, '2000000001080', '2026-02-09 09:00:00', '2026-02-12 00:00:00', '120.01.002', '120.01.002',
+        3, 0, -1, 'S01', 1, '', 0, 5, 0, 0, 1, 0, 'GERİ ALMA', 1);
 
 INSERT INTO order_lines (id, order_id, line_no, item_code, barcode, lot_code, lot_no, unit_index, qty, delivered_qty,
     unit_price, vat_rate, depot_no) VALUES
@@ -294,7 +299,10 @@ INSERT INTO order_lines (id, order_id, line_no, item_code, barcode, lot_code, lo
     (106, 103, 2, '150.02.001', '8690001000035', '', 0, 1, 12, 0, 40, 20, 3),
     (107, 104, 1, '150.02.001', '8690001000035', '', 0, 1, 6, 6, 40, 20, 3),
     (108, 105, 1, '150.02.001', '8690001000035', '', 0, 1, 6, 0, 40, 20, 3),
-    (109, 106, 1, '150.02.001', '8690001000035', '', 0, 1, 12, 0, 40, 20, 3);
+    (109, 106, 1, '150.02.001', '8690001000035', '', 0, 1, 12, 0, 40, 20, 3),
+    (110, 107, 1, '150.01.001', '8690001000011', '', 0, 1, 24, 0, 60, 20, 3),
+    (111, 107, 2, '150.02.001', '8690001000035', '', 0, 1, 12, 0, 40, 20, 3),
+    (112, 108, 1, '150.02.001', '8690001000035', '', 0, 1, 12, 0, 40, 20, 3);
 
 -- Waybill ISP-106 (2 pieces picked on 2026-02-10 by user 1) and its stock movement; DUŞ JELİ in depot 3 is on no order.
 INSERT INTO waybill_lines (id, series, doc_no, doc_kind, kind, normal_return, doc_type, doc_date, source_depot, target_depot,
@@ -397,7 +405,7 @@ INSERT INTO payment_plans (plan_no, code, name) VALUES
     (2, '60G', '60 GÜN VADE'),
     (3, '3T', '3 TAKSİT');
 
--- Open supplier orders besides SV-1: SV-2 (ÖZ AMBALAJ, into depot 1) and SV-3 (KİMYA HAMMADDE, into depot 2).
+-- Open supplier orders besides SV-1: SV-2 (ÖZ AMBALAJ, into depot 1) and SV-3 (KİMYA HAMMADDE, into depot 2, partly received).
 INSERT INTO orders (id, order_type, kind, series, order_no, barcode, order_date, delivery_date, account_code,
     real_account_code, depot_no, currency_no, payment_plan, salesman_code, price_list_no, export_code, sales_type,
     status, delivery_status, vehicle_status, revision_id, update_count, note, user_no) VALUES
@@ -409,18 +417,22 @@ INSERT INTO order_lines (id, order_id, line_no, item_code, barcode, lot_code, lo
     unit_price, vat_rate, depot_no) VALUES
     (711, 71, 1, '151.01.001', '8690001000066', '', 0, 1, 1000, 0, 1.15, 20, 1),
     (721, 72, 1, '152.01.002', '8690001000080', '', 0, 1, 20, 0, 440, 20, 2),
-    (722, 72, 2, '152.01.001', '8690001000073', '', 0, 1, 100, 0, 17.5, 20, 2);
+    (722, 72, 2, '152.01.001', '8690001000073', '', 0, 1, 100, 40, 17.5, 20, 2);
 
--- An invoiced goods-receipt note MK-1 (read-only in the screens) and its stock movement.
+-- Goods-receipt notes with their stock movements: MK-1 without order, invoiced (read-only in the screens); MK-2 receiving
+-- 40 GLİSERİN against SV-3 (so SV-3 can no longer be changed).
 INSERT INTO goods_receipts (id, doc_kind, kind, normal_return, doc_type, series, doc_no, doc_date, account_code, depot_no,
     currency_no, payment, invoice_no, user_no) VALUES
-    (1, 0, 0, 0, 13, 'MK', 1, '2026-02-03 00:00:00', '320.01.001', 1, 0, 0, 5001, 1);
+    (1, 0, 0, 0, 13, 'MK', 1, '2026-02-03 00:00:00', '320.01.001', 1, 0, 0, 5001, 1),
+    (2, 0, 0, 0, 13, 'MK', 2, '2026-02-08 00:00:00', '320.01.002', 2, 1, 0, 0, 1);
 INSERT INTO goods_receipt_lines (receipt_id, line_no, item_code, barcode, lot_code, lot_no, qty, unit_price, vat_unit,
     order_line_id, order_qty) VALUES
-    (1, 0, '151.01.001', '8690001000066', '', 0, 100, 1.15, 0.23, 0, 0);
+    (1, 0, '151.01.001', '8690001000066', '', 0, 100, 1.15, 0.23, 0, 0),
+    (2, 0, '152.01.001', '8690001000073', '', 0, 40, 17.5, 3.5, 722, 100);
 INSERT INTO stock_movements (move_date, item_code, depot_no, qty_in, unit_price, doc_type, doc_series, doc_no, line_no,
     account_code, user_no, note) VALUES
-    ('2026-02-03 00:00:00', '151.01.001', 1, 100, 1.15, 6, 'MK', 1, 0, '320.01.001', 1, 'MAL KABUL');
+    ('2026-02-03 00:00:00', '151.01.001', 1, 100, 1.15, 6, 'MK', 1, 0, '320.01.001', 1, 'MAL KABUL'),
+    ('2026-02-08 00:00:00', '152.01.001', 2, 40, 17.5, 6, 'MK', 2, 0, '320.01.002', 1, 'MAL KABUL');
 
 -- == Counting ==
 -- A shelf-tracked depot: a name ending in "*" makes frm_DepoSayimPLR ask for the shelf of each counted line.
@@ -464,14 +476,14 @@ INSERT INTO depot_printers (depot_no, printer1, printer2, printer3) VALUES
 
 -- == Sales orders ==
 -- Sales users without a mail address of their own (the order mail goes to the addresses picked in frm_MailSec), password
--- 1234: 3 SATIS picks the customer of each order; 4 SATIS2's default customer 120.09.999 is no longer in the accounts.
+-- 1234: 3 SATIS (default customer 120.01.001 ANKA); 4 SATIS2, whose default customer 120.09.999 is no longer in the accounts.
 INSERT INTO users (user_no, name, long_name, password_hash, email, firm_code, passive) VALUES
     (3, 'SATIS', 'SATIŞ SORUMLUSU', '51616161614E4A4C4F4A4D4F4E4D4C714A4F4E4D4C', '', 'FENBEDOR', 0),
     (4, 'SATIS2', 'SATIŞ TEMSİLCİSİ', '51616161614E4A4C4F4A4D4F4E4D4C714A4F4E4D4C', '', 'FENBEDOR', 0);
 INSERT INTO user_db_access (user_no, database_id, access) VALUES (3, 1, 1), (4, 1, 1);
 INSERT INTO user_params (user_no, printer, work_depots, seen_depots, order_depots, order_account, order_series,
     choose_account, email) VALUES
-    (3, '\\FENBEDOR-SRV\DEPO_YAZICI', '3', '1,3', '3,1', '', 'SS', 1, ''),
+    (3, '\\FENBEDOR-SRV\DEPO_YAZICI', '3', '1,3', '3,1', '120.01.001', 'SS', 1, ''),
     (4, '\\FENBEDOR-SRV\DEPO_YAZICI', '3', '1,3', '3', '120.09.999', 'ST', 1, '');
 INSERT INTO terminal_menu (user_no, sort_order, code, caption, menu_order) VALUES
     (3, 50, 'grpSiparis', 'SİPARİŞ', 0),
@@ -503,3 +515,75 @@ INSERT INTO order_lines (id, order_id, line_no, item_code, barcode, lot_code, lo
 INSERT INTO order_vehicle_log (order_id, status, note, user_no, logged_at) VALUES
     (802, 14, 'Araç geldi', 1, '2026-02-11 08:30:00'),
     (802, 15, 'Araç yüklendi', 1, '2026-02-11 09:15:00');
+
+-- == Product breakdown and PLC ==
+INSERT INTO byte_values (v, val) WITH RECURSIVE n(v) AS (SELECT 0 UNION ALL SELECT v + 1 FROM n WHERE v < 255) SELECT v, v FROM n;
+
+-- Breakdown slip VRM-1 (barcode 2600000000017): 6 of NEMLENDİRİCİ KREM lot NK2610 (production slip 0302-1) broken down
+-- in MERKEZ DEPO into its parts.
+INSERT INTO breakdown_lines (series, doc_no, line_no, doc_date, direction, depot_no, item_code, lot_code, lot_no, qty,
+    amount, user_no) VALUES
+    ('VRM', 1, 0, '2026-02-04 00:00:00', 1, 1, '150.01.001', 'NK2610', 10, 6, 0, 1),
+    ('VRM', 1, 1, '2026-02-04 00:00:00', 0, 1, '152.01.001', 'GL2601', 1, 0.12, 0, 1),
+    ('VRM', 1, 2, '2026-02-04 00:00:00', 0, 1, '152.01.002', '', 0, 0.006, 0, 1),
+    ('VRM', 1, 3, '2026-02-04 00:00:00', 0, 1, '151.01.001', '', 0, 6, 0, 1);
+INSERT INTO stock_movements (move_date, item_code, depot_no, shelf_code, lot_code, lot_no, qty_in, qty_out, unit_price,
+    doc_type, doc_series, doc_no, line_no, user_no, note) VALUES
+    ('2026-02-04 00:00:00', '150.01.001', 1, '', 'NK2610', 10, 0, 6, 0, 6, 'VRM', 1, 0, 1, 'URUN BOZMA'),
+    ('2026-02-04 00:00:00', '152.01.001', 1, '', 'GL2601', 1, 0.12, 0, 0, 6, 'VRM', 1, 1, 1, 'URUN BOZMA'),
+    ('2026-02-04 00:00:00', '152.01.002', 1, '', '', 0, 0.006, 0, 0, 6, 'VRM', 1, 2, 1, 'URUN BOZMA'),
+    ('2026-02-04 00:00:00', '151.01.001', 1, '', '', 0, 6, 0, 0, 6, 'VRM', 1, 3, 1, 'URUN BOZMA');
+
+-- PLCs (addresses on this machine): two filling lines and a passive one, one injection machine (barcode 2970000000011).
+INSERT INTO plc_machines (code, name, kind, ip, barcode, status_address, active) VALUES
+    (1, 'DOLUM HATTI 1', 'DOLUM', '127.0.0.1', '', 0, 1),
+    (2, 'DOLUM HATTI 2', 'DOLUM', '127.0.0.2', '', 0, 1),
+    (3, 'DOLUM HATTI 3', 'DOLUM', '127.0.0.3', '', 0, 0),
+    (11, 'ENJEKSİYON 1', 'ENJ', '127.0.0.1', '2970000000011', 200, 1);
+INSERT INTO plc_staff (code, name, barcode) VALUES
+    (101, 'ALİ VURAL', '2980000000010'),
+    (102, 'AYŞE DEMİR', '2980000000027');
+INSERT INTO plc_products (item_code, product_no, color_no) VALUES ('150.02.001', 12, 3), ('150.01.001', 7, 1);
+-- Planned work order for the filling line (barcode "26" + code + check digit = 2626010000212).
+INSERT INTO work_orders (code, item_code, qty, order_date, depot_no, exit_depot_no, lot_code, lot_no, kind,
+    acc_group_code, status, planned, note) VALUES
+    ('2601000021', '150.02.001', 600, '2026-02-12 08:00:00', 1, 2, '', 0, 0, 'MAM01', 0, 1, 'DOLUM PLANI');
+
+-- == Order picking from packages and stands, Modula matching, packing lists ==
+-- The package store (19) and the stand store (54) the Paketten / Standdan screens pick from (hard-coded in the screens).
+INSERT INTO depots (depot_no, record_no, name, is_transit) VALUES (19, 19, 'PAKET DEPO', 0), (54, 54, 'STAND DEPO', 0);
+INSERT INTO stock_movements (move_date, item_code, depot_no, shelf_code, lot_code, lot_no, qty_in, qty_out, unit_price,
+    doc_type, doc_series, doc_no, line_no, note) VALUES
+    ('2026-01-02 08:00:00', '150.02.001', 19, '', '', 0, 240, 0, 28, 9, 'DEV', 19, 1, 'DEVİR'),
+    ('2026-01-02 08:00:00', '150.01.001', 19, '', 'NK2602', 2, 144, 0, 42.5, 9, 'DEV', 19, 2, 'DEVİR'),
+    ('2026-01-02 08:00:00', '150.02.002', 19, '', '', 0, 40, 0, 24, 9, 'DEV', 19, 3, 'DEVİR'),
+    ('2026-01-02 08:00:00', '150.02.001', 54, '', '', 0, 120, 0, 28, 9, 'DEV', 54, 1, 'DEVİR'),
+    ('2026-01-02 08:00:00', '150.02.002', 54, '', '', 0, 20, 0, 24, 9, 'DEV', 54, 2, 'DEVİR');
+-- Orders: 901 picked from packages, 902 from packages with lots, 903 from the stand, 904 packed (packing list).
+INSERT INTO orders (id, order_type, kind, series, order_no, barcode, order_date, delivery_date, account_code,
+    real_account_code, depot_no, currency_no, payment_plan, salesman_code, price_list_no, export_code, sales_type,
+    status, delivery_status, vehicle_status, revision_id, update_count, note, user_no) VALUES
+    (901, 0, 0, 'SP', 901, '2000000009018', '2026-02-09 09:00:00', '2026-02-12 00:00:00', '120.01.001', '120.01.001',
+        3, 0, 0, 'S01', 1, '', 0, 5, 0, 0, 1, 0, 'PAKETTEN', 1),
+    (902, 0, 0, 'SP', 902, '2000000009025', '2026-02-09 09:00:00', '2026-02-12 00:00:00', '120.01.001', '120.01.001',
+        3, 0, 0, 'S01', 1, '', 0, 5, 0, 0, 1, 0, 'PAKETTEN PARTİLİ', 1),
+    (903, 0, 0, 'SP', 903, '2000000009032', '2026-02-09 09:00:00', '2026-02-12 00:00:00', '120.01.002', '120.01.002',
+        3, 0, -1, 'S01', 1, '', 0, 5, 0, 0, 1, 0, 'STANDDAN', 1),
+    (904, 0, 0, 'SP', 904, '2000000009049', '2026-02-09 09:00:00', '2026-02-12 00:00:00', '120.01.001', '120.01.001',
+        3, 0, 0, 'S01', 1, '', 0, 5, 12, 0, 1, 0, 'ÇEKİ LİSTESİ', 1);
+INSERT INTO order_lines (id, order_id, line_no, item_code, barcode, lot_code, lot_no, unit_index, qty, delivered_qty,
+    unit_price, vat_rate, depot_no) VALUES
+    (901, 901, 1, '150.02.001', '8690001000035', '', 0, 1, 48, 0, 40, 20, 3),
+    (902, 901, 2, '150.01.001', '8690001000011', '', 0, 1, 24, 0, 60, 20, 3),
+    (903, 902, 1, '150.01.001', '8690001000011', '', 0, 1, 48, 0, 60, 20, 3),
+    (904, 902, 2, '150.02.001', '8690001000035', '', 0, 1, 24, 0, 40, 20, 3),
+    (905, 903, 1, '150.02.001', '8690001000035', '', 0, 1, 24, 0, 40, 20, 3),
+    (906, 904, 1, '150.01.001', '8690001000011', '', 0, 1, 96, 0, 60, 20, 3),
+    (907, 904, 2, '150.02.001', '8690001000035', '', 0, 1, 48, 0, 40, 20, 3);
+-- Modula: station M01 box K01 already holds order SA-1.
+INSERT INTO modula_matches (station, box, order_barcode, user_no) VALUES ('M01', 'K01', '2000000000015', 1);
+-- Cartons (no product) and two products' own box barcodes (NEM KREM ×48, ŞAMPUAN ×24).
+INSERT INTO packing_boxes (barcode, name, width, length, height) VALUES
+    ('2100000000015', 'KOLİ 60x40x40', 60, 40, 40),
+    ('8690002000027', 'NEM KREM 50 KOLİ', 40, 30, 25),
+    ('8690002000058', 'ŞAMPUAN 400 KOLİ', 40, 30, 30);

@@ -1,8 +1,10 @@
 -- stand-in of stored procedure sp_EB_DepoNakliyeEvrakDetaySec: transfer slip @EVRAKNO (the 13-digit document number) with
--- its lines: header columns repeated on every line (request, date, series/number, depots, FLAG, SEVKDURUM, IADE), then
+-- its lines: header columns repeated on every line (request slip number of TALEP ID = the request line the client got
+-- as ID from sp_EB_DepoTalepEvrakDetaySec, date, series/number, depots, FLAG, SEVKDURUM, IADE), then
 -- the line (ID, SATIR NO, barcode of the item in the line's unit, item, batch/lot, unit, quantity, base quantity, reason,
 -- shelf). No row for an unknown slip.
-SELECT CASE WHEN s.request_id = 0 THEN '' ELSE CAST(s.request_id AS TEXT) END AS "TALEP NO", s.request_id AS "TALEP ID",
+SELECT IFNULL((SELECT r.doc_barcode FROM request_lines rl JOIN request_slips r ON r.id = rl.slip_id WHERE rl.id = s.request_id), '')
+           AS "TALEP NO", s.request_id AS "TALEP ID",
        s.doc_date AS TARIH, s.doc_no AS "EVRAKNO SIRA", s.series AS "EVRAKNO SERI", s.doc_barcode AS "EVRAK NO",
        s.target_depot AS "HEDEF DEPO", s.source_depot AS "KAYNAK DEPO", s.flag AS FLAG, s.sent AS SEVKDURUM,
        s.returned AS IADE, s.transfer_type AS "SEVK TIPI",
