@@ -21,10 +21,12 @@ Public Class PickingTests
             Okut(Kontrol(frm, "txtBarkod"), "8690001000035")
             Okut(Kontrol(frm, "txtMiktar"), "1")
         Next
+        Okut(Kontrol(frm, "txtBarkod"), "8690002000041")              ' ŞAMPUAN, PAKET of 4
+        Okut(Kontrol(frm, "txtMiktar"), "1")
         Dim dt As DataTable = Irsaliye("ISP", 101)
         Assert.Equal(2, dt.Rows.Count)
         Assert.Equal({"150.01.001", "NK2601", "1", "3"}, dt.Rows(0).ItemArray.Select(Function(v) CStr(v)))
-        Assert.Equal(2.0, CDbl(dt.Rows(1)("qty")))
+        Assert.Equal(6.0, CDbl(dt.Rows(1)("qty")))
         Assert.Equal(11, IrsaliyeDurumu(101))
 
         Okut(Kontrol(frm, "txtBarkod"), "8690001000042")              ' DUŞ JELİ: in depot 3, on no order
@@ -51,9 +53,11 @@ Public Class PickingTests
             Okut(Kontrol(frm, "txtBarkod"), "8690001000035")
             Okut(Kontrol(frm, "txtMiktar"), "2")
         Next
+        Okut(Kontrol(frm, "txtBarkod"), "8690002000041")              ' ŞAMPUAN, PAKET of 4
+        Okut(Kontrol(frm, "txtMiktar"), "1")
         Dim dt As DataTable = Irsaliye("ISP", 102)
         Assert.Equal({"150.01.001", "NK2601", "1", "2"}, dt.Rows(0).ItemArray.Select(Function(v) CStr(v)))
-        Assert.Equal(4.0, CDbl(dt.Rows(1)("qty")))
+        Assert.Equal(8.0, CDbl(dt.Rows(1)("qty")))
         Assert.Equal(11, IrsaliyeDurumu(102))
 
         Okut(Kontrol(frm, "txtBarkod"), "8690001000042")

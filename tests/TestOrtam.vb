@@ -28,6 +28,7 @@ Public Module TestOrtam
         Dim intPort As Integer = CType(dinleyici.LocalEndpoint, Net.IPEndPoint).Port
         dinleyici.Stop()
         VeriKlasoru = IO.Path.Combine(IO.Path.GetTempPath(), "standin-" & intPort)
+        If IO.Directory.Exists(VeriKlasoru) Then IO.Directory.Delete(VeriKlasoru, True)
         Dim psi As New ProcessStartInfo("mono", String.Format("""{0}/stubs/Service/bin/ServiceHost.exe"" {1} ""{2}""", kok, intPort, VeriKlasoru))
         psi.UseShellExecute = False : psi.RedirectStandardOutput = True : psi.RedirectStandardError = True
         psi.EnvironmentVariables("MONO_MANAGED_WATCHER") = "disabled"

@@ -487,7 +487,7 @@ Cik:    Cursor.Current = Cursors.Default
 
                     ' The unit is selected after the unit rows are added so the value can match an
                     ' entry in the list.
-                    Me.cmbBirim.SelectedValue = intBirimPntr
+                    Me.cmbBirim.SelectedValue = CInt(intBirimPntr)
                     ' DETAY TAKIP equal to 2 marks lot tracking. The result is passed back as the
                     ' text "True" or "False".
                     blnStokPartiLotTakip = CStr(stokDataRow.Item("DETAY TAKIP") = 2)

@@ -516,7 +516,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPL_2
 
                         End If
                     Next
-                    cmbBirim.SelectedValue = intBirimPntr
+                    cmbBirim.SelectedValue = CInt(intBirimPntr)
 
                     ' Parti/lot tracking is on only when DETAY TAKIP equals 2. Any other value
                     ' lets the item be added without a parti.

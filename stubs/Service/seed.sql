@@ -157,35 +157,35 @@ INSERT INTO stock_groups (main_group, sub_group, name) VALUES
 INSERT INTO stock_items (item_code, name, short_name, unit1, unit2, unit3, unit4, unit2_factor, unit3_factor, unit4_factor,
     detail_tracking, main_group, sub_group, acc_group_code, acc_account, article, color_code, size_code, kind, grp,
     invoice_code, box_factor, unit_cost, vat_rate) VALUES
-    ('150.01.001', 'NEMLENDİRİCİ KREM 50 ML', 'NEM KREM 50', 'ADET', 'PAKET', 'KOLI', '', 6, 48, 0,
+    ('150.01.001', 'NEMLENDİRİCİ KREM 50 ML', 'NEM KREM 50', 'ADET', 'KOLİ', 'PAKET', '', 48, 6, 0,
         2, 'MAM', 'KRM', 'MAM01', '152.01.001', 'NK50', '', '', 0, 'KREM', '3304.99', 48, 42.5, 20),
-    ('150.01.002', 'GÜNEŞ KREMİ SPF50 75 ML', 'GUNES KREM 75', 'ADET', 'PAKET', 'KOLI', '', 6, 36, 0,
+    ('150.01.002', 'GÜNEŞ KREMİ SPF50 75 ML', 'GUNES KREM 75', 'ADET', 'KOLİ', 'PAKET', '', 36, 6, 0,
         2, 'MAM', 'KRM', 'MAM01', '152.01.001', 'GK75', '', '', 0, 'KREM', '3304.99', 36, 65, 20),
-    ('150.02.001', 'ŞAMPUAN 400 ML', 'SAMPUAN 400', 'ADET', 'PAKET', 'KOLI', '', 4, 24, 0,
+    ('150.02.001', 'ŞAMPUAN 400 ML', 'SAMPUAN 400', 'ADET', 'KOLİ', 'PAKET', '', 24, 4, 0,
         0, 'MAM', 'SAC', 'MAM01', '152.01.001', 'SM400', '', '', 0, 'SAC', '3305.10', 24, 28, 20),
-    ('150.02.002', 'DUŞ JELİ 500 ML', 'DUS JELI 500', 'ADET', '', 'KOLI', '', 0, 20, 0,
+    ('150.02.002', 'DUŞ JELİ 500 ML', 'DUS JELI 500', 'ADET', 'KOLİ', '', '', 20, 0, 0,
         0, 'MAM', 'SAC', 'MAM01', '152.01.001', 'DJ500', '', '', 0, 'SAC', '3307.30', 20, 24, 20),
-    ('150.03.001', 'RUJ KIRMIZI NO:12', 'RUJ KIRMIZI 12', 'ADET', 'PAKET', 'KOLI', '', 12, 144, 0,
+    ('150.03.001', 'RUJ KIRMIZI NO:12', 'RUJ KIRMIZI 12', 'ADET', 'KOLİ', 'PAKET', '', 144, 12, 0,
         2, 'MAM', 'MKY', 'MAM01', '152.01.001', 'RJ12', 'KIRMIZI', '12', 0, 'MAKYAJ', '3304.10', 144, 35, 20),
-    ('151.01.001', 'KREM KUTUSU 50 ML', 'KUTU 50', 'ADET', '', 'KOLI', '', 0, 500, 0,
+    ('151.01.001', 'KREM KUTUSU 50 ML', 'KUTU 50', 'ADET', 'KOLİ', '', '', 500, 0, 0,
         0, 'AMB', 'KUT', 'AMB01', '150.01.002', 'KT50', '', '', 0, 'AMBALAJ', '4819.10', 500, 1.2, 20),
     ('152.01.001', 'GLİSERİN', 'GLISERIN', 'KG', 'VARIL', '', '', 200, 0, 0,
         2, 'HAM', 'KIM', 'HAM01', '150.01.001', 'GLS', '', '', 0, 'KIMYASAL', '2905.45', 0, 18, 20),
     ('152.01.002', 'PARFÜM ESANSI GÜL', 'ESANS GUL', 'KG', 'BIDON', '', '', 5, 0, 0,
         0, 'HAM', 'KIM', 'HAM01', '150.01.001', 'ESG', '', '', 0, 'KIMYASAL', '3302.90', 0, 450, 20);
 
--- EAN-13 barcodes (valid check digits). 8690001000xxx = base unit, 8690002000xxx = larger units.
+-- EAN-13 barcodes (valid check digits). 8690001000xxx = base unit, 8690002000xxx = larger units (unit 2 KOLİ, unit 3 PAKET, as the screens read them).
 INSERT INTO barcodes (barcode, item_code, unit_index) VALUES
     ('8690001000011', '150.01.001', 1),
-    ('8690002000010', '150.01.001', 2),
-    ('8690002000027', '150.01.001', 3),
+    ('8690002000010', '150.01.001', 3),
+    ('8690002000027', '150.01.001', 2),
     ('8690001000028', '150.01.002', 1),
-    ('8690002000034', '150.01.002', 3),
+    ('8690002000034', '150.01.002', 2),
     ('8690001000035', '150.02.001', 1),
-    ('8690002000041', '150.02.001', 2),
-    ('8690002000058', '150.02.001', 3),
+    ('8690002000041', '150.02.001', 3),
+    ('8690002000058', '150.02.001', 2),
     ('8690001000042', '150.02.002', 1),
-    ('8690002000065', '150.02.002', 3),
+    ('8690002000065', '150.02.002', 2),
     ('8690001000059', '150.03.001', 1),
     ('8690001000066', '151.01.001', 1),
     ('8690001000073', '152.01.001', 1),
@@ -344,7 +344,7 @@ INSERT INTO transfer_slips (id, firm_no, series, doc_no, doc_barcode, doc_date, 
 INSERT INTO transfer_lines (id, slip_id, line_no, item_code, lot_code, lot_no, shelf_code, unit_index, qty, base_qty,
     reason, received) VALUES
     (1, 1, 1, '150.01.001', 'NK2601', 1, 'A-01-01', 1, 24, 24, '', 0),
-    (2, 1, 2, '150.02.002', '', 0, 'B-01-01', 3, 2, 40, '', 0);
+    (2, 1, 2, '150.02.002', '', 0, 'B-01-01', 2, 2, 40, '', 0);
 INSERT INTO stock_movements (move_date, item_code, depot_no, shelf_code, lot_code, lot_no, qty_in, qty_out, unit_price,
     doc_type, doc_series, doc_no, line_no, user_no, note) VALUES
     ('2026-02-10 00:00:00', '150.01.001', 1, 'A-01-01', 'NK2601', 1, 0, 24, 0, 1, 'DSV', 1, 1, 1, 'DEPO SEVK'),
@@ -450,11 +450,11 @@ INSERT INTO shelves (depot_no, shelf_code, name) VALUES
 INSERT INTO stock_items (item_code, name, short_name, unit1, unit2, unit3, unit4, unit2_factor, unit3_factor, unit4_factor,
     detail_tracking, main_group, sub_group, acc_group_code, acc_account, article, color_code, size_code, kind, grp,
     invoice_code, box_factor, unit_cost, vat_rate) VALUES
-    ('150.04.001', 'EL KREMİ 75 ML', 'EL KREMI 75', 'ADET', 'PAKET', 'KOLI', '', 12, 96, 0,
+    ('150.04.001', 'EL KREMİ 75 ML', 'EL KREMI 75', 'ADET', 'KOLİ', 'PAKET', '', 96, 12, 0,
         0, 'MAM', 'KRM', 'MAM01', '152.01.001', 'EK75', '', '', 0, 'KREM', '3304.99', 96, 30, 20);
 INSERT INTO barcodes (barcode, item_code, unit_index) VALUES
     ('8690001000097', '150.04.001', 1),
-    ('8690002000096', '150.04.001', 2);
+    ('8690002000096', '150.04.001', 3);
 INSERT INTO stock_movements (move_date, item_code, depot_no, shelf_code, lot_code, lot_no, qty_in, qty_out, unit_price,
     doc_type, doc_series, doc_no, line_no, note) VALUES
     ('2026-01-02 08:00:00', '150.04.001', 1, '', '', 0, 240, 0, 30, 9, 'DEV', 5, 1, 'DEVİR'),
@@ -466,7 +466,7 @@ INSERT INTO request_slips (id, firm_no, series, doc_no, doc_barcode, doc_date, s
     (1, 1, 'TLP', 1, '2800000000011', '2026-02-12 00:00:00', 1, 2, 2, 1, 0, 0, 2);
 INSERT INTO request_lines (id, slip_id, line_no, barcode, item_code, lot_code, lot_no, unit_index, qty) VALUES
     (1, 1, 1, '8690001000035', '150.02.001', '', 0, 1, 24),
-    (2, 1, 2, '8690002000065', '150.02.002', '', 0, 3, 2);
+    (2, 1, 2, '8690002000065', '150.02.002', '', 0, 2, 2);
 
 -- Request slip printers: MERKEZ DEPO has two, SEVKİYAT DEPO none set.
 INSERT INTO depot_printers (depot_no, printer1, printer2, printer3) VALUES
