@@ -91,6 +91,12 @@ Public Class PickingTests
         Okut(Kontrol(frm, "txtMiktar"), "1")
         Assert.Contains("Hata! 150.02.002 kodlu stok siparişte yok.", Mesajlar.Last())
 
+        Sorgu("INSERT INTO modula_matches (station, box, order_barcode) VALUES ('M03', 'K05', '2000000001035')")
+        Tikla(Kontrol(frm, "btnIrsaliyeBirlestir"))
+        Assert.Equal("1 Modula kutusu irsaliyeye birleştirildi.", Mesajlar.Last())
+        Assert.Equal(0, Sorgu("SELECT * FROM modula_matches WHERE box = 'K05'").Rows.Count)
+        Okut(Kontrol(frm, "txtSipBarkod"), "2000000001035")
+
         Tikla(Kontrol(frm, "btnFark"))
         Assert.Contains("PARAMETRE @SIPNO = 103", Ciktilar("print").Last())
         Tikla(Kontrol(frm, "btnIrsaliyeSil"))

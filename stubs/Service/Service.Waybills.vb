@@ -41,6 +41,17 @@ Namespace StandIn
             Return IrsaliyeSil(dsSil, dsDurum, True)
         End Function
 
+        ' Modula (the automated store) is a device the server talks to; the stand-in keeps only its order/station/box matches.
+        ' Merging takes the boxes matched to the waybill's orders over to the waybill: their matches are released.
+        <WebMethod()>
+        Public Function SiparisModulaIrsaliyeBirlestir(ByVal strEvrakSeri As String, ByVal intEvrakNo As Integer) As String
+            Dim pairs() As Object = {"@SERI", strEvrakSeri, "@EVRAKNO", intEvrakNo}
+            If CInt(SqlDeger("SELECT COUNT(*) FROM waybill_lines WHERE series = @SERI AND doc_no = @EVRAKNO", pairs)) = 0 Then Return "Hata! İrsaliye bulunamadı."
+            Dim count As Integer = SqlCalistir("DELETE FROM modula_matches WHERE order_barcode IN (SELECT o.barcode FROM orders o JOIN waybill_lines w ON w.order_id = o.id WHERE w.series = @SERI AND w.doc_no = @EVRAKNO)", pairs)
+            If count = 0 Then Return "Hata! İrsaliyenin siparişleri Modula'da eşlenmemiş."
+            Return count & " Modula kutusu irsaliyeye birleştirildi."
+        End Function
+
         ' Moves the documents of the dsTarih rows, and their stock movements, to @TARIH.
         <WebMethod()>
         Public Function SiparisIrsaliyeTarihGuncelle(ByVal dsTarih As DataSet) As String
