@@ -9,7 +9,7 @@ dotnet build tests/Tests.vbproj -nologo -v:q
 runner=$(find ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472 -name xunit.console.exe | head -1)
 export MONO_IOMAP=all
 set +e
-xvfb-run -a -s "-screen 0 1024x768x24" mono "$runner" tests/bin/Debug/net48/Tests.dll -noappdomain -parallel none > test-output.txt 2>&1
+LANG=tr_TR.UTF-8 xvfb-run -a -s "-screen 0 1024x768x24" mono "$runner" tests/bin/Debug/net48/Tests.dll -noappdomain -parallel none > test-output.txt 2>&1
 rc=$?
 set -e
 grep -v "^\s*at \|^MsgBox: \|^service: " test-output.txt || true

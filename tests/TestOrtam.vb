@@ -32,6 +32,8 @@ Public Module TestOrtam
         Dim psi As New ProcessStartInfo("mono", String.Format("""{0}/stubs/Service/bin/ServiceHost.exe"" {1} ""{2}""", kok, intPort, VeriKlasoru))
         psi.UseShellExecute = False : psi.RedirectStandardOutput = True : psi.RedirectStandardError = True
         psi.EnvironmentVariables("MONO_MANAGED_WATCHER") = "disabled"
+        ' The program runs in the device's culture (LANG=tr_TR.UTF-8); the server keeps its own.
+        psi.EnvironmentVariables.Remove("LANG")
         If mobjServis Is Nothing Then AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() ServisDurdur()
         mobjServis = Process.Start(psi)
         Dim hazir As New Threading.ManualResetEvent(False)

@@ -57,6 +57,9 @@ Public Class frm_Main1
                 MenuListe()
             End If
         End Using
+        ' Application.Exit in sign-in (exit password, update) closed every window; under Mono the
+        ' dialog's loop took its quit, so the program is ended here.
+        If Me.IsDisposed Then End
 
 
         lblFirma.Text = String.Format("Zimmet : {0}", pstrZimmet)
@@ -318,6 +321,8 @@ Public Class frm_Main1
                 MenuListe()
             End If
         End Using
+        ' Ended as in frm_Main1_Load.
+        If Me.IsDisposed Then End
         Cursor.Current = Cursors.Default
     End Sub
 #End Region
