@@ -76,6 +76,7 @@ Public Class PurchasingTests
         Dim dt As DataTable = SiparisSatirlari(4)
         Assert.Equal({"151.01.001", "500", "1.15"}, dt.Rows(0).ItemArray.Select(Function(v) Convert.ToString(v, Globalization.CultureInfo.InvariantCulture)))
         Assert.Equal(5.0, CDbl(dt.Rows(1)("qty")))
+        Assert.Equal(1, CInt(Sorgu("SELECT depot_no FROM orders WHERE order_type = 1 AND series = 'SV' AND order_no = 4").Rows(0)(0)))
         frm.Dispose()
 
         frm = MenudenAc(frmMain, "VerilenSiparis")
@@ -88,6 +89,9 @@ Public Class PurchasingTests
         Okut(Kontrol(frm, "txtBarkod"), "8690001000066")
         Okut(Kontrol(frm, "txtMiktar"), "100")
         Assert.Equal(600.0, CDbl(SiparisSatirlari(4).Rows(0)("qty")))
+        Okut(Kontrol(frm, "txtBarkod"), "8690001000080")
+        Tus(Kontrol(frm, "txtMiktar"), Keys.F2)
+        Assert.Equal("600,00", Kontrol(frm, "lblToplam").Text)
         frm.Dispose()
     End Sub
 
@@ -183,6 +187,23 @@ Public Class PurchasingTests
         Assert.Equal("Evrak silindi.", Mesajlar.Last())
         Assert.Equal(0.0, Teslim(722))
         Assert.Equal(0, IrsaliyeSatirlari(2).Rows.Count)
+        frm.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub J17LineChosenInTheListOfAReopenedNoteIsTheLineChanged()
+        Dim frm As Form = MenudenAc(GirisYap(), "SiparisKabul")
+        SiparisleriGetir(frm, "320.01.002", 1)                              ' SV-3: 152.01.002, 152.01.001
+        MiktarGir(frm, 0, "10")
+        MiktarGir(frm, 1, "5")
+        Kontrol(frm, "txtEvrakSeri").Text = "MK"
+        Kontrol(frm, "txtEvrakNo").Text = "12"
+        Tikla(Kontrol(frm, "btnSakla"))
+        Modal("frm_MalKabulListe", Sub(f) Tikla(Kontrol(f, "btnSec")))   ' newest first: MK-12
+        Tikla(Kontrol(frm, "btnIrsaliye"))
+        MiktarGir(frm, 0, "15")                                             ' the list is sorted by stock code: 152.01.001 first
+        Tikla(Kontrol(frm, "btnSakla"))
+        Assert.Equal({"152.01.002 10", "152.01.001 15"}, IrsaliyeSatirlari(12).Rows.Cast(Of DataRow).Select(Function(r) r(0) & " " & CStr(r(1))))
         frm.Dispose()
     End Sub
 

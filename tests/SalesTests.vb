@@ -48,6 +48,7 @@ Public Class SalesTests
         Tikla(Kontrol(frm, "btnSil"))
         Assert.Contains("150.02.001 silindi!", Mesajlar)
         Assert.Equal("150.01.001", SiparisSatirlari("SS").Rows.Cast(Of DataRow).Single()("item_code"))
+        Assert.Equal("24,00", Kontrol(frm, "lblToplam").Text)
 
         Modal("frm_MailSec", Sub(f)
                                  Dim grd As DataGrid = CType(Kontrol(f, "grdListe"), DataGrid)
@@ -75,6 +76,19 @@ Public Class SalesTests
         Tikla(Kontrol(frm, "btnEvrakSil"))
         Assert.Contains("Evrak silindi.", Mesajlar)
         Assert.Equal(0, SiparisSatirlari("SS").Rows.Count)
+        frm.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub J19LineRemovedFromAReopenedOrderLeavesTheOtherLineInTheTotal()
+        Dim frm As Form = SiparisAc("AlinanSiparis")
+        Kontrol(frm, "txtEvrakSeri").Text = "SA"
+        Modal("frm_SiparisListe2", Sub(f) Tikla(Kontrol(f, "btnSec")))    ' SA-1: 96 × 150.01.001, 48 × 150.02.001
+        Tikla(Kontrol(frm, "btnEvrakNo"))
+        Okut(Kontrol(frm, "txtBarkod"), "8690001000035")
+        Tikla(Kontrol(frm, "btnSil"))
+        Assert.Contains("150.02.001 silindi!", Mesajlar)
+        Assert.Equal("96,00", Kontrol(frm, "lblToplam").Text)
         frm.Dispose()
     End Sub
 

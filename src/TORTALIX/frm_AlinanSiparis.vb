@@ -301,7 +301,7 @@ Public Class frm_AlinanSiparis
 
         Try
             For intCount = 0 To dsListe.Tables(0).Rows.Count - 1
-                dblToplam = dblToplam + dsListe.Tables(0).Rows(intCount).Item("MIKTAR")
+                If dsListe.Tables(0).Rows(intCount).RowState <> DataRowState.Deleted Then dblToplam = dblToplam + dsListe.Tables(0).Rows(intCount).Item("MIKTAR")
             Next
             ' The total has two decimals with digit grouping, so rows of 3 and 2,5 give "5,50".
             ' Any read error shows "0,00".

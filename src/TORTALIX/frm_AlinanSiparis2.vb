@@ -208,7 +208,7 @@ Public Class frm_AlinanSiparis2
         Try
             Dim iMP As Integer
             For iMP = 0 To dsListe.Tables(0).Rows.Count - 1
-                dblToplam += dsListe.Tables(0).Rows(iMP)("MIKTAR")
+                If dsListe.Tables(0).Rows(iMP).RowState <> DataRowState.Deleted Then dblToplam += dsListe.Tables(0).Rows(iMP)("MIKTAR")
             Next
 
             ' The result uses the current culture's number format. The fallback "0,00" is written

@@ -587,7 +587,7 @@ Public Class frm_SiparisKabul
 
             Dim intIndex As Integer = grdListe.CurrentRowIndex
 
-            dr = dsListe.Tables(0).Rows(intIndex)
+            dr = dsListe.Tables(0).DefaultView(intIndex).Row
 
             ' Grid columns are read by position: 0 is STOK KODU, 3 is MIKTAR (this note's
             ' quantity) and 4 is PARTI. The column order in GridKolonHazirla must stay as it is.

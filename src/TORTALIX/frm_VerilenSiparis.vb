@@ -198,7 +198,7 @@ Public Class frm_VerilenSiparis
                     Try
                         ' Only the first comma-separated entry is used. If taking it throws, the
                         ' selection falls back to 4.
-                        Dim splitDepo() As Integer = pstrParamVerSipDepo.Split(",").GetValue(0)
+                        Dim splitDepo() As Integer = {CInt(pstrParamVerSipDepo.Split(",").GetValue(0))}
                         cmbDepo.SelectedValue = splitDepo(0)
                     Catch ex As Exception
                         cmbDepo.SelectedValue = 4
@@ -266,7 +266,7 @@ Public Class frm_VerilenSiparis
 
         Try
             For i As Integer = 0 To dsListe.Tables(0).Rows.Count - 1
-                dblToplam += dsListe.Tables(0).Rows(i).Item("MIKTAR")
+                If dsListe.Tables(0).Rows(i).RowState <> DataRowState.Deleted Then dblToplam += dsListe.Tables(0).Rows(i).Item("MIKTAR")
             Next
             ' Two decimals are shown. For example, 3 plus 1,5 shows "4,50" in a comma culture.
             ToplamMiktar = FormatNumber(dblToplam, 2, , , )
@@ -304,7 +304,7 @@ Public Class frm_VerilenSiparis
 
         If pstrParamVerSipDepo <> "" Then
             Try
-                Dim splitDepo() As Integer = pstrParamVerSipDepo.Split(",").GetValue(0)
+                Dim splitDepo() As Integer = {CInt(pstrParamVerSipDepo.Split(",").GetValue(0))}
                 cmbDepo.SelectedValue = splitDepo(0)
             Catch ex As Exception
                 cmbDepo.SelectedValue = 4
