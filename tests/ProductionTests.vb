@@ -23,8 +23,11 @@ Public Class ProductionTests
         Okut(Kontrol(frmGiris, "txtIsEmriNo"), "2602000011")
         Dim frm As frm_UretimOnayli = Ekran(Of frm_UretimOnayli)()
         Assert.Equal("NEMLENDİRİCİ KREM 50 ML", Kontrol(frm, "txtUrunAdi").Text)
+        Assert.Equal(4, frm.grdListe.VisibleRowCount) ' the three recipe lines and the new-line row are drawn
+        Assert.Equal("", frm.lblDurum.Text) ' nothing sent yet, so no approval status
         Tikla(Kontrol(frm, "btnSakla"))
         Bekle(Function() Mesajlar.Contains("Üretim onaya gönderildi!"))
+        Assert.Equal("Onay bekliyor.", frm.lblDurum.Text)
 
         Dim fis As DataTable = Sorgu("SELECT series, slip_no, approval, status, qty, lot_code FROM production_slips WHERE work_order_code = '2602000011'")
         Assert.Equal(1, fis.Rows.Count)
@@ -71,11 +74,13 @@ Public Class ProductionTests
         Dim frmMain As frm_Main1 = GirisYap()
         Okut(Kontrol(MenudenAc(frmMain, "ReceteliUretim"), "txtIsEmriNo"), "2602000013")
         Dim frm As frm_ReceteliUretim = Ekran(Of frm_ReceteliUretim)()
+        Assert.Equal("EU", frm.cmbRecete.Text)
         Tikla(frm.btnSakla)
         Bekle(Function() Mesajlar.Contains("Yazıcıya gönderildi."))
         Assert.Contains("RAPOR: rpt_UrunTeslim.rpt", Ciktilar("print").Last())
-        Dim fis As DataTable = Sorgu("SELECT series, slip_no, qty FROM production_slips WHERE work_order_code = '2602000013' AND approval = 0")
+        Dim fis As DataTable = Sorgu("SELECT series, slip_no, qty, recipe_kind FROM production_slips WHERE work_order_code = '2602000013' AND approval = 0")
         Assert.Equal(60.0, CDbl(fis.Rows(0)("qty")))
+        Assert.Equal(1, CInt(fis.Rows(0)("recipe_kind")))
         Assert.Equal(4, Sorgu("SELECT id FROM stock_movements WHERE doc_type = 5 AND doc_series = @S AND doc_no = @N", "@S", fis.Rows(0)("series"), "@N", fis.Rows(0)("slip_no")).Rows.Count)
 
         Tikla(frm.btnIptal)

@@ -3,7 +3,8 @@ Option Explicit On
 Namespace TORTALIX
 ''' <summary>
 ''' Work-order entry screen of frm_ReceteliUretim (menu ReceteliUretim): the work order read by
-''' sp_EB_UrunGirisSec fills the public fields the production form loads from.
+''' sp_EB_UrunGirisSec fills the public fields the production form loads from, its recipe kind (CINS)
+''' the form's recipe combo.
 ''' </summary>
 Public Class frm_ReceteliUretimGiris
 
@@ -96,6 +97,8 @@ Public Class frm_ReceteliUretimGiris
                         frm.pstrAciklama = CStr(.Item("ACIKLAMA"))
                     End With
                     frm.Show()
+                    ' The recipe kind goes to the form's combo after its Load (Temizle sets it to Normal).
+                    frm.cmbRecete.SelectedIndex = CInt(ds.Tables(0).Rows(0).Item("CINS"))
                     Me.Close()
                     Exit Sub
 

@@ -143,6 +143,9 @@ Public Class frm_UretimOnayli
             Me.pnlEvrakNo.Visible = True
             btnSakla.Enabled = True
             btnYazdir.Enabled = True
+            ' The lines tab is shown before the merge: a grid that has not been shown yet (no window
+            ' handle) under Mono misses the merge's reset and keeps drawing its old row count.
+            TabControl1.SelectedIndex = 1
             If mdsGetir.Tables(0).Rows.Count > 0 Then
                 ' The server table is renamed so that Merge fills the existing STOKHAR table
                 ' instead of adding a second table. Rows whose key already exists are updated in
@@ -165,8 +168,6 @@ Public Class frm_UretimOnayli
             End If
 
             EvrakHareketleri(5, 2, Me.lblTxtIsEmri.Text, CInt(Me.lblTxtEvrakNo.Text), Me.lblTxtEvrakSeri.Text, "")
-
-            TabControl1.SelectedIndex = 1
 
         Else
             Button_Yeni()

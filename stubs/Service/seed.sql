@@ -360,12 +360,12 @@ UPDATE user_params SET ship_depots = ship_depots || ',28' WHERE user_no = 1;
 
 -- Work orders the terminal calls by their 10-digit code (barcode "26" + code + check digit):
 -- 2602000011 approved production (UretimOnayli), 2602000012 approved recipe production into depot 28 (ReceteliUretimOnayliPL),
--- 2602000013 recipe production (ReceteliUretim), 2601000009 already produced and approved (slip 0302-1).
+-- 2602000013 recipe production on the EU recipe (kind 1, ReceteliUretim), 2601000009 already produced and approved (slip 0302-1).
 INSERT INTO work_orders (code, item_code, qty, order_date, depot_no, exit_depot_no, lot_code, lot_no, kind,
     acc_group_code, status, planned, note) VALUES
     ('2602000011', '150.01.001', 100, '2026-02-11 08:00:00', 1, 2, 'NK2611', 0, 0, 'URT01', 0, 0, 'ONAYLI ÜRETİM'),
     ('2602000012', '150.01.001', 50, '2026-02-11 08:00:00', 28, 2, 'NK2612', 0, 0, 'URT01', 0, 0, 'DOLUM HATTI'),
-    ('2602000013', '150.01.001', 60, '2026-02-11 08:00:00', 1, 2, 'NK2613', 0, 0, 'URT01', 0, 0, 'REÇETELİ ÜRETİM'),
+    ('2602000013', '150.01.001', 60, '2026-02-11 08:00:00', 1, 2, 'NK2613', 0, 1, 'URT01', 0, 0, 'REÇETELİ ÜRETİM'),
     ('2601000009', '150.01.001', 48, '2026-02-03 08:00:00', 1, 2, 'NK2610', 10, 0, 'URT01', 1, 0, 'ŞUBAT ÜRETİMİ');
 
 INSERT INTO lots (item_code, lot_code, lot_no, expiry_date) VALUES ('150.01.001', 'NK2610', 10, '2028-02-29 00:00:00');
@@ -385,7 +385,10 @@ INSERT INTO stock_movements (move_date, item_code, depot_no, shelf_code, lot_cod
     ('2026-02-03 00:00:00', '151.01.001', 2, '', '', 0, 0, 48, 0, 5, '0302', 1, 3, 1, '2601000009');
 
 INSERT INTO recipes (product_code, kind, color, size, line_no, material_code, qty, unit_index, exit_depot_no) VALUES
-    ('150.03.001', 0, 'KIRMIZI', '12', 1, '152.01.002', 0.002, 1, 2);
+    ('150.03.001', 0, 'KIRMIZI', '12', 1, '152.01.002', 0.002, 1, 2),
+    ('150.01.001', 1, '', '', 1, '152.01.001', 0.025, 1, 2),
+    ('150.01.001', 1, '', '', 2, '152.01.002', 0.0005, 1, 2),
+    ('150.01.001', 1, '', '', 3, '151.01.001', 1, 1, 2);
 INSERT INTO item_colors (item_code, seq, name) VALUES ('150.03.001', 1, 'KIRMIZI');
 INSERT INTO item_sizes (item_code, seq, name) VALUES ('150.03.001', 1, '12');
 

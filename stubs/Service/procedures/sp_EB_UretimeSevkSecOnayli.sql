@@ -1,7 +1,7 @@
 -- stand-in of stored procedure sp_EB_UretimeSevkSecOnayli: materials of approval-based production work order @ISEMRI: those of
 -- its slip sent for approval (DURUM = its status) or, before the first send, its recipe (kind of the work order) times
 -- the work-order quantity, each lot-tracked material on the first lot (by lot no) whose stock in the exit depot covers
--- the need.
+-- the need (DURUM -1: nothing sent, no status; the client reads DURUM as a number, so not NULL).
 WITH plan AS (
     SELECT r.line_no, r.material_code AS item, r.qty * w.qty AS need,
            CASE WHEN r.exit_depot_no > 0 THEN r.exit_depot_no ELSE w.exit_depot_no END AS depot
@@ -29,7 +29,7 @@ WHERE s.work_order_code = @ISEMRI AND s.approval = 1
 UNION ALL
 SELECT k.line_no, IFNULL((SELECT MIN(b.barcode) FROM barcodes b WHERE b.item_code = k.item AND b.unit_index = 1), ''),
        k.item, i.name, IFNULL((SELECT l.lot_code FROM lots l WHERE l.item_code = k.item AND l.lot_no = k.lot_no), ''),
-       IFNULL(k.lot_no, 0), i.unit1, 0.0, k.need, k.depot, k.depot, IFNULL(d.name, ''), i.acc_account, i.article, 0
+       IFNULL(k.lot_no, 0), i.unit1, 0.0, k.need, k.depot, k.depot, IFNULL(d.name, ''), i.acc_account, i.article, -1
 FROM pick k
 JOIN stock_items i ON i.item_code = k.item
 LEFT JOIN depots d ON d.depot_no = k.depot
