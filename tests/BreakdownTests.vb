@@ -92,6 +92,10 @@ Public Class BreakdownTests
         Dim dt As DataTable = Sorgu("SELECT ip, machine_code, work_order, product_no, color_no, staff1, staff2 FROM plc_writes")
         Assert.Equal({"127.0.0.2", "2", "260100021", "12", "3", "101", "0"}, dt.Rows.Cast(Of DataRow).Single().ItemArray.Select(Function(v) CStr(v)))
         Assert.Equal("", Kontrol(frm, "txtIsemri").Text)
+        Okut(Kontrol(frm, "txtIsemri"), "2626010000212")                   ' the next job, no machine chosen
+        Okut(Kontrol(frm, "txtPer1"), "2980000000010")
+        Tus(Kontrol(frm, "txtPer2"), Keys.F4)
+        Assert.Equal("Göndermeden önce makine seçiniz!", Mesajlar.Last())
     End Sub
 
     <Fact>

@@ -166,20 +166,25 @@ Public Class CountingTests
         Assert.Equal("GÜNEŞ KREMİ SPF50 75 ML", Kontrol(frm, "lblStokAdi").Text)
         Assert.Equal(1, Tablo(frm).Count)
         Assert.Equal({"1", "MERKEZ DEPO", "GK2601", "A-01-02", "360"}, Tablo(frm)(0).Row.ItemArray.Select(Function(v) CStr(v)))
+        Okut(Kontrol(frm, "txtBarkod"), "8690001000035")                    ' ŞAMPUAN: waybill ISP-106 took 2 off its shelf
+        Assert.Equal({"1 B-01-01 600", "3 S-01-02 118"}, Tablo(frm).Cast(Of DataRowView).Select(Function(r) r("DEPONO") & " " & r("RAF") & " " & r("MIKTAR")))
         frm.Dispose()
     End Sub
 
     <Fact>
     Public Sub StokDepoDurumlariShowsTheGroupPerDepotAndPrintsIt()
-        Dim frm As Form = MenudenAc(Giris(), "StokDepoDurumlari")
+        Dim frmMain As frm_Main1 = Giris()
+        Sorgu("UPDATE user_params SET seen_depots = '1,2,3,4,19' WHERE user_no = 1")
+        Dim frm As Form = MenudenAc(frmMain, "StokDepoDurumlari")
         Dim grd As DataGrid = CType(Kontrol(frm, "grdMiktar"), DataGrid)
-        Assert.Equal({"Kodu", "Adı", "MERKEZ DEPO", "ÜRETİM DEPO", "SEVKİYAT DEPO", "KARANTİNA DEPO"},
+        Assert.Equal({"Kodu", "Adı", "MERKEZ DEPO", "ÜRETİM DEPO", "SEVKİYAT DEPO", "KARANTİNA DEPO", "PAKET DEPO"},
                      grd.TableStyles("MIKTAR").GridColumnStyles.Cast(Of DataGridColumnStyle).Select(Function(c) c.HeaderText))
         Okut(Kontrol(frm, "txtBarkod"), "8690001000028")
         Assert.Equal({"150.01.002", "KREMLER"}, {Kontrol(frm, "lblStokKodu").Text, Kontrol(frm, "lblStokAdi").Text})
         Dim dr As DataRow = Tablo(frm).Table.Select("KODU = '150.01.002'")(0)
         Assert.Equal({360.0, 0.0, 0.0, 0.0}, {"MERKEZ DEPO", "ÜRETİM DEPO", "SEVKİYAT DEPO", "KARANTİNA DEPO"}.Select(Function(s) CDbl(dr(s))))
         Assert.Equal(1, Tablo(frm).Table.Select("KODU = '150.01.001'").Length)
+        Assert.Equal(144.0, CDbl(Tablo(frm).Table.Select("KODU = '150.01.001'")(0)("PAKET DEPO")))
 
         Tikla(Kontrol(frm, "btnYazdir"))
         Assert.Contains("RAPOR: rpt_StokDepoDurum.rpt", Ciktilar("print").Last())

@@ -67,6 +67,18 @@ Public Class ProductionTests
     End Sub
 
     <Fact>
+    Public Sub ApprovedRecipeProductionIntoTheProductionDepotIsSentWithoutMachineAndStaff()
+        Dim frmMain As frm_Main1 = GirisYap()
+        Okut(Kontrol(MenudenAc(frmMain, "ReceteliUretimOnayliPL"), "txtIsEmriNo"), "2602000012")
+        Dim frm As frm_ReceteliUretimOnayli_MINEVAN = Ekran(Of frm_ReceteliUretimOnayli_MINEVAN)()
+        frm.cmbSevkDepo.SelectedValue = 2                                   ' ÜRETİM DEPO: its time/machine/staff is not tracked
+        Tikla(frm.btnSakla)
+        Bekle(Function() Mesajlar.Contains("Üretim onaya gönderildi!"))
+        Assert.Equal(2, CInt(Sorgu("SELECT depot_no FROM production_slips WHERE work_order_code = '2602000012' AND approval = 1").Rows(0)(0)))
+        frmMain.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub RecipeProductionIsSavedAndCancelled()
         Dim frmMain As frm_Main1 = GirisYap()
         Okut(Kontrol(MenudenAc(frmMain, "ReceteliUretim"), "txtIsEmriNo"), "2602000013")

@@ -21,6 +21,7 @@ Public Class frm_PLC
     End Sub
     Private Sub Temizle()
         Me.cmbMakine.SelectedIndex = -1
+        Me.cmbMakine.SelectedIndex = -1
         Me.txtIsemri.Text = ""
         Me.lblTxtUrun.Text = ""
         ' The product Tag uses "" for none, while the staff Tags use 0; Button_Gonder tests each

@@ -1,7 +1,8 @@
 ' Stand-in of the FENBEDOR_WS server: its counting operations. A finished terminal count (SayimEKLKaydet from frm_DepoSayim,
 ' SayimKaydet from frm_DepoSayimPLR) becomes a count document: count_lines (the lines as scanned) and count_results (the ERP
 ' count rows, base unit). SayimYazdirKaydet keeps a terminal's count list for rpt_Sayim (count_print_lists, by IP), and
-' UploadFile stores an uploaded count text file under <dataDir>/output/upload.
+' UploadFile stores an uploaded count text file under <dataDir>/output/upload. DepoKolonlari gives the stock look-up
+' sp_EB_KullaniciDepoMiktar2 its one column per depot.
 Imports System.Web.Services
 Imports Mono.Data.Sqlite
 
@@ -77,6 +78,23 @@ Namespace StandIn
                 tr.Commit()
                 Return evrakNo.ToString()
             End Using
+        End Function
+
+        ' sp_EB_KullaniciDepoMiktar2 as the client reads it: its rows (KODU, ADI, DEPO, MIKTAR; by item, then depot) become one
+        ' row per item with one column per depot, named by the depot (SQLite has no dynamic pivot).
+        Friend Shared Function DepoKolonlari(ByVal ds As DataSet) As DataSet
+            Dim dt As New DataTable("Table")
+            dt.Columns.Add("KODU", GetType(String))
+            dt.Columns.Add("ADI", GetType(String))
+            For Each row As DataRow In ds.Tables(0).Rows
+                If Not dt.Columns.Contains(CStr(row("DEPO"))) Then dt.Columns.Add(CStr(row("DEPO")), GetType(Double))
+                If dt.Rows.Count = 0 OrElse Not row("KODU").Equals(dt.Rows(dt.Rows.Count - 1)("KODU")) Then dt.Rows.Add(row("KODU"), row("ADI"))
+                dt.Rows(dt.Rows.Count - 1)(CStr(row("DEPO"))) = row("MIKTAR")
+            Next
+            ds.Tables.Clear()
+            ds.Tables.Add(dt)
+            ds.AcceptChanges()
+            Return ds
         End Function
 
         ' The rows of the first table (none when the DataSet is missing or empty).

@@ -173,7 +173,8 @@ Namespace StandIn
                 pairs.Add(If(objParamVal IsNot Nothing AndAlso i < objParamVal.Length, objParamVal(i), Nothing))
             Next
             Try
-                Return SqlDataSet(IO.File.ReadAllText(file), pairs.ToArray())
+                Dim ds As DataSet = SqlDataSet(IO.File.ReadAllText(file), pairs.ToArray())
+                Return If(strSp = "sp_EB_KullaniciDepoMiktar2", DepoKolonlari(ds), ds)
             Catch ex As Exception
                 Console.Error.WriteLine(strSp & ": " & ex.Message)
                 Throw

@@ -33,7 +33,7 @@ INSERT INTO general_params (db, mail_from, mail_from_out, production_mail, depot
     production_scrap_consume, transit_depot, request_series, transfer_series, shelf_tracking) VALUES
     ('FENBEDOR', 'terminal@fenbedor.example', 'info@fenbedor.example', 'uretim@fenbedor.example;planlama@fenbedor.example',
      'depo@fenbedor.example', 'DEPO SEVK NEDENİ', 'depo@fenbedor.example', 'lojistik@fenbedor.example',
-     'satis@fenbedor.example', '2', 'fatura@fenbedor.example',
+     'satis@fenbedor.example', '28', 'fatura@fenbedor.example',
      '2026-01-01 00:00:00', 1, 3, 3, 10, 0, 9, 'TLP', 'DSV', 1);
 
 -- Form rights as YetkiKontrol asks for them (by caption). DEPO2 may not open the depot approval form.
@@ -310,7 +310,7 @@ INSERT INTO waybill_lines (id, series, doc_no, doc_kind, kind, normal_return, do
     (1000, 'ISP', 106, 1, 0, 0, 1, '2026-02-10 00:00:00', 3, 3, '150.02.001', '', 0, 2, '120.01.001', 0, 1, 'S01', '', 106, 1);
 INSERT INTO stock_movements (move_date, item_code, depot_no, shelf_code, lot_code, lot_no, qty_in, qty_out, unit_price,
     doc_type, doc_series, doc_no, line_no, account_code, user_no, note) VALUES
-    ('2026-02-10 00:00:00', '150.02.001', 3, '', '', 0, 0, 2, 0, 6, 'ISP', 106, 1000, '120.01.001', 1, 'SİPARİŞ İRSALİYESİ'),
+    ('2026-02-10 00:00:00', '150.02.001', 3, 'S-01-02', '', 0, 0, 2, 0, 6, 'ISP', 106, 1000, '120.01.001', 1, 'SİPARİŞ İRSALİYESİ'),
     ('2026-01-02 08:00:00', '150.02.002', 3, 'S-01-02', '', 0, 40, 0, 24, 9, 'DEV', 2, 1, '', 0, 'DEVİR');
 
 INSERT INTO dir_accounts (account_code) VALUES ('120.02.001');

@@ -1,7 +1,8 @@
 -- stand-in of stored procedure sp_EB_KullaniciDepoMiktar2: the items of stock group @ANAGRUPKODU / @ALTGRUPKODU ('' = any
 -- sub group) with their quantity on hand (base unit) up to the end of day @TARIH, one column per depot named exactly as the
 -- depot's DEPO ADI (the client's grid maps its depot columns by that name). Depots user @USERNO does not see
--- (user_params.seen_depots; '' or no row = all) count 0. SQLite has no dynamic pivot: the columns are the depots of the seed.
+-- (user_params.seen_depots; '' or no row = all) count 0. SQLite has no dynamic pivot: this gives one row per item and depot
+-- (DEPO = the depot's name, MIKTAR), and the service (Service.Counting.vb, DepoKolonlari) turns the depots into columns.
 WITH v AS (
     SELECT d.depot_no
     FROM depots d
@@ -15,17 +16,10 @@ WITH v AS (
       AND m.move_date < date(substr(CAST(@TARIH AS TEXT), 1, 10), '+1 day')
     GROUP BY m.item_code, m.depot_no
 )
-SELECT i.item_code AS KODU, i.name AS ADI,
-       IFNULL(SUM(CASE WHEN q.depot_no = 1 THEN q.qty END), 0.0) AS "MERKEZ DEPO",
-       IFNULL(SUM(CASE WHEN q.depot_no = 2 THEN q.qty END), 0.0) AS "ÜRETİM DEPO",
-       IFNULL(SUM(CASE WHEN q.depot_no = 3 THEN q.qty END), 0.0) AS "SEVKİYAT DEPO",
-       IFNULL(SUM(CASE WHEN q.depot_no = 4 THEN q.qty END), 0.0) AS "KARANTİNA DEPO",
-       IFNULL(SUM(CASE WHEN q.depot_no = 6 THEN q.qty END), 0.0) AS "RAFLI DEPO *",
-       IFNULL(SUM(CASE WHEN q.depot_no = 9 THEN q.qty END), 0.0) AS "NAKLİYE DEPO",
-       IFNULL(SUM(CASE WHEN q.depot_no = 28 THEN q.qty END), 0.0) AS "DOLUM DEPO"
+SELECT i.item_code AS KODU, i.name AS ADI, d.name AS DEPO, IFNULL(q.qty, 0.0) AS MIKTAR
 FROM stock_items i
-LEFT JOIN q ON q.item_code = i.item_code
+CROSS JOIN depots d
+LEFT JOIN q ON q.item_code = i.item_code AND q.depot_no = d.depot_no
 WHERE i.main_group = CAST(@ANAGRUPKODU AS TEXT)
   AND (IFNULL(@ALTGRUPKODU, '') = '' OR i.sub_group = CAST(@ALTGRUPKODU AS TEXT))
-GROUP BY i.item_code, i.name
-ORDER BY i.item_code;
+ORDER BY i.item_code, d.depot_no;
