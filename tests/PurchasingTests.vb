@@ -20,6 +20,14 @@ Public Class PurchasingTests
         Return Sorgu("SELECT l.item_code, l.qty, l.order_line_id FROM goods_receipt_lines l JOIN goods_receipts g ON g.id = l.receipt_id WHERE g.series = 'MK' AND g.doc_no = @N ORDER BY l.line_no", "@N", intNo)
     End Function
 
+    ' Quantities are to be typed: the order and receipt screens open with "Miktar otomatik eklensin" ticked and the
+    ' quantity panel hidden; Enter on the box (the keypad's toggle) unticks it and shows the panel.
+    Friend Shared Sub MiktarElle(ByVal frm As Form)
+        Assert.False(Kontrol(frm, "pnlMiktar").Visible)
+        Tus(Kontrol(frm, "chkMiktar"), Keys.Enter)
+        Assert.True(Kontrol(frm, "pnlMiktar").Visible)
+    End Sub
+
     ' A new supplier order: leaving the empty number box takes the next free number of the user's series SV.
     Private Function YeniSiparis(ByVal frmMain As frm_Main1, ByVal strCari As String) As Form
         Dim frm As Form = MenudenAc(frmMain, "VerilenSiparis")
@@ -69,6 +77,7 @@ Public Class PurchasingTests
         Dim frm As Form = YeniSiparis(frmMain, "320.01.001")
         Assert.Equal("4", Kontrol(frm, "txtEvrakNo").Text)
         Assert.True(Kontrol(frm, "pnlListeyeEkle").Enabled)
+        MiktarElle(frm)
         Okut(Kontrol(frm, "txtBarkod"), "8690001000066")
         Okut(Kontrol(frm, "txtMiktar"), "500")
         Okut(Kontrol(frm, "txtBarkod"), "8690001000080")
@@ -85,6 +94,7 @@ Public Class PurchasingTests
                                    End Sub)
         Tikla(Kontrol(frm, "btnEvrakNo"))
         Assert.Equal("320.01.001", Kontrol(frm, "txtCariKodu").Text)
+        MiktarElle(frm)
         Okut(Kontrol(frm, "txtBarkod"), "8690001000066")
         Okut(Kontrol(frm, "txtMiktar"), "100")
         Assert.Equal(600.0, CDbl(SiparisSatirlari(4).Rows(0)("qty")))
@@ -94,6 +104,7 @@ Public Class PurchasingTests
     <Fact>
     Public Sub J16OrderLineAndOrderAreDeletedAndTheOrderIsMailedToTheUser()
         Dim frm As Form = YeniSiparis(GirisYap(), "320.01.002")
+        MiktarElle(frm)
         Okut(Kontrol(frm, "txtBarkod"), "8690001000073")
         Okut(Kontrol(frm, "txtMiktar"), "50")
         Okut(Kontrol(frm, "txtBarkod"), "8690001000080")
@@ -200,6 +211,7 @@ Public Class PurchasingTests
         Assert.Equal("320.01.002", Kontrol(frm, "txtCariKodu").Text)
         CType(Kontrol(frm, "TabControl1"), TabControl).SelectedIndex = 1
         Assert.True(Kontrol(frm, "pnlListeyeEkle").Enabled)
+        MiktarElle(frm)
         Okut(Kontrol(frm, "txtBarkod"), "8690001000042")
         Okut(Kontrol(frm, "txtMiktar"), "24")
         Okut(Kontrol(frm, "txtBarkod"), "8690002000065")                    ' the same item by its KOLI (20) barcode
@@ -218,6 +230,7 @@ Public Class PurchasingTests
     <Fact>
     Public Sub J18LinesAreReducedWithF1AndDeletedWithF2AndAnUnknownBarcodeIsRefused()
         Dim frm As Form = YeniMalKabul("4", "320.01.001")
+        MiktarElle(frm)
         Okut(Kontrol(frm, "txtBarkod"), "8690009999999")
         Assert.Equal("Stok bulunamadı!", Mesajlar.Last())
         Okut(Kontrol(frm, "txtBarkod"), "8690001000066")

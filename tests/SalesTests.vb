@@ -32,6 +32,7 @@ Public Class SalesTests
                                End Sub)
         Tikla(Kontrol(frm, "btnCari"))
         CType(Kontrol(frm, "TabControl1"), TabControl).SelectedIndex = 1
+        PurchasingTests.MiktarElle(frm)
         Okut(Kontrol(frm, "txtBarkod"), "8690001000035")
         Okut(Kontrol(frm, "txtMiktar"), "12")
         Okut(Kontrol(frm, "txtBarkod"), "8690001000011NK2601")           ' lot item: barcode + batch
@@ -69,6 +70,7 @@ Public Class SalesTests
         Assert.Equal("ANKA KOZMETİK LTD. ŞTİ.", Kontrol(frm, "txtCariAdi").Text)
         Assert.Equal(0, CType(Kontrol(frm, "cmbDoviz"), ComboBox).SelectedIndex)
         CType(Kontrol(frm, "TabControl1"), TabControl).SelectedIndex = 1
+        PurchasingTests.MiktarElle(frm)
         Okut(Kontrol(frm, "txtBarkod"), "8690002000041")                 ' ŞAMPUAN PAKET (4 pieces)
         Okut(Kontrol(frm, "txtMiktar"), "3")
         Assert.Equal(12.0, CDbl(SiparisSatirlari("SS").Rows(0)("qty")))

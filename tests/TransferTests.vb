@@ -239,8 +239,8 @@ Public Class TransferTests
         Okut(Kontrol(frm, "txtMiktar"), "10")
         Tikla(Kontrol(frm, "btnKontrolEt"))
         Assert.Equal("Eksik stok girişi var.", Mesajlar.Last())
+        Tus(Kontrol(frm, "chkMiktar"), Keys.Enter)                          ' the keypad's toggle: each scan counts 1
         Okut(Kontrol(frm, "txtBarkod"), "8690001000035")                   ' not on the slip
-        Okut(Kontrol(frm, "txtMiktar"), "1")
         Tikla(Kontrol(frm, "btnKontrolEt"))
         Assert.Equal("Fazla stok girişi var.", Mesajlar.Last())
         Assert.False(Kontrol(frm, "btnTeslimAl").Enabled)
@@ -249,6 +249,28 @@ Public Class TransferTests
         Assert.Equal({0L, 1L}, {CLng(Fis("2900000000018")("flag")), CLng(Fis("2900000000018")("returned"))})
         Assert.Equal({0.0, 400.0}, {Miktar("150.02.002", 9), Miktar("150.02.002", 1)})
         Application.OpenForms.OfType(Of frm_DepoSevkKontrolGirisPLR)().Single().Dispose()
+    End Sub
+
+    ' "Miktar otomatik 1 eklensin" set by the code, not tapped: Enter on the box (the keypad's toggle) ticks it, and a
+    ' shelf left empty unticks it again.
+    <Fact>
+    Public Sub AutomaticQuantitySetFromTheKeypadAddsOnePerScan()
+        Dim frm As Form = MenudenAc(GirisYap(), "DepoSevkPLR")
+        DepolarSec(frm, 1, 3)
+        Dim chk As CheckBox = CType(Kontrol(frm, "chkMiktar"), CheckBox)
+        Tus(chk, Keys.Enter)
+        Assert.True(chk.Checked)
+        Assert.False(Kontrol(frm, "pnlMiktar").Visible)
+        Okut(Kontrol(frm, "txtBarkod"), "8690001000042")
+        Okut(Kontrol(frm, "txtRaf"), "B-01-01")
+        Assert.Equal(1.0, CDbl(Satirlar(Kontrol(frm, "txtBelgeNo").Text).Rows(0)("qty")))
+
+        Okut(Kontrol(frm, "txtBarkod"), "8690001000042")
+        Okut(Kontrol(frm, "txtRaf"), "")
+        Assert.Equal("Lütfen raf giriniz!", Mesajlar.Last())
+        Assert.False(chk.Checked)
+        Assert.True(Kontrol(frm, "pnlMiktar").Visible)
+        frm.Dispose()
     End Sub
 
     <Fact>

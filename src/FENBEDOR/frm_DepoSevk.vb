@@ -1539,7 +1539,7 @@ Public Class frm_DepoSevk
         End If
     End Sub
 
-    Private Sub chkMiktar_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkMiktar.CheckStateChanged
+    Private Sub chkMiktar_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkMiktar.CheckedChanged
         mblnMiktarOtomatik = chkMiktar.Checked
         pnlMiktar.Visible = Not mblnMiktarOtomatik
         txtBarkod.Focus()

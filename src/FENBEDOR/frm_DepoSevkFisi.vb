@@ -1330,7 +1330,7 @@ Public Class frm_DepoSevkFisi
         End If
     End Sub
 
-    Private Sub chkMiktar_CheckStateChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkMiktar.CheckStateChanged
+    Private Sub chkMiktar_CheckStateChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkMiktar.CheckedChanged
         mblnMiktarOtomatik = chkMiktar.Checked
         pnlMiktar.Visible = Not (mblnMiktarOtomatik)
         txtBarkod.Focus()

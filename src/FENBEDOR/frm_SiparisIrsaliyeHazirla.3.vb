@@ -396,7 +396,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirla
         End If
     End Sub
 
-    Private Sub chkMiktar_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkMiktar.CheckStateChanged
+    Private Sub chkMiktar_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkMiktar.CheckedChanged
         blnMiktarOtomatik = chkMiktar.Checked
         pnlIslemler.Visible = Not blnMiktarOtomatik
         pnlMiktar.Visible = Not blnMiktarOtomatik

@@ -224,7 +224,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirla2
 
 #Region "chkMiktar_CheckStateChanged"
 
-    Private Sub chkMiktar_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkMiktar.CheckStateChanged
+    Private Sub chkMiktar_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkMiktar.CheckedChanged
         ' In automatic mode each accepted scan is added at once with the quantity already in
         ' txtMiktar, so the manual quantity panels are hidden.
         blnMiktarOtomatik = chkMiktar.Checked

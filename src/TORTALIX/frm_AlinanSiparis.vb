@@ -714,7 +714,7 @@ Public Class frm_AlinanSiparis
     ''' Miktar otomatik eklensin seçilmiþse ekranda stok miktarý giriþi olmayacak
     ''' </summary>
     ''' <remarks></remarks>
-    Private Sub chkMiktar_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkMiktar.CheckStateChanged
+    Private Sub chkMiktar_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkMiktar.CheckedChanged
         blnMiktarOtomatik = Me.chkMiktar.Checked
         Me.pnlIslemler.Visible = blnMiktarOtomatik = False
         Me.pnlMiktar.Visible = blnMiktarOtomatik = False
@@ -1544,7 +1544,7 @@ Public Class frm_AlinanSiparis
         strStokKodu = grdListe(intSatir, 1)
         Me.pnlMiktar.Visible = True
         Me.pnlIslemler.Visible = True
-        ' Unticking the box raises CheckStateChanged with automatic quantity off, which keeps the
+        ' Unticking the box raises CheckedChanged with automatic quantity off, which keeps the
         ' quantity and action panels visible.
         Me.chkMiktar.Checked = False
         Me.txtMiktar.Focus()

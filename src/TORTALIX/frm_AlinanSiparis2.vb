@@ -517,7 +517,7 @@ Public Class frm_AlinanSiparis2
         EvrakNoGetir()
     End Sub
 
-    Private Sub chkMiktar_CheckStateChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkMiktar.CheckStateChanged
+    Private Sub chkMiktar_CheckStateChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkMiktar.CheckedChanged
         mblnMiktarOtomatik = chkMiktar.Checked
         pnlIslemler.Visible = Not mblnMiktarOtomatik
         pnlMiktar.Visible = Not mblnMiktarOtomatik

@@ -1282,7 +1282,7 @@ stokbulunamadi:
     End Sub
 
     Private Sub chkMiktar_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) _
-    Handles chkMiktar.CheckStateChanged
+    Handles chkMiktar.CheckedChanged
         ' Switching mode resets the quantity to 1 and returns focus to the barcode box.
         mblnMiktarOtomatik = Me.chkMiktar.Checked
         Me.pnlMiktar.Visible = Not mblnMiktarOtomatik

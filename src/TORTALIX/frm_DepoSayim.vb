@@ -1512,7 +1512,7 @@ Public Class frm_DepoSayim
 
         TabControl1.SelectedIndex = 1
     End Sub
-    Private Sub chkMiktar_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkMiktar.CheckStateChanged
+    Private Sub chkMiktar_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkMiktar.CheckedChanged
         mblnMiktarOtomatik = chkMiktar.Checked
         pnlMiktar.Visible = Not mblnMiktarOtomatik
 

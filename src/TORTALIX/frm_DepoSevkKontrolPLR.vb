@@ -1003,7 +1003,7 @@ Public Class frm_DepoSevkKontrolPLR
         End If
     End Sub
 
-    Private Sub chkMiktar_CheckStateChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkMiktar.CheckStateChanged
+    Private Sub chkMiktar_CheckStateChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkMiktar.CheckedChanged
         mblnMiktarOtomatik = chkMiktar.Checked
         pnlMiktar.Visible = Not mblnMiktarOtomatik
         pnlPartiLot.Enabled = mblnStokPartiLotTakip

@@ -165,10 +165,10 @@ Partial Public Class frm_DepoSevkPLR
         mstrRaf = txtRaf.Text.Trim
         If mstrRaf = "" Then
             MsgBox("Lütfen raf giriniz!", MsgBoxStyle.Exclamation, "UYARI")
-            ' Unchecking raises CheckStateChanged, which turns automatic quantity off and shows
+            ' Unchecking raises CheckedChanged, which turns automatic quantity off and shows
             ' the quantity panel, so later steps won't add a line without a typed quantity.
             chkMiktar.Checked = False
-            ' Focus has to come after unchecking, because the checkbox's CheckStateChanged handler
+            ' Focus has to come after unchecking, because the checkbox's CheckedChanged handler
             ' moves focus to the barcode box.
             txtRaf.Focus()
             Return False
@@ -237,11 +237,11 @@ Partial Public Class frm_DepoSevkPLR
     Private Sub chkMiktar_Keydown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles chkMiktar.KeyDown
         If e.KeyCode = Keys.Enter Then
             ' Enter toggles the box so it can be set from the keypad; the toggle raises
-            ' CheckStateChanged.
+            ' CheckedChanged.
             chkMiktar.Checked = Not chkMiktar.Checked
         End If
     End Sub
-    Private Sub chkMiktar_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkMiktar.CheckStateChanged
+    Private Sub chkMiktar_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkMiktar.CheckedChanged
         mblnMiktarOtomatik = chkMiktar.Checked
         pnlMiktar.Visible = Not mblnMiktarOtomatik
         pnlPartiLot.Enabled = mblnStokPartiLotTakip

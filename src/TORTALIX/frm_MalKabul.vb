@@ -626,7 +626,7 @@ Public Class frm_MalKabul
 #End Region
 
 #Region "Miktar Otomatik Ekleme"
-    Private Sub chkMiktar_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkMiktar.CheckStateChanged
+    Private Sub chkMiktar_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkMiktar.CheckedChanged
         blnMiktarOtomatik = chkMiktar.Checked
         pnlIslemler.Visible = (blnMiktarOtomatik = False)
         pnlMiktar.Visible = (blnMiktarOtomatik = False)
@@ -1108,7 +1108,7 @@ Public Class frm_MalKabul
 
         pnlMiktar.Visible = True
         pnlIslemler.Visible = True
-        ' Unchecking raises CheckStateChanged, which shows the quantity panels and focuses the
+        ' Unchecking raises CheckedChanged, which shows the quantity panels and focuses the
         ' barcode box. Focus is moved to the quantity afterwards.
         chkMiktar.Checked = False
         txtMiktar.Focus()

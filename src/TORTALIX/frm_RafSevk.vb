@@ -901,7 +901,7 @@ Public Class frm_RafSevk
         mstrRaf = txtRaf.Text.Trim
         If mstrRaf = "" Then
             MsgBox("Lütfen raf giriniz!", MsgBoxStyle.Exclamation, "UYARI")
-            ' Unchecking automatic quantity raises CheckStateChanged, which shows the quantity
+            ' Unchecking automatic quantity raises CheckedChanged, which shows the quantity
             ' panel again and resets the quantity to 1.
             chkMiktar.Checked = False
             txtRaf.Focus()
@@ -1327,7 +1327,7 @@ Public Class frm_RafSevk
         If e.KeyCode = Keys.Enter Then chkMiktar.Checked = Not chkMiktar.Checked
     End Sub
 
-    Private Sub chkMiktar_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkMiktar.CheckStateChanged
+    Private Sub chkMiktar_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkMiktar.CheckedChanged
         'Barkod okutulduğunda girilecek olan miktar işaretli ise
         'miktar kısmı görünmez; aksi taktirde görünür hale getirilir...
         mblnMiktarOtomatik = chkMiktar.Checked

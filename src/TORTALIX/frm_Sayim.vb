@@ -461,7 +461,7 @@ Public Class frm_Sayim
       End If
    End Sub
 
-   Private Sub chkMiktar_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkMiktar.CheckStateChanged
+   Private Sub chkMiktar_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkMiktar.CheckedChanged
       blnMiktarOtomatik = chkMiktar.Checked
       pnlMiktar.Visible = Not blnMiktarOtomatik
       BarkodTemizle()

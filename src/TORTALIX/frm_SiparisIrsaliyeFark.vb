@@ -785,7 +785,7 @@ Hata:
         Return True
     End Function
 
-    Private Sub chkMiktar_CheckStateChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkMiktar.CheckStateChanged
+    Private Sub chkMiktar_CheckStateChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkMiktar.CheckedChanged
         blnMiktarOtomatik = chkMiktar.Checked
         pnlIslemler.Visible = Not blnMiktarOtomatik '"Miktar otomatik eklensin" kontrolü seçili değilse görünür yap
         pnlMiktar.Visible = Not blnMiktarOtomatik

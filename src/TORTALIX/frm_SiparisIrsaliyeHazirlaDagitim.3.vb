@@ -194,7 +194,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaDagitim
         End If
     End Sub
 
-    Private Sub chkMiktar_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkMiktar.CheckStateChanged
+    Private Sub chkMiktar_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkMiktar.CheckedChanged
         ' Switching mode clears a half-finished scan, so it is not added under the other mode's
         ' rules.
         blnMiktarOtomatik = chkMiktar.Checked

@@ -377,7 +377,7 @@ Cik:    Cursor.Current = Cursors.Default
     ''' Automatic quantity mode hides the manual quantity and action panels, and any half-entered
     ''' barcode is cleared.
     ''' </summary>
-    Private Sub chkMiktar_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkMiktar.CheckStateChanged
+    Private Sub chkMiktar_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkMiktar.CheckedChanged
         mblnMiktarOtomatik = Me.chkMiktar.Checked
         Me.pnlIslemler.Visible = Not mblnMiktarOtomatik
         Me.pnlMiktar.Visible = Not mblnMiktarOtomatik

@@ -394,7 +394,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPL_2
 #End Region
 
 #Region "MIKTAR BUTON OLAYLARI"
-    Private Sub chkMiktar_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkMiktar.CheckStateChanged
+    Private Sub chkMiktar_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkMiktar.CheckedChanged
         mblnMiktarOtomatik = chkMiktar.Checked
         pnlIslemler.Visible = Not mblnMiktarOtomatik
         pnlMiktar.Visible = Not mblnMiktarOtomatik

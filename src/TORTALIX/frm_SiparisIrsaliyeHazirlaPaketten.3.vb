@@ -95,7 +95,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPaketten
     End Sub
 
     'OTOMATİK DAVRANIŞ DEĞİŞTİR
-    Private Sub chkMiktar_CheckStateChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkMiktar.CheckStateChanged
+    Private Sub chkMiktar_CheckStateChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkMiktar.CheckedChanged
         ' Automatic mode hides the manual quantity and action panels, and manual mode shows them.
         blnMiktarOtomatik = chkMiktar.Checked
         pnlIslemler.Visible = Not blnMiktarOtomatik

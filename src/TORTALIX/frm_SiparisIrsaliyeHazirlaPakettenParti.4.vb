@@ -309,7 +309,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPakettenParti
 
 #Region "CheckBox Events"
 
-    Private Sub chkMiktar_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkMiktar.CheckStateChanged
+    Private Sub chkMiktar_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkMiktar.CheckedChanged
 
         ' Manual mode shows the quantity and action panels. Any half-entered barcode is cleared so
         ' that it is not read under the other mode.

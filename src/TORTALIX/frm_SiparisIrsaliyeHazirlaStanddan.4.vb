@@ -84,7 +84,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaStanddan
     End Sub
 #End Region
 
-    Private Sub chkMiktar_CheckStateChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkMiktar.CheckStateChanged
+    Private Sub chkMiktar_CheckStateChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkMiktar.CheckedChanged
         blnMiktarOtomatik = chkMiktar.Checked
         pnlIslemler.Visible = Not blnMiktarOtomatik
         pnlMiktar.Visible = Not blnMiktarOtomatik

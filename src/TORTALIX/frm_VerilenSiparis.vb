@@ -537,7 +537,7 @@ Public Class frm_VerilenSiparis
         End If
     End Sub
 
-    Private Sub chkMiktar_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkMiktar.CheckStateChanged
+    Private Sub chkMiktar_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkMiktar.CheckedChanged
         blnMiktarOtomatik = chkMiktar.Checked
         pnlIslemler.Visible = Not blnMiktarOtomatik
         pnlMiktar.Visible = Not blnMiktarOtomatik
@@ -551,7 +551,7 @@ Public Class frm_VerilenSiparis
 
     Private Sub chkMiktar_Keydown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles chkMiktar.KeyDown
         If e.KeyCode = Keys.Enter Then
-            ' Toggling here fires CheckStateChanged, as a tap would.
+            ' Toggling here fires CheckedChanged, as a tap would.
             chkMiktar.Checked = Not chkMiktar.Checked
         End If
     End Sub
@@ -1214,7 +1214,7 @@ Public Class frm_VerilenSiparis
         strStokKodu = grdListe.Item(intRowIndex, 1)
         pnlMiktar.Visible = True
         pnlIslemler.Visible = True
-        ' Unchecking the box fires CheckStateChanged, which moves focus to txtBarkod. The next
+        ' Unchecking the box fires CheckedChanged, which moves focus to txtBarkod. The next
         ' line then moves focus back to the quantity field.
         chkMiktar.Checked = False
         txtMiktar.Focus()
