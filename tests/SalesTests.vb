@@ -87,6 +87,7 @@ Public Class SalesTests
         Kontrol(frm, "txtEvrakSeri").Text = "SA"
         Modal("frm_SiparisListe2", Sub(f) Tikla(Kontrol(f, "btnSec")))    ' SA-1: 96 × 150.01.001, 48 × 150.02.001
         Tikla(Kontrol(frm, "btnEvrakNo"))
+        PurchasingTests.MiktarElle(frm)
         Okut(Kontrol(frm, "txtBarkod"), "8690001000035")
         Tikla(Kontrol(frm, "btnSil"))
         Assert.Contains("150.02.001 silindi!", Mesajlar)
