@@ -25,6 +25,10 @@ Public Class ProductionTests
         Assert.Equal("NEMLENDİRİCİ KREM 50 ML", Kontrol(frm, "txtUrunAdi").Text)
         Assert.Equal(4, frm.grdListe.VisibleRowCount) ' the three recipe lines and the new-line row are drawn
         Assert.Equal("", frm.lblDurum.Text) ' nothing sent yet, so no approval status
+        Tikla(Kontrol(frm, "btnDuzelt"))                                  ' GLİSERİN 2 KG → 0,05 KG, in the device's culture
+        Okut(Kontrol(frm, "txtBarkod"), Kontrol(frm, "txtBarkod").Text)
+        Okut(Kontrol(frm, "txtParti"), "GL2601")
+        Okut(Kontrol(frm, "txtMiktar"), "0,05")
         Tikla(Kontrol(frm, "btnSakla"))
         Bekle(Function() Mesajlar.Contains("Üretim onaya gönderildi!"))
         Assert.Equal("Onay bekliyor.", frm.lblDurum.Text)
@@ -36,7 +40,7 @@ Public Class ProductionTests
                                         "@S", fis.Rows(0)("series"), "@N", fis.Rows(0)("slip_no"))
         Assert.Equal(4, defter.Rows.Count)
         Assert.Equal(100.0, CDbl(defter.Rows(0)("qty_in")))
-        Assert.Equal(2.0, CDbl(defter.Rows(1)("qty_out")), 6)
+        Assert.Equal(0.05, CDbl(defter.Rows(1)("qty_out")), 6)
         Assert.Equal(100.0, CDbl(defter.Rows(3)("qty_out")))
         frmMain.Dispose()
     End Sub
@@ -46,6 +50,7 @@ Public Class ProductionTests
         Dim frmMain As frm_Main1 = GirisYap()
         Okut(Kontrol(MenudenAc(frmMain, "ReceteliUretimOnayliPL"), "txtIsEmriNo"), "2602000012")
         Dim frm As frm_ReceteliUretimOnayli_MINEVAN = Ekran(Of frm_ReceteliUretimOnayli_MINEVAN)()
+        Assert.Equal(4, frm.grdListe.VisibleRowCount)                       ' every recipe line and the new-line row
         Assert.True(frm.pnlUretimBilgileri.Enabled)
         frm.cmbMakine.SelectedValue = "M02"
         frm.cmbPersonel.SelectedValue = "P001"
@@ -87,6 +92,7 @@ Public Class ProductionTests
         Okut(Kontrol(MenudenAc(frmMain, "ReceteliUretim"), "txtIsEmriNo"), "2602000013")
         Dim frm As frm_ReceteliUretim = Ekran(Of frm_ReceteliUretim)()
         Assert.Equal("EU", frm.cmbRecete.Text)
+        Assert.Equal(4, frm.grdListe.VisibleRowCount)                       ' the three EU lines and the new-line row
         Tikla(frm.btnSakla)
         Bekle(Function() Mesajlar.Contains("Yazıcıya gönderildi."))
         Assert.Contains("RAPOR: rpt_UrunTeslim.rpt", Ciktilar("print").Last())

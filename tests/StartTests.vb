@@ -18,6 +18,7 @@ Public Class StartTests
     <Fact>
     Public Sub SignInBuildsTheUsersMenu()
         Dim frm As frm_Main1 = GirisYap("depo2", "2222")
+        Assert.Equal("1.0.0.0", pAsName.Version.ToString())
         Assert.Equal(2, pintUserNo)
         Kontrol(frm, "RafKontrol")
         Assert.Throws(Of ArgumentException)(Function() Kontrol(frm, "UretimRapor"))
@@ -59,16 +60,48 @@ Public Class StartTests
         Assert.True(IO.File.Exists(strGuncelleme))
     End Sub
 
+    ' The program as start.sh starts it, in a process of its own from \BACKUP\FENBEDOR\FENBEDOR.EXE, its EBI.ini pointing at
+    ' the stand-in. Keys reach the window under the pointer (xdotool).
+    Private Function ProgramiBaslat() As Process
+        IO.File.WriteAllText(strIniPath, "URL1 = " & ServisUrl & vbCrLf & "Firm = FENBEDOR" & vbCrLf)
+        Dim p As Process = Process.Start(New ProcessStartInfo("mono", "/BACKUP/FENBEDOR/FENBEDOR.EXE") With {.UseShellExecute = False})
+        Xdotool("search --sync --onlyvisible --name ^Versiyon mousemove --window %1 0 0 sleep 1")
+        Return p
+    End Function
+
+    Private Sub Xdotool(ByVal strKomut As String)
+        Dim p As Process = Process.Start(New ProcessStartInfo("xdotool", strKomut) With {.UseShellExecute = False})
+        If Not p.WaitForExit(30000) Then p.Kill()
+    End Sub
+
+    ' Whether the program ended by itself, without an error, within 30 seconds (else it is ended here).
+    Private Function Bitti(ByVal p As Process) As Boolean
+        If p.WaitForExit(30000) Then Return p.ExitCode = 0
+        p.Kill()
+        Return False
+    End Function
+
     <Fact>
-    Public Sub NewerVersionOnTheServerStopsTheSignIn()
+    Public Sub ExitPasswordAtSignInEndsTheProgram()
+        ServisBaslat()
+        Dim p As Process = ProgramiBaslat()
+        Xdotool("key F3 search --sync --onlyvisible --name fresi.giriniz mousemove --window %1 0 0 type 1234")
+        Xdotool("key Return search --sync --onlyvisible --name ^Yes$ mousemove --window %1 5 5 click 1")
+        Assert.True(Bitti(p))
+    End Sub
+
+    <Fact>
+    Public Sub NewerVersionAtSignInStartsTheUpdaterAndEndsTheProgram()
         ServisBaslat()
         Sorgu("UPDATE app_versions SET major = 9")
         Dim strLog As String = GetCurrentDirectory() & "\FENBEDOR_GUNCELLEME.log"
         IO.File.Delete(strLog)
-        AssemblyOku()
-        Assert.False(VersiyonKontrol())
-        Assert.Equal("Güncelleme yapılacaktır.", Mesajlar.Single())
-        Assert.True(pblnGuncelle)
+        Dim p As Process = ProgramiBaslat()
+        Xdotool("type DEPO2")
+        Xdotool("key Return")
+        Xdotool("type 2222")
+        Xdotool("key Return search --sync --onlyvisible --name ^OK$ mousemove --window %1 5 5 click 1")
+        Assert.True(Bitti(p))
         Threading.SpinWait.SpinUntil(Function() IO.File.Exists(strLog), 10000)
         Assert.True(IO.File.Exists(strLog))
     End Sub

@@ -43,9 +43,12 @@ Public Module TestOrtam
         If Not hazir.WaitOne(30000) Then Throw New Exception("stand-in service did not start")
 
         ServisUrl = String.Format("http://127.0.0.1:{0}/FENBEDOR_WS/Service.asmx", intPort)
-        ' The program is installed where it looks for itself (\BACKUP\FENBEDOR\FENBEDOR.EXE) to read its version.
+        ' The program is installed as start.sh installs it: its build in \BACKUP\FENBEDOR, itself as FENBEDOR.EXE, the name
+        ' it reads its version from.
         IO.Directory.CreateDirectory(GetCurrentDirectory())
-        IO.File.Copy(GetType(frm_Main1).Assembly.Location, pstrAppPath, True)
+        For Each strDosya As String In IO.Directory.GetFiles(IO.Path.Combine(kok, "src/bin/Debug/net48"))
+            IO.File.Copy(strDosya, GetCurrentDirectory() & "\" & IO.Path.GetFileName(strDosya).Replace("FENBEDOR.exe", "FENBEDOR.EXE"), True)
+        Next
         pstrIniFirma = "FENBEDOR" : pstrURL1 = ServisUrl : pstrURL2 = "" : pintEWS = 1
         FenbedorWebService.Url = ServisUrl
         For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()

@@ -165,6 +165,8 @@ Partial Public Class frm_ReceteliUretimOnayli_MINEVAN
             btnSakla.Enabled = True
             btnYazdir.Enabled = True
 
+            ' The lines tab is shown before the merge (see frm_UretimOnayli.EvrakGetir).
+            TabControl1.SelectedIndex = 1
             If ds.Tables(0).Rows.Count > 0 Then
 
                 ds.Tables(0).TableName = "STOKHAR"
@@ -200,8 +202,6 @@ Partial Public Class frm_ReceteliUretimOnayli_MINEVAN
             ' Converting to Integer and back normalises the document number text, so "007" becomes
             ' "7". A non-numeric label would throw here.
             EvrakHareketleri(5, 2, lblTxtIsEmri.Text, CStr(CType(lblTxtEvrakNo.Text, Integer)), lblTxtEvrakSeri.Text, "")
-
-            TabControl1.SelectedIndex = 1
 
         Else
             ' A Nothing result resets the form. This differs from UrunGirisGetir, which resets
