@@ -100,7 +100,8 @@ Public Class StartTests
         Xdotool("type DEPO2")
         Xdotool("key Return")
         Xdotool("type 2222")
-        Xdotool("key Return search --sync --onlyvisible --name ^OK$ mousemove --window %1 5 5 click 1")
+        ' The version check's message box ("VERSİYON KONTROL"), answered with OK.
+        Xdotool("key Return search --sync --onlyvisible --name KONTROL$ search --sync --onlyvisible --name ^OK$ mousemove --window %1 5 5 click 1")
         Assert.True(Bitti(p))
         Threading.SpinWait.SpinUntil(Function() IO.File.Exists(strLog), 10000)
         Assert.True(IO.File.Exists(strLog))
