@@ -68,8 +68,9 @@ Public Class CountingTests
         Satir(frm, "8690002000010", "2")        ' PAKET of the same item
         Satir(frm, "8690001000035", "3")
         Satir(frm, "8690001000011", "1")        ' scanned again: added to its line
+        Satir(frm, "8690009999999", "2")        ' unknown: counted under its barcode
         Dim dtYerel As DataTable = Yerel("ERTE2017.sdf", "SELECT sym_barkod, sym_miktar, sym_flag FROM SAYIM ORDER BY sym_RECno")
-        Assert.Equal({"8690001000011", "8690002000010", "8690001000035"}, dtYerel.Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))))
+        Assert.Equal({"8690001000011", "8690002000010", "8690001000035", "8690009999999"}, dtYerel.Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))))
         Assert.Equal(6.0, CDbl(dtYerel.Rows(0)(1)))
 
         Tikla(Kontrol(frm, "btnSakla"))
@@ -77,7 +78,7 @@ Public Class CountingTests
         Dim dt As DataTable = Sorgu("SELECT item_code, qty, depot_no FROM count_results WHERE doc_no = 1 ORDER BY line_no")
         Assert.Equal({"150.01.001", "150.01.001", "150.02.001"}, dt.Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))))
         Assert.Equal({6.0, 12.0, 3.0}, dt.Rows.Cast(Of DataRow).Select(Function(r) CDbl(r(1))))
-        Assert.Equal(3, Sorgu("SELECT * FROM count_lines WHERE doc_no = 1 AND source = 'EKL'").Rows.Count)
+        Assert.Equal(4, Sorgu("SELECT * FROM count_lines WHERE doc_no = 1 AND source = 'EKL'").Rows.Count)
         Assert.Equal(1, CInt(Yerel("ERTE2017.sdf", "SELECT MIN(sym_flag) FROM SAYIM").Rows(0)(0)))     ' lines flagged as sent
 
         Tus(Kontrol(frm, "grdSayim"), Keys.Enter)             ' the finished count, chosen again: read-only
@@ -85,6 +86,9 @@ Public Class CountingTests
         Tikla(Kontrol(frm, "btnYazdir"))
         Assert.Contains("RAPOR: rpt_Sayim.rpt", Ciktilar("print").Last())
         Assert.Contains("150.02.001", Ciktilar("print").Last())
+        ' The unknown barcode's line has no name or unit of its own, not those of the item read before it.
+        Dim strSatir As String = Ciktilar("print").Last().Split({vbCrLf, vbLf}, StringSplitOptions.None).Single(Function(l) l.Contains("8690009999999"))
+        Assert.Equal({"8690009999999", "", "", "2"}, strSatir.Split(vbTab(0)).Skip(2).Take(4))
         frm.Dispose()
     End Sub
 

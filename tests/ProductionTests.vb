@@ -51,6 +51,8 @@ Public Class ProductionTests
         Okut(Kontrol(MenudenAc(frmMain, "ReceteliUretimOnayliPL"), "txtIsEmriNo"), "2602000012")
         Dim frm As frm_ReceteliUretimOnayli_MINEVAN = Ekran(Of frm_ReceteliUretimOnayli_MINEVAN)()
         Assert.Equal(4, frm.grdListe.VisibleRowCount)                       ' every recipe line and the new-line row
+        Assert.DoesNotContain("Reçete boş!", Mesajlar)                      ' the lines tab opens on the merged lines
+        Assert.True(frm.pnlListeyeEkle.Enabled)
         Assert.True(frm.pnlUretimBilgileri.Enabled)
         frm.cmbMakine.SelectedValue = "M02"
         frm.cmbPersonel.SelectedValue = "P001"
@@ -93,6 +95,8 @@ Public Class ProductionTests
         Dim frm As frm_ReceteliUretim = Ekran(Of frm_ReceteliUretim)()
         Assert.Equal("EU", frm.cmbRecete.Text)
         Assert.Equal(4, frm.grdListe.VisibleRowCount)                       ' the three EU lines and the new-line row
+        Assert.DoesNotContain("Reçete boş!", Mesajlar)
+        Assert.True(frm.pnlListeyeEkle.Enabled)
         Tikla(frm.btnSakla)
         Bekle(Function() Mesajlar.Contains("Yazıcıya gönderildi."))
         Assert.Contains("RAPOR: rpt_UrunTeslim.rpt", Ciktilar("print").Last())

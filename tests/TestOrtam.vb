@@ -14,6 +14,8 @@ Public Module TestOrtam
     Public ReadOnly Cevaplar As New Queue(Of DialogResult)
     Private ReadOnly mobjModal As New Dictionary(Of String, Action(Of Form))
     Private mobjServis As Process
+    ' The files under \BACKUP before the first test, path -> contents.
+    Private mobjOnceki As Dictionary(Of String, Byte())
     Private WithEvents mobjZamanlayici As Timer
 
     ''' <summary>Starts a fresh stand-in service and points the program at it (as EBI.ini's URL1 does).</summary>
@@ -35,6 +37,7 @@ Public Module TestOrtam
         ' The program runs in the device's culture (LANG=tr_TR.UTF-8); the server keeps its own.
         psi.EnvironmentVariables.Remove("LANG")
         If mobjServis Is Nothing Then AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() ServisDurdur()
+        If mobjOnceki Is Nothing Then OncekiniSakla() : AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() OncekiniGeriKoy()
         mobjServis = Process.Start(psi)
         Dim hazir As New Threading.ManualResetEvent(False)
         AddHandler mobjServis.OutputDataReceived, Sub(s, e) If e.Data IsNot Nothing AndAlso e.Data.StartsWith("listening") Then hazir.Set()
@@ -68,6 +71,27 @@ Public Module TestOrtam
         If Not mobjServis.HasExited Then mobjServis.Kill() : mobjServis.WaitForExit()
         mobjServis = Nothing
         If mobjZamanlayici IsNot Nothing Then mobjZamanlayici.Dispose()
+    End Sub
+
+    ' The tests install the program in \BACKUP\FENBEDOR and write its EBI.ini, count databases and updater files there;
+    ' when the run ends \BACKUP is put back as it was, so start.sh finds the machine as if the tests had not run.
+    Private Function BackupDosyalari() As String()
+        Dim strKlasor As String = GetBackUpDirectory().Replace("\", "/")
+        If Not IO.Directory.Exists(strKlasor) Then Return New String() {}
+        Return IO.Directory.GetFiles(strKlasor, "*", IO.SearchOption.AllDirectories)
+    End Function
+
+    Private Sub OncekiniSakla()
+        mobjOnceki = BackupDosyalari().ToDictionary(Function(f) f, Function(f) IO.File.ReadAllBytes(f))
+    End Sub
+
+    Private Sub OncekiniGeriKoy()
+        For Each strDosya As String In BackupDosyalari().Where(Function(f) Not mobjOnceki.ContainsKey(f))
+            IO.File.Delete(strDosya)
+        Next
+        For Each kv As KeyValuePair(Of String, Byte()) In mobjOnceki
+            IO.File.WriteAllBytes(kv.Key, kv.Value)
+        Next
     End Sub
 
     ''' <summary>Starts the program's main screen; frm_Giris is answered with this user and password.</summary>

@@ -1054,6 +1054,8 @@ Public Class frm_DepoSayim
     End Function
     Private Function BarkoddanStokGetir(ByVal strBar As String, ByVal dblMik As Double) As Boolean
         strStokKodu = ""
+        strStokAdi = ""
+        strBirim = ""
         intBirimPntr = 0
         dblMiktar = 0
 

@@ -128,14 +128,14 @@ Partial Public Class frm_ReceteliUretim
                 btnIptal.Enabled = pblnParamUretimSilebilir
             End If
 
-            ' Switches to the second tab so the loaded lines are shown, before the merge: a grid not yet
-            ' shown (no window handle) under Mono misses the merge's reset and keeps its old row count.
-            TabControl1.SelectedIndex = 1
             If ds.Tables(0).Rows.Count > 0 Then
                 ' Renaming to STOKHAR makes Merge fill the existing keyed table. Rows with the
                 ' same BARKOD, PARTI KODU and LOT NO update existing rows instead of being added
                 ' again.
                 ds.Tables(0).TableName = "STOKHAR"
+                ' Mono's DataGrid takes the merged rows only once it has a window handle, which a grid on a
+                ' tab not shown yet lacks; the handle is made here, before the merge.
+                Dim hndListe As IntPtr = grdListe.Handle
                 mdsListe.Merge(ds)
             End If
 
@@ -143,6 +143,9 @@ Partial Public Class frm_ReceteliUretim
             lblToplam.Text = ToplamMiktar()
 
             EvrakHareketleri(5, 2, lblTxtIsEmri.Text, CInt(lblTxtEvrakNo.Text), lblTxtEvrakSeri.Text, "")
+
+            ' Switches to the second tab so the loaded lines are shown.
+            TabControl1.SelectedIndex = 1
         Else
             Button_Yeni()
         End If

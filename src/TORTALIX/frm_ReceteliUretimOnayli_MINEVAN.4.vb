@@ -165,8 +165,6 @@ Partial Public Class frm_ReceteliUretimOnayli_MINEVAN
             btnSakla.Enabled = True
             btnYazdir.Enabled = True
 
-            ' The lines tab is shown before the merge (see frm_UretimOnayli.EvrakGetir).
-            TabControl1.SelectedIndex = 1
             If ds.Tables(0).Rows.Count > 0 Then
 
                 ds.Tables(0).TableName = "STOKHAR"
@@ -175,6 +173,9 @@ Partial Public Class frm_ReceteliUretimOnayli_MINEVAN
                 ' returned row with an existing key updates that row instead of adding a
                 ' duplicate. mdsListe is not cleared here, so rows from an earlier load remain
                 ' unless the service returns them again.
+                ' Mono's DataGrid takes the merged rows only once it has a window handle, which a grid on a
+                ' tab not shown yet lacks; the handle is made here, before the merge.
+                Dim hndListe As IntPtr = grdListe.Handle
                 mdsListe.Merge(ds)
 
             End If
@@ -202,6 +203,8 @@ Partial Public Class frm_ReceteliUretimOnayli_MINEVAN
             ' Converting to Integer and back normalises the document number text, so "007" becomes
             ' "7". A non-numeric label would throw here.
             EvrakHareketleri(5, 2, lblTxtIsEmri.Text, CStr(CType(lblTxtEvrakNo.Text, Integer)), lblTxtEvrakSeri.Text, "")
+
+            TabControl1.SelectedIndex = 1
 
         Else
             ' A Nothing result resets the form. This differs from UrunGirisGetir, which resets

@@ -143,14 +143,14 @@ Public Class frm_UretimOnayli
             Me.pnlEvrakNo.Visible = True
             btnSakla.Enabled = True
             btnYazdir.Enabled = True
-            ' The lines tab is shown before the merge: a grid that has not been shown yet (no window
-            ' handle) under Mono misses the merge's reset and keeps drawing its old row count.
-            TabControl1.SelectedIndex = 1
             If mdsGetir.Tables(0).Rows.Count > 0 Then
                 ' The server table is renamed so that Merge fills the existing STOKHAR table
                 ' instead of adding a second table. Rows whose key already exists are updated in
                 ' place.
                 mdsGetir.Tables(0).TableName = "STOKHAR"
+                ' Mono's DataGrid takes the merged rows only once it has a window handle, which a grid on a
+                ' tab not shown yet lacks; the handle is made here, before the merge.
+                Dim hndListe As IntPtr = grdListe.Handle
                 mdsListe.Merge(mdsGetir)
             End If
             lblToplam.Text = ToplamMiktar()
@@ -168,6 +168,8 @@ Public Class frm_UretimOnayli
             End If
 
             EvrakHareketleri(5, 2, Me.lblTxtIsEmri.Text, CInt(Me.lblTxtEvrakNo.Text), Me.lblTxtEvrakSeri.Text, "")
+
+            TabControl1.SelectedIndex = 1
 
         Else
             Button_Yeni()
