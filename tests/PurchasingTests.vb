@@ -20,14 +20,6 @@ Public Class PurchasingTests
         Return Sorgu("SELECT l.item_code, l.qty, l.order_line_id FROM goods_receipt_lines l JOIN goods_receipts g ON g.id = l.receipt_id WHERE g.series = 'MK' AND g.doc_no = @N ORDER BY l.line_no", "@N", intNo)
     End Function
 
-    ' Quantities are to be typed: the order and receipt screens open with "Miktar otomatik eklensin" ticked and the
-    ' quantity panel hidden; Enter on the box (the keypad's toggle) unticks it and shows the panel.
-    Friend Shared Sub MiktarElle(ByVal frm As Form)
-        Assert.False(Kontrol(frm, "pnlMiktar").Visible)
-        Tus(Kontrol(frm, "chkMiktar"), Keys.Enter)
-        Assert.True(Kontrol(frm, "pnlMiktar").Visible)
-    End Sub
-
     ' A new supplier order: leaving the empty number box takes the next free number of the user's series SV.
     Private Function YeniSiparis(ByVal frmMain As frm_Main1, ByVal strCari As String) As Form
         Dim frm As Form = MenudenAc(frmMain, "VerilenSiparis")

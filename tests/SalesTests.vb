@@ -32,7 +32,7 @@ Public Class SalesTests
                                End Sub)
         Tikla(Kontrol(frm, "btnCari"))
         CType(Kontrol(frm, "TabControl1"), TabControl).SelectedIndex = 1
-        PurchasingTests.MiktarElle(frm)
+        MiktarElle(frm)
         Okut(Kontrol(frm, "txtBarkod"), "8690001000035")
         Okut(Kontrol(frm, "txtMiktar"), "12")
         Okut(Kontrol(frm, "txtBarkod"), "8690001000011NK2601")           ' lot item: barcode + batch
@@ -71,7 +71,7 @@ Public Class SalesTests
         Assert.Equal("ANKA KOZMETİK LTD. ŞTİ.", Kontrol(frm, "txtCariAdi").Text)
         Assert.Equal(0, CType(Kontrol(frm, "cmbDoviz"), ComboBox).SelectedIndex)
         CType(Kontrol(frm, "TabControl1"), TabControl).SelectedIndex = 1
-        PurchasingTests.MiktarElle(frm)
+        MiktarElle(frm)
         Okut(Kontrol(frm, "txtBarkod"), "8690002000041")                 ' ŞAMPUAN PAKET (4 pieces)
         Okut(Kontrol(frm, "txtMiktar"), "3")
         Assert.Equal(12.0, CDbl(SiparisSatirlari("SS").Rows(0)("qty")))
@@ -87,7 +87,7 @@ Public Class SalesTests
         Kontrol(frm, "txtEvrakSeri").Text = "SA"
         Modal("frm_SiparisListe2", Sub(f) Tikla(Kontrol(f, "btnSec")))    ' SA-1: 96 × 150.01.001, 48 × 150.02.001
         Tikla(Kontrol(frm, "btnEvrakNo"))
-        PurchasingTests.MiktarElle(frm)
+        MiktarElle(frm)
         Okut(Kontrol(frm, "txtBarkod"), "8690001000035")
         Tikla(Kontrol(frm, "btnSil"))
         Assert.Contains("150.02.001 silindi!", Mesajlar)

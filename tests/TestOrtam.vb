@@ -144,6 +144,14 @@ Public Module TestOrtam
         Application.DoEvents()
     End Sub
 
+    ' Quantities are to be typed: the order and receipt screens open with "Miktar otomatik eklensin" ticked and the
+    ' quantity panel hidden; Enter on the box (the keypad's toggle) unticks it and shows the panel.
+    Public Sub MiktarElle(ByVal frm As Form)
+        Assert.False(Kontrol(frm, "pnlMiktar").Visible)
+        Tus(Kontrol(frm, "chkMiktar"), Keys.Enter)
+        Assert.True(Kontrol(frm, "pnlMiktar").Visible)
+    End Sub
+
     ''' <summary>Types the text into the box and presses Enter, as the barcode scanner does.</summary>
     Public Sub Okut(ByVal ctl As Control, ByVal strMetin As String)
         ctl.Text = strMetin

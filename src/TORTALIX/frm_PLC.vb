@@ -20,6 +20,7 @@ Public Class frm_PLC
         Call Temizle()
     End Sub
     Private Sub Temizle()
+        ' Set twice: a data-bound combo keeps its item after the first -1 and is cleared by the second.
         Me.cmbMakine.SelectedIndex = -1
         Me.cmbMakine.SelectedIndex = -1
         Me.txtIsemri.Text = ""
