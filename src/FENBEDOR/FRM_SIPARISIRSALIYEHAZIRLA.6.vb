@@ -11,6 +11,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirla
     End Enum
 
     Private Function KayitKontrol() As Boolean
+        blnIlkKontrol = True
         If txtSipCariKodu.Text = "" Then
             MsgBox("Sipariş cari kaydı okunamadı!", MsgBoxStyle.Exclamation, "UYARI")
             TabControl1.SelectedIndex = 0
@@ -42,7 +43,6 @@ Partial Public Class frm_SiparisIrsaliyeHazirla
             blnIlkKontrol = False
         End If
 
-        blnIlkKontrol = True
         Return blnIlkKontrol
     End Function
 
