@@ -528,7 +528,10 @@ Public Class frm_DepoSevk
         mblnNeden = False
         dtpTarih.Enabled = pblnParamSevkTarihEnabled
         Dim dtServerTarihi As DateTime = ServerTarihi()
-        If dtServerTarihi = Nothing Then Close()
+        If dtServerTarihi = Nothing Then
+            Close()
+            Exit Sub
+        End If
         dtServerTarihi = dtServerTarihi.Date
         lblDurum.Text = "Yeni Fiş"
 
@@ -814,8 +817,8 @@ Public Class frm_DepoSevk
             If vbResult = MsgBoxResult.Yes Then
                 If Button_EvrakSakla() Then
                     Close()
-                    Exit Sub
                 End If
+                Exit Sub
             End If
         End If
 
@@ -839,6 +842,10 @@ Public Class frm_DepoSevk
         Try
             'Minarkod kontrolü yapýlýyor
             If mstrStokKodu = "" Then Exit Sub
+            If mblnStokPartiLotTakip Then
+                mstrPartiKodu = txtParti.Text
+                mintLotNo = CInt(txtLot.Text)
+            End If
             'Liste içinde bu kayýt varmý for i diye döngü kullanma yerine "Contains"kullandým. 
             Dim objKeys(2) As Object
             objKeys(0) = txtBarkod.Text
@@ -852,9 +859,13 @@ Public Class frm_DepoSevk
                 mintSatirNo = CInt(dr("SATIR NO"))
                 mdblStokMiktar = CType(mdblStokMiktar + dr("MIKTAR"), Double)
             Else
-                ' A new row gets the current row count as its number. With rows 0 to 2 listed, the
-                ' new row is 3.
-                mintSatirNo = mdsListe.Tables(0).Rows.Count
+                ' A new row gets one more than the highest listed row number. With rows 0 and 2
+                ' listed, the new row is 3.
+                mintSatirNo = 0
+                Dim drSatir As DataRow
+                For Each drSatir In mdsListe.Tables(0).Rows
+                    If CInt(drSatir("SATIR NO")) >= mintSatirNo Then mintSatirNo = CInt(drSatir("SATIR NO")) + 1
+                Next
             End If
 
             If pnlNeden.Visible = True Then
@@ -1236,9 +1247,13 @@ Public Class frm_DepoSevk
             ObjParamFox(3) = pstrFirma
 
             Dim strRaporDosyasi As String = "rpt_DepoSevkEvrak.rpt"
-            ' The batch report is chosen from mblnStokPartiLotTakip as it stands when Yazdır is
-            ' pressed.
-            If mblnStokPartiLotTakip Then
+            ' The batch report is chosen when any listed row carries a batch code or a lot number.
+            Dim blnPartili As Boolean = False
+            Dim drSatir As DataRow
+            For Each drSatir In mdsListe.Tables(0).Rows
+                If drSatir("PARTI KODU").ToString <> "" OrElse (drSatir("LOT NO").ToString <> "" AndAlso drSatir("LOT NO").ToString <> "0") Then blnPartili = True
+            Next
+            If blnPartili Then
                 strRaporDosyasi = "rpt_DepoSevkEvrakPartili.rpt"
             End If
             If RaporCrystal_2(strRaporDosyasi, strParamFox, _
@@ -1511,7 +1526,7 @@ Public Class frm_DepoSevk
                 For intSayac = 0 To ds.Tables(0).Rows.Count - 1
                     Dim dr As DataRow
                     dr = ds.Tables(0).Rows(intSayac)
-                    htTalep.Add(dr("BARKOD"), dr("BARKOD"))
+                    htTalep(dr("BARKOD")) = dr("BARKOD")
                 Next
                 ' A depot outside the lists loaded for this user leaves its combo at -1, and the
                 ' whole form is reset.
