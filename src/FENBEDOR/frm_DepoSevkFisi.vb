@@ -255,6 +255,7 @@ Public Class frm_DepoSevkFisi
         ' An unset date from ServerTarihi closes the form.
         If xTarih = Nothing Then
             Me.Close()
+            Exit Sub
         Else
             xTarih = xTarih.Date
         End If
@@ -657,16 +658,17 @@ Public Class frm_DepoSevkFisi
     End Sub
 
     ''' <summary>
-    ''' Yes with a successful save closes at once. A failed save or No falls through to delete the
-    ''' temporary slip, and a failed delete keeps the form open. F3 takes the same path.
+    ''' Yes closes only after a successful save, and a failed save keeps the form open. No falls
+    ''' through to delete the temporary slip, and a failed delete keeps the form open. F3 takes the
+    ''' same path.
     ''' </summary>
     Private Sub Button_Cikis()
         If mblnDegisiklikVar = True Then
             If MsgBox("Evrak kaydedilsin mi?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Çıkış") = MsgBoxResult.Yes Then
                 If Button_EvrakSakla() = True Then
                     Me.Close()
-                    Exit Sub
                 End If
+                Exit Sub
             End If
         End If
         If EvrakSilTemp() = False Then Exit Sub
@@ -681,6 +683,10 @@ Public Class frm_DepoSevkFisi
         Try
             ' An empty stock code means the last barcode lookup failed or was cleared.
             If mstrStokKodu = "" Then Exit Sub
+            If mblnStokPartiLotTakip = True Then
+                mstrPartiKodu = txtParti.Text
+                mintLotNo = Convert.ToInt32(txtLot.Text)
+            End If
             Dim objKey(2) As Object
             objKey(0) = txtBarkod.Text
             objKey(1) = mstrPartiKodu
@@ -695,9 +701,12 @@ Public Class frm_DepoSevkFisi
                 mintSatirNo = dr("SATIR NO")
                 mdblStokMiktar += dr("MIKTAR")
             Else
-                ' A new line is numbered by the current row count, e.g. with three rows the new
-                ' line gets 3.
-                mintSatirNo = mdsListe.Tables(0).Rows.Count
+                ' A new line is numbered one past the highest row number in use, e.g. with rows
+                ' 0 and 2 the new line gets 3.
+                mintSatirNo = 0
+                For Each drSatir As DataRow In mdsListe.Tables(0).Rows
+                    If CInt(drSatir("SATIR NO")) >= mintSatirNo Then mintSatirNo = CInt(drSatir("SATIR NO")) + 1
+                Next
             End If
 
             Dim ds As DataSet
@@ -1156,7 +1165,7 @@ Public Class frm_DepoSevkFisi
             strSQLDegerleri &= "|FIRMAADI"
             objSQLParamValue(3) = pstrFirma
             Dim strRapor As String = "rpt_DepoSevkOnay.rpt"
-            If mblnStokPartiLotTakip = True Then
+            If pblnPartiLotTakip = True Then
                 strRapor = "rpt_DepoSevkOnayPartili.rpt"
             End If
             If RaporCrystal_2(strRapor, strSQLDegerleri, pstrParamCurrentPrinter, 1, objSQLParamValue) = False Then
@@ -1167,7 +1176,7 @@ Public Class frm_DepoSevkFisi
             ' A second copy goes to the target depot's own printer when its YAZICI value is set.
             If dsDepoOnay.Tables(0).Rows(dsIndx)("YAZICI") <> "" Then
                 strRapor = "rpt_DepoSevkEvrak.rpt"
-                If mblnStokPartiLotTakip = True Then
+                If pblnPartiLotTakip = True Then
                     strRapor = "rpt_DepoSevkEvrakPartili.rpt"
                 End If
                 If RaporCrystal_2(strRapor, strSQLDegerleri, dsDepoOnay.Tables(0).Rows(dsIndx)("YAZICI"), 1, objSQLParamValue) = False Then
