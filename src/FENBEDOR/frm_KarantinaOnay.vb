@@ -324,6 +324,7 @@ Public Class frm_KarantinaOnay
         'hata olmussa form kapatilir
         If dteSunucu = Date.MinValue Then
             Me.Close()
+            Exit Sub
         Else
             dteSunucu = dteSunucu.Date
         End If
@@ -794,6 +795,11 @@ Public Class frm_KarantinaOnay
 
             Dim drFind As DataRow
 
+            If mblnStokPartiLotTakip Then
+                mstrPartiKodu = txtParti.Text
+                mintLotNo = CType(txtLot.Text, Integer)
+            End If
+
             Dim objFindTemp(2) As Object
             objFindTemp(0) = txtBarkod.Text
             objFindTemp(1) = mstrPartiKodu
@@ -808,9 +814,14 @@ Public Class frm_KarantinaOnay
                 'miktar eklenecek
                 mdblStokMiktar = mdblStokMiktar + drFind.Item("MIKTAR")
             Else
-                ' A new row takes the current row count as its line number, so the third row added
-                ' gets 2.
-                mintSatirNo = (mdsListe.Tables(0).Rows.Count)
+                ' A new row takes one more than the highest line number in the list, or 0 when the
+                ' list is empty.
+                Dim objMaxSatir As Object = mdsListe.Tables(0).Compute("MAX([SATIR NO])", "")
+                If objMaxSatir Is DBNull.Value Then
+                    mintSatirNo = 0
+                Else
+                    mintSatirNo = CType(objMaxSatir, Integer) + 1
+                End If
             End If
 
             'sevk nedeni alinacak
@@ -1179,7 +1190,7 @@ Public Class frm_KarantinaOnay
                     drinsert("@GNURT4") = 0
                     drinsert("@GNURT5") = 0
                     drinsert("@CARICINS") = 0
-                    drinsert("@DEPOSEVKNEDEN") = mstrNeden
+                    drinsert("@DEPOSEVKNEDEN") = mdsListe.Tables(0).Rows(i)("NEDEN")
 
                     .Rows.Add(drinsert)
                 End With
@@ -1373,7 +1384,7 @@ Public Class frm_KarantinaOnay
             oPrmtrler(3) = pstrFirma
 
             Dim strRpt As String = "rpt_DepoSevkOnay.rpt"
-            If mblnStokPartiLotTakip = True Then
+            If pblnPartiLotTakip = True Then
                 strRpt = "rpt_DepoSevkOnayPartili.rpt"
             End If
 
@@ -1386,12 +1397,12 @@ Public Class frm_KarantinaOnay
 
             If TeslimAlinacak() Then
                 strRpt = "rpt_DepoSevkEvrak.rpt"
-                If mblnStokPartiLotTakip = True Then
+                If pblnPartiLotTakip = True Then
                     strRpt = "rpt_DepoSevkEvrakPartili.rpt"
                 End If
 
                 If RaporCrystal_2(strRpt, strparam, pstrParamCurrentPrinter, 2, oPrmtrler) = False Then
-                    Call EvrakHareketleri(1, 7, txtEvrakNo.Text, 0, "", "")
+                    Call EvrakHareketleri(1, 7, txtEvrakBarkod.Text, 0, "", "")
                     Cursor.Current = Cursors.Default
                     Exit Sub
                 End If
