@@ -36,6 +36,7 @@ Public Class frm_Main1
 
             MenuListe()
         End If
+        Giris.Dispose()
 
         Dim strFirma As String = pstrFirma
         ' The company name is cut to 5 characters, so "ABCDEFG" shows as "ABCDE..". This also runs
@@ -175,6 +176,7 @@ Public Class frm_Main1
 
             MenuListe()
         End If
+        fGiris.Dispose()
 
         Cursor.Current = Cursors.Default
     End Sub
@@ -251,9 +253,27 @@ Public Class frm_Main1
         pnlParent.Controls.Add(pnlChild)
     End Sub
 
+    Private Sub MenuKontrolTemizle(ByVal ctl As Control)
+        Dim i As Integer
+        For i = ctl.Controls.Count - 1 To 0 Step -1
+            MenuKontrolTemizle(ctl.Controls(i))
+        Next
+        If TypeOf ctl Is Button Then
+            Dim fnt As Font = ctl.Font
+            ctl.Dispose()
+            fnt.Dispose()
+        Else
+            ctl.Dispose()
+        End If
+    End Sub
+
     Private Sub MenuListe()
         frmStatusMessage.Show("Menüler oluşturuluyor...")
 
+        Dim intEski As Integer
+        For intEski = pnlMenu.Controls.Count - 1 To 0 Step -1
+            MenuKontrolTemizle(pnlMenu.Controls(intEski))
+        Next
         pnlMenu.Controls.Clear()
 
         Dim Sonuc As Boolean = True
@@ -296,7 +316,7 @@ Public Class frm_Main1
                         ' first group row, pnlAnaMenu is the placeholder panel and was never added
                         ' to pnlMenu.
                         If pnlTemp.Controls.Count = 0 Then
-                            pnlMenu.Controls.Remove(pnlAnaMenu)
+                            MenuKontrolTemizle(pnlAnaMenu)
                         End If
 
                         pnlAnaMenu = New Panel
@@ -325,7 +345,7 @@ Public Class frm_Main1
                 ' The last group gets the same empty check, because no later header row triggers
                 ' it.
                 If pnlTemp.Controls.Count = 0 Then
-                    pnlMenu.Controls.Remove(pnlAnaMenu)
+                    MenuKontrolTemizle(pnlAnaMenu)
                 End If
 
                 ' A non-null result ends the loop after one pass.
@@ -337,11 +357,14 @@ Public Class frm_Main1
                 ' recursively. Cancelling leaves pnlMenu empty.
                 Dim giris As New frm_Giris
                 If giris.ShowDialog() = DialogResult.OK Then
+                    giris.Dispose()
                     MenuListe()
 
                     lblKullanici.Text = String.Format("Kullanıcı : {0}", pstrUserName)
                     Exit Sub
                 Else
+                    giris.Dispose()
+                    frmStatusMessage.Hide()
                     Exit Sub
                 End If
             End If

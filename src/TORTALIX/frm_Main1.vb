@@ -455,7 +455,7 @@ Public Class frm_Main1
                     If ds.Tables(0).Rows(kk)("MENUSIRA") = 0 Then
                         'Önceki menünün Childı yoksa kaldırılıyor.
                         If childPnl.Controls.Count = 0 Then
-                            pnlMenu.Controls.Remove(rootPnl)
+                            KontrolBirak(rootPnl)
                         End If
                         'Yeniden yeni bir pnlParent Oluştur.
                         rootPnl = New Panel()
@@ -478,7 +478,7 @@ Public Class frm_Main1
                 Next
 
                 If childPnl.Controls.Count = 0 Then
-                    pnlMenu.Controls.Remove(rootPnl)
+                    KontrolBirak(rootPnl)
                 End If
 
                 ' Both branches clear blnContiniu, so the loop body runs only once.
