@@ -90,6 +90,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirla
         ' A zero Date means no server date was obtained; the form is closed.
         If dteSysOrtak = #12:00:00 AM# Then
             Close()
+            Exit Sub
         Else
             dteSysOrtak = CType(dteSysOrtak.Date, Date)
         End If
@@ -297,7 +298,9 @@ Partial Public Class frm_SiparisIrsaliyeHazirla
             farkFrm.dsListe = dsFark
 
             ' Only OK reloads the order; any other result leaves the screen as it is.
-            If farkFrm.ShowDialog() = DialogResult.OK Then
+            Dim dlgSonuc As DialogResult = farkFrm.ShowDialog()
+            farkFrm.Dispose()
+            If dlgSonuc = DialogResult.OK Then
                 Temizle()
                 BarkoddanSiparisGetir()
                 Return 3
