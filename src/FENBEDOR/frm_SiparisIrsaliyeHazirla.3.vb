@@ -303,9 +303,10 @@ Partial Public Class frm_SiparisIrsaliyeHazirla
             End Try
             ' The entered amount is converted through the selected unit and rounded to 2 decimals.
             ' An amount that comes to 0 is logged and the barcode cleared instead of being saved.
+            Dim dblGirilenMiktar As Double = dblTmpMiktar
             dblTmpMiktar = FormatNumber(MiktarHesapla(strStokKodu, cmbBirim.SelectedValue, dblTmpMiktar), 2)
             If dblTmpMiktar = 0 Then
-                RaporEkle(strStokKodu, Convert.ToDouble(txtMiktar.Text), txtBarkod.Text, "Miktar sıfır hesaplandı!", "Ekle")
+                RaporEkle(strStokKodu, dblGirilenMiktar, txtBarkod.Text, "Miktar sıfır hesaplandı!", "Ekle")
                 Cursor.Current = Cursors.Default
                 BarkodTemizle() : Exit Sub
             End If
@@ -420,7 +421,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirla
             If ListedeVarYok() = True Then
                 ' In automatic mode a matching scan is added at once, without pressing Ekle.
                 If blnMiktarOtomatik Then
-                    ListeyeEkle()
+                    Button_Ekle()
                 End If
             End If
         End If
