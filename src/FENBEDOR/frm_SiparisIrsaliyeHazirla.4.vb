@@ -167,6 +167,10 @@ CikisYap:
 
             Next
 
+            ' ListedenCikar converts from the unit in cmbBirim, so the base-unit sum is expressed
+            ' in that unit first.
+            dblMiktar = dblMiktar / MiktarHesapla(strStokKodu, Me.cmbBirim.SelectedValue, 1)
+
             If ListedeVarYok() = True Then
                 ListedenCikar(dblMiktar)
             End If
