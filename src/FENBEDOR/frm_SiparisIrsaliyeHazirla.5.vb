@@ -137,13 +137,12 @@ Partial Public Class frm_SiparisIrsaliyeHazirla
 
 #Region "STOK HAREKETLERİ"
 	Private Function StokHarHazirlik(ByVal i As Integer, ByVal dblIrsaliyeMiktar As Double, ByVal dblSipTeslimMiktar As Double) As Boolean
+		Dim strStokKodu As String = ""
 		Try
 			' Both tables are cleared so each call sends exactly one stock row and one
 			' delivered-quantity row for list line i.
 			dsStokHar.Tables(0).Rows.Clear()
 			dsSip.Tables(0).Rows.Clear()
-
-			Dim strStokKodu As String = ""
 
 			With dsListe.Tables(0).Rows(i)
 				strStokKodu = .Item("STOK KODU")
