@@ -81,6 +81,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirla2
         ' date read closes the form.
         If dtmSistemTarihi = Nothing Then
             Me.Close()
+            Exit Sub
         Else
             ' Drops the time part so the pickers hold only the day.
             dtmSistemTarihi = dtmSistemTarihi.Date
@@ -270,7 +271,9 @@ Partial Public Class frm_SiparisIrsaliyeHazirla2
 
             ' OK means the user resolved the differences, so the screen is cleared and the order
             ' is read again. Any other result stops.
-            If frmFark.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            Dim dlgSonuc As DialogResult = frmFark.ShowDialog()
+            frmFark.Dispose()
+            If dlgSonuc = Windows.Forms.DialogResult.OK Then
                 Call Temizle()
                 Call BarkoddanSiparisGetir()
                 Return 3
