@@ -52,6 +52,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirla2
                 Exit Sub
 
             Case 3
+                Cursor.Current = Cursors.Default
                 Exit Sub
         End Select
 
@@ -173,10 +174,10 @@ Partial Public Class frm_SiparisIrsaliyeHazirla2
         Else
             TabControl1.SelectedIndex = 2
             BarkodTemizle()
-            pnlListeyeEkle.Enabled = True
-            pnlIslemler.Visible = True
-            pnlMiktar.Visible = True
-            pnlBarkod.Visible = True
+            pnlListeyeEkle.Enabled = Not blnSiparisKapandi
+            pnlIslemler.Visible = Not blnSiparisKapandi
+            pnlMiktar.Visible = Not blnSiparisKapandi
+            pnlBarkod.Visible = Not blnSiparisKapandi
             btnYazdir.Enabled = True
             pnlSipBarkod.Enabled = False
         End If
@@ -485,7 +486,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirla2
 
             ' In manual mode the row is only prepared. Adding waits for btnEkle.
             If blnMiktarOtomatik And blnListeyeEkle Then
-                ListeyeEkle()
+                Button_Ekle()
             Else
                 Exit Sub
             End If
@@ -572,7 +573,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirla2
             End Try
 
             If dblMiktar = 0 Then
-                RaporEkle(strStokKodu, Convert.ToDouble(txtMiktar.Text), txtBarkod.Text, "Miktar sıfır hesaplandı!", "Ekle")
+                RaporEkle(strStokKodu, dblMiktar, txtBarkod.Text, "Miktar sıfır hesaplandı!", "Ekle")
 
                 Cursor.Current = Cursors.Default
 
