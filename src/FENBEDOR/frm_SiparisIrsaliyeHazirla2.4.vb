@@ -64,12 +64,14 @@ Partial Public Class frm_SiparisIrsaliyeHazirla2
         If pbytParamSipOkutma = 0 Or pbytParamSipOkutma = 2 Then
             Try
                 If intPAKETBirimPntr <> 0 Then
-                    ' If the conversion throws, the PAKET amount adds nothing and the total keeps
-                    ' what was summed so far. The same holds for KOLI below.
+                    ' If the conversion throws, the removal stops and nothing is saved. The same
+                    ' holds for KOLI below.
                     dblMiktar = dblMiktar + MiktarHesapla2(strStokKodu, intPAKETBirimPntr, dr.Item("PAKET"), 1)
                 End If
             Catch ex As Exception
-
+                Cursor.Current = Cursors.Default
+                MsgBox("Hata! Blok:Button_Sil" & vbNewLine & "Mesaj:" & ex.Message, 16, "HATA")
+                Exit Sub
             End Try
         End If
 
@@ -79,7 +81,9 @@ Partial Public Class frm_SiparisIrsaliyeHazirla2
                     dblMiktar = dblMiktar + MiktarHesapla2(strStokKodu, intKOLIBirimPntr, dr.Item("KOLI"), 1)
                 End If
             Catch ex As Exception
-
+                Cursor.Current = Cursors.Default
+                MsgBox("Hata! Blok:Button_Sil" & vbNewLine & "Mesaj:" & ex.Message, 16, "HATA")
+                Exit Sub
             End Try
         End If
 
