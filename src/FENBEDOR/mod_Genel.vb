@@ -222,7 +222,7 @@ Module mod_Genel
                 Else
                     sComString = sNewNum.Substring(iCom)
                     If sComString.Length < bytDecimalNo + 1 Then
-                        sComString = sComString & "0"
+                        sComString = sComString.PadRight(bytDecimalNo + 1, "0"c)
                     End If
                     If sComString.Length > bytDecimalNo + 1 Then
                         sComString = sComString.Substring(0, bytDecimalNo + 1)
@@ -244,10 +244,6 @@ Module mod_Genel
             End If
 
         End While
-
-        If sNewNum.Length > 6 Then
-            sNewNum = sNewNum.Substring(0, 6)
-        End If
 
         Dim inx As Integer
         For inx = 0 To Int((sNewNum.Length - (1 + inx)) / 3) - 1
@@ -554,9 +550,9 @@ Module mod_Genel
             strParam = ""
             strParam = "@NO"
             objParam(0) = pintUserNo
-            strParam &= "@FIRMA"
+            strParam &= "|@FIRMA"
             objParam(1) = pstrDb.Split("_").GetValue(1)
-            strParam &= "@PASIF"
+            strParam &= "|@PASIF"
             objParam(2) = bytAktifPAsif
             ds = WebServisIslem(1, "sp_EB_KullaniciFirmaGuncelle", strParam, objParam)
         Catch ex As Exception
