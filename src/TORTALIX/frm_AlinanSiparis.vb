@@ -214,8 +214,8 @@ Public Class frm_AlinanSiparis
 
         strSQL &= "|@CINS"
         ' Series EBI sends cins 3 and every other series sends 0. TeslimatKontrol,
-        ' Button_SatirSil, Button_EvrakSil, SiparisMailHazirla, Sakla and Button_EvrakNo repeat
-        ' the same rule, so they must stay in step.
+        ' Button_SatirSil, Button_EvrakSil, SiparisMailHazirla, Sakla, EvrakGetir, Button_Yazdir
+        ' and Button_EvrakNo repeat the same rule, so they must stay in step.
         If objPrm(0) = "EBI" Then
             objPrm(2) = 3
         Else
@@ -330,6 +330,7 @@ Public Class frm_AlinanSiparis
         dteSistemTarihi = ServerTarihi()
         If dteSistemTarihi = Nothing Then
             Me.Close()
+            Exit Sub
         Else
             ' Only the date part is kept, so the saved line date carries no time.
             dteSistemTarihi = dteSistemTarihi.Date
@@ -355,6 +356,7 @@ Public Class frm_AlinanSiparis
         If pstrParamSipCari <> "" Then
             Dim strDoviz As String = Me.cmbDoviz.SelectedValue
             If CariAdiGetir(Me.txtCariKodu.Text.Trim, 0, Me.txtCariAdi.Text, strDoviz, Me.intCariOpNo) = False Then
+                strCariKodu = ""
                 Me.txtCariAdi.Text = ""
                 Me.txtCariKodu.Text = ""
                 Me.cmbDoviz.SelectedIndex = -1
@@ -933,7 +935,7 @@ Public Class frm_AlinanSiparis
 
                 Me.lblToplam.Text = ToplamMiktar()
 
-                If dsListe.Tables(0).Rows.Count = 0 Then
+                If dsListe.Tables(0).Rows.Count = 1 And blnListedeVar = False Then
                     EvrakHareketleri(4, 0, "", intEvrakSiraNo, Me.txtEvrakSeri.Text.Trim, "")
                 End If
             Else
@@ -1011,7 +1013,7 @@ Public Class frm_AlinanSiparis
                 MsgBox("Hata! İşlem iptal edildi." & vbNewLine & _
                        "Blok:Sil", MsgBoxStyle.Critical + MsgBoxStyle.OKOnly, "HATA")
             Else
-                dsListe.Tables(0).Rows.Find(dr.Item("BARKOD")).Delete()
+                dsListe.Tables(0).Rows.Remove(dsListe.Tables(0).Rows.Find(dr.Item("BARKOD")))
                 dr = Nothing
 
                 If grdListe.CurrentRowIndex >= 0 Then grdListe.UnSelect(grdListe.CurrentRowIndex)
@@ -1202,7 +1204,11 @@ Public Class frm_AlinanSiparis
             strSQL &= "|@TIP"
             objPrm(2) = 0
             strSQL &= "|@CINS"
-            objPrm(3) = 0
+            If objPrm(0) = "EBI" Then
+                objPrm(3) = 3
+            Else
+                objPrm(3) = 0
+            End If
         Catch exp As Exception
             Temizle()
         End Try
@@ -1279,6 +1285,7 @@ Public Class frm_AlinanSiparis
             Cursor.Current = System.Windows.Forms.Cursors.Default
             MsgBox("Hata! Blok:EvrakGetir" & vbNewLine & _
                    "Mesaj:Sorgu hatası", 64, "BİLGİ")
+            Call DatasetTabloHazirla()
             Temizle()
         End If
     End Sub
@@ -1324,7 +1331,7 @@ Public Class frm_AlinanSiparis
             objPrm(4) = 0
 
             strSQL &= "|@CINS"
-            objPrm(5) = 0
+            objPrm(5) = IIf(Me.txtEvrakSeri.Text.Trim = "EBI", 3, 0)
 
             ' Failed and successful prints log different movement codes, and the exception path
             ' also logs the failure code.
@@ -1547,6 +1554,7 @@ Public Class frm_AlinanSiparis
         ' Unticking the box raises CheckedChanged with automatic quantity off, which keeps the
         ' quantity and action panels visible.
         Me.chkMiktar.Checked = False
+        Call BarkodOkundu()
         Me.txtMiktar.Focus()
         Cursor.Current = System.Windows.Forms.Cursors.Default
     End Sub
