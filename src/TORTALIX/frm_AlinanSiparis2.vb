@@ -229,6 +229,7 @@ Public Class frm_AlinanSiparis2
         Dim dteEvrakTarihi As Date = ServerTarihi()
         If dteEvrakTarihi = Nothing Then
             Me.Close()
+            Exit Sub
         Else
             dteEvrakTarihi = dteEvrakTarihi.Date
         End If
@@ -261,6 +262,7 @@ Public Class frm_AlinanSiparis2
             If blnResult Then cmbDoviz.SelectedValue = CInt(strDoviz)
             txtCariAdi.Text = strCariAdi
             If Not blnResult Then
+                mstrCariKodu = ""
                 txtCariAdi.Text = ""
                 txtCariKodu.Text = ""
                 cmbDoviz.SelectedIndex = -1
@@ -279,7 +281,6 @@ Public Class frm_AlinanSiparis2
 
         TabControl1.SelectedIndex = 0
 
-        ' dsListe can be Nothing here, after EvrakGetir gets no result from the server.
         If Not dsListe Is Nothing Then dsListe.Tables(0).Rows.Clear()
         BarkodTemizle()
         txtEvrakSeri.Focus()
@@ -633,7 +634,7 @@ Public Class frm_AlinanSiparis2
                 End If
                 lblToplam.Text = ToplamMiktar()
 
-                If dsListe.Tables(0).Rows.Count = 0 Then EvrakHareketleri(4, 0, "", CStr(mintEvrakSiraNo), txtEvrakSeri.Text.Trim, "")
+                If Not blnListedeVar AndAlso dsListe.Tables(0).Rows.Count = 1 Then EvrakHareketleri(4, 0, "", CStr(mintEvrakSiraNo), txtEvrakSeri.Text.Trim, "")
 
             Else
                 MsgBox("Hata! İşlem iptal edildi." & ControlChars.NewLine _
@@ -704,7 +705,7 @@ Public Class frm_AlinanSiparis2
 
                 ' The row is found again by its key rather than through dr. The success message
                 ' below still reads mstrStokKodu, so it must run before BarkodTemizle clears it.
-                dsListe.Tables(0).Rows.Find(objKey).Delete()
+                dsListe.Tables(0).Rows.Remove(dsListe.Tables(0).Rows.Find(objKey))
                 dr = Nothing
                 If grdListe.CurrentRowIndex >= 0 Then
                     grdListe.UnSelect(grdListe.CurrentRowIndex)
@@ -848,7 +849,7 @@ Public Class frm_AlinanSiparis2
             strParam = strParam & "|@TIP"
             objDegerler(2) = 0
             strParam = strParam & "|@CINS"
-            objDegerler(3) = 0
+            objDegerler(3) = CInt(IIf(txtEvrakSeri.Text.Trim = "EBI", 3, 0))
         Catch ex As Exception
             Temizle()
         End Try
@@ -917,6 +918,7 @@ Public Class frm_AlinanSiparis2
             Cursor.Current = Cursors.Default
             MsgBox("Hata! Blok:EvrakGetir" & ControlChars.NewLine _
                    & "Mesaj:Sorgu hatası", MsgBoxStyle.Information, "BİLGİ")
+            DatasetTabloHazirla()
             Temizle()
             Exit Sub
         End If
@@ -944,7 +946,7 @@ Public Class frm_AlinanSiparis2
             strParameter = strParameter & "|@TIP"
             objParamDegerler(4) = 0
             strParameter = strParameter & "|@CINS"
-            objParamDegerler(5) = 0
+            objParamDegerler(5) = CInt(IIf(txtEvrakSeri.Text.Trim = "EBI", 3, 0))
             Dim blnSonuc As Boolean = RaporCrystal_2("rpt_AlinanSiparisGrupluPL.rpt", strParameter, pstrParamCurrentPrinter, 1, objParamDegerler)
             If blnSonuc = False Then
                 ' Logs one event code when printing fails or throws, and a different one when it
