@@ -426,7 +426,12 @@ Public Class frm_CekiListesi
 
             ' This replaces the field, so the rows and view built in DatasetTabloHazirla are
             ' dropped and the grid is rebound below.
-            dsListe = WebServisIslem(0, "sp_EB_GR_FaturaPrgSiparistenCekiListesi_Sec", strParamName, ParamValue)
+            Dim dsYeniListe As DataSet = WebServisIslem(0, "sp_EB_GR_FaturaPrgSiparistenCekiListesi_Sec", strParamName, ParamValue)
+            If dsYeniListe Is Nothing Then
+                System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
+                Exit Sub
+            End If
+            dsListe = dsYeniListe
             ' Only for Koli does an empty list stop the load and keep the order tab showing. Other
             ' types open an empty list so rows can be added.
             If cmbTip.SelectedIndex = 1 AndAlso dsListe.Tables(0).Rows.Count = 0 Then
@@ -571,8 +576,8 @@ Public Class frm_CekiListesi
             End With
         Else
             ' When no box matches, the box entry is reset to the next free box number.
+            MsgBox(txtKoliBarkod.Text & " barkodlu koli bulunamadı!", MsgBoxStyle.Exclamation, "UYARI")
             Call Button_YeniKoli()
-            MsgBox(txtBarkod.Text & " barkodlu stok bulunamadı!", MsgBoxStyle.Exclamation, "UYARI")
         End If
     End Sub
 
@@ -761,7 +766,7 @@ Public Class frm_CekiListesi
             ' Only the first row at a box number gets a nonzero box count, so boxes shared by
             ' several products are counted once. Keep this in step with the same expression used
             ' for the local row.
-            Param(8) = IIf(cmbBirim.SelectedIndex = 1, IIf(intKoliIciBasla = 0, CInt(txtMiktar.Text), 0), IIf(intKoliIciBasla = 0, 1, 0))
+            Param(8) = IIf(cmbBirim.SelectedIndex = 1, IIf(intKoliIciBitir = 0, CInt(txtMiktar.Text), 0), IIf(intKoliIciBitir = 0, 1, 0))
 
             strParamName = strParamName & "|@BRUT"
             Param(9) = IIf(chkNetBrutGir.Checked, dBrutToplam, 0.0)
@@ -817,7 +822,7 @@ Public Class frm_CekiListesi
                         dr.Item("KOLISON") = IIf(cmbBirim.SelectedIndex = 1, CInt(txtKoliNo.Text) + CInt(txtMiktar.Text) - 1, CInt(txtKoliNo.Text))
                         dr.Item("KODU") = lblStokAdi.Text.Split("/").GetValue(0)
                         dr.Item("ADI") = lblStokAdi.Text.Split("/").GetValue(1)
-                        dr.Item("KACKOLI") = IIf(cmbBirim.SelectedIndex = 1, IIf(intKoliIciBasla = 0, CInt(txtMiktar.Text), 0), IIf(intKoliIciBasla = 0, 1, 0))
+                        dr.Item("KACKOLI") = IIf(cmbBirim.SelectedIndex = 1, IIf(intKoliIciBitir = 0, CInt(txtMiktar.Text), 0), IIf(intKoliIciBitir = 0, 1, 0))
                         dr.Item("MIKTAR") = IIf(cmbBirim.SelectedIndex = 1, CInt(txtMiktar.Text) * CInt(txtKatsayi.Text), CInt(txtMiktar.Text))
                         dr.Item("HERKOLI") = IIf(cmbBirim.SelectedIndex = 1, CInt(txtKatsayi.Text), CInt(txtMiktar.Text))
                         dr.Item("EN") = dEnToplam
