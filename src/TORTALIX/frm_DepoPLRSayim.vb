@@ -108,6 +108,7 @@ Public Class frm_DepoPLRSayim
         Dim dtcdate As Date = ServerTarihi()
         If dtcdate = Nothing Then
             Me.Close()
+            Exit Sub
         Else
             dtcdate = dtcdate.Date
         End If
@@ -935,7 +936,13 @@ stokbulunamadi:
         End If
 
         If mblnStokPartiLotTakip = True Then
-            Call StokPartiGetir()
+            If mstrPartiKodu = "" OrElse mstrPartiKodu <> txtParti.Text Then
+                Call StokPartiGetir()
+            End If
+            If mstrPartiKodu = "" Then
+                Cursor.Current = Cursors.Default
+                Exit Sub
+            End If
         Else
             mstrPartiKodu = ""
             mintLotNo = 0
@@ -1101,10 +1108,10 @@ stokbulunamadi:
             Call KullaniciParametreAl()
 
             Dim str As String = ""
-            Dim values(3) As Object
+            Dim values(2) As Object
             str &= "@EVRAKNO" : values(0) = CInt(lblTxtEvrakNo.Text)
-            str &= "|KULLANICI" : values(2) = pstrUserName
-            str &= "|FIRMAADI" : values(3) = pstrFirma
+            str &= "|KULLANICI" : values(1) = pstrUserName
+            str &= "|FIRMAADI" : values(2) = pstrFirma
 
             Dim TBtype As String = "rpt_RafSevkEvrak.rpt"
 
