@@ -147,8 +147,9 @@ Public Class frm_DepoPLRSayimGiris
                 Dim intEvraklarNo As Integer = frm.pintEvrakNo
                 If intEvraklarNo <> 0 Then
                     EvrakGetir(intEvraklarNo)
-                    ' Exit Sub still disposes the list form, and EvrakGetir has already reset the
-                    ' cursor.
+                    ' Exit Sub still disposes the list form, and the cursor is reset here because
+                    ' EvrakGetir can return without touching it.
+                    System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
                     Exit Sub
                 End If
             End If
