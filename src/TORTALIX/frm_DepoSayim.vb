@@ -64,11 +64,12 @@ Public Class frm_DepoSayim
         GridKolonHazirlaListe()
         GridKolonHazirlaSayimNo()
 
-        If ComboDepoDoldur() = False Then Me.Close()
+        If ComboDepoDoldur() = False Then Me.Close() : Exit Sub
 
         Dim dt As Date = ServerTarihi()
         If dt = Nothing Then
             Me.Close()
+            Exit Sub
         Else
             dt = dt
         End If
@@ -919,14 +920,17 @@ Public Class frm_DepoSayim
                         ' Marks every line of this user, depot, database and count number as
                         ' finished. ListeGetir then shows the count as completed and read-only.
                         Dim strCmd As String = Cmd_UpdateFlagCumlesi()
-                        Dim cmd As SqlCeCommand = New SqlCeCommand(strCmd, ssceconn)
-                        cmd.ExecuteNonQuery()
+                        Using cmd As SqlCeCommand = New SqlCeCommand(strCmd, ssceconn)
+                            cmd.ExecuteNonQuery()
+                        End Using
                     Catch exp2 As Exception
                     End Try
 
                     MsgBox(String.Format("{0} no'lu sayım kaydedildi.", intSayimNo), MsgBoxStyle.Information, "BİLGİ")
 
+                    Dim intBitenSayimNo As Integer = intSayimNo
                     SayimNoGetir()
+                    intSayimNo = intBitenSayimNo
                     ListeGetir()
                 Else
                     Cursor.Current = Cursors.Default
