@@ -74,9 +74,9 @@ Public Class frm_DepoSayimPLR
         GridKolonHazirlaSayimNo()
 
         ' The form needs the depot list and the server date; without either it closes.
-        If Not ComboDepoDoldur() Then Me.Close()
+        If Not ComboDepoDoldur() Then Me.Close() : Exit Sub
 
-        If mod_Genel.ServerTarihi = Nothing Then Me.Close()
+        If mod_Genel.ServerTarihi = Nothing Then Me.Close() : Exit Sub
 
         Dim dTarih As Date = mod_Genel.ServerTarihi
         ' Month first, then day, year and time, without zero padding. It is taken once at load, so
@@ -949,12 +949,15 @@ Public Class frm_DepoSayimPLR
                     Try
                         If ssceconn.State = ConnectionState.Closed Then ssceconn.Open()
                         Dim strSqlCmd As String = Cmd_UpdateFlagCumlesi()
-                        Dim ssceCmd As New SqlCeCommand(strSqlCmd, ssceconn)
-                        ssceCmd.ExecuteNonQuery()
+                        Using ssceCmd As New SqlCeCommand(strSqlCmd, ssceconn)
+                            ssceCmd.ExecuteNonQuery()
+                        End Using
                     Catch ex As Exception
                     End Try
                     MsgBox(String.Format("{0} no'lu sayım kaydedildi.", mintSayimNo), MsgBoxStyle.Information, "BİLGİ")
+                    Dim intBitenSayimNo As Integer = mintSayimNo
                     SayimNoGetir()
+                    mintSayimNo = intBitenSayimNo
                     ListeGetir()
                 Else
                     System.Windows.Forms.Cursor.Current = Cursors.Default
@@ -972,6 +975,7 @@ Public Class frm_DepoSayimPLR
     Private Sub Button_YazdirSakla()
         If dsListe.Tables(0).Rows.Count = 0 Then Exit Sub
         System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
+        Dim blnSakla As Boolean = btnSakla.Enabled
         btnSakla.Enabled = False
         Dim strSonuc As String = SayimYazdirKaydet(dsListe)
         If Not strSonuc.StartsWith("Hata") Then
@@ -979,6 +983,7 @@ Public Class frm_DepoSayimPLR
                 Button_Yazdir2()
             Catch ex As Exception
             End Try
+            btnSakla.Enabled = blnSakla
         Else
             System.Windows.Forms.Cursor.Current = Cursors.Default
             MsgBox("Hata oluştu. İşlem iptal edildi!" & vbCrLf & strSonuc, MsgBoxStyle.Critical, "HATA")
