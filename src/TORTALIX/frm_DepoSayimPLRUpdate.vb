@@ -10,6 +10,7 @@ Public Class frm_DepoSayimPLRUpdate
     Dim dBit As DateTime
     Dim intStok As Integer
     Dim intLot As Integer
+    Dim blnIndirHata As Boolean
 
     Private Sub frm_DepoSayimPLRUpdate_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Timer1.Enabled = True
@@ -33,6 +34,8 @@ Public Class frm_DepoSayimPLRUpdate
                     pbVal += 1
                     pbProgress.Invoke(New EventHandler(AddressOf UpdateProgressValue))
                 Next
+            Else
+                Return False
             End If
             dBit = Now
             intStok = DateDiff(DateInterval.Minute, dBas, dBit)
@@ -64,6 +67,8 @@ Public Class frm_DepoSayimPLRUpdate
                     pbVal += 1
                     pbProgress.Invoke(New EventHandler(AddressOf UpdateProgressValue))
                 Next
+            Else
+                Return False
             End If
             dBit = Now
             intLot = DateDiff(DateInterval.Minute, dBas, dBit)
@@ -80,12 +85,14 @@ Public Class frm_DepoSayimPLRUpdate
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         Timer1.Enabled = False
         SqldenIndir()
+        If blnIndirHata Then Exit Sub
         Dim frm As New frm_DepoSayimPLR
         frm.Show()
         Me.Close()
     End Sub
 
     Private Sub SqldenIndir()
+        blnIndirHata = False
         ssceconn = New SqlCeConnection(mstrConnString)
         pblnStokIndir = Not StokTablosuDolu()
         If pblnStokIndir Then
@@ -93,7 +100,11 @@ Public Class frm_DepoSayimPLRUpdate
             Label2.Text = "0"
             Application.DoEvents()
             StokTablosuSil()
-            StokBarkodlariIndir()
+            If Not CBool(StokBarkodlariIndir()) Then
+                StokTablosuSil()
+                blnIndirHata = True
+                Exit Sub
+            End If
         End If
 
         pblnLotIndir = Not LotTablosuDolu()
@@ -102,7 +113,11 @@ Public Class frm_DepoSayimPLRUpdate
             Label2.Text = "0"
             Application.DoEvents()
             LotTablosuSil()
-            LotlariIndir()
+            If Not CBool(LotlariIndir()) Then
+                LotTablosuSil()
+                blnIndirHata = True
+                Exit Sub
+            End If
         End If
     End Sub
 
@@ -229,6 +244,7 @@ Public Class frm_DepoSayimPLRUpdate
 
     Private Sub btnSql_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         SqldenIndir()
+        If blnIndirHata Then Exit Sub
         Dim frm As New frm_DepoSayimPLR
         frm.Show()
         Me.Close()
@@ -254,6 +270,7 @@ Public Class frm_DepoSayimPLRUpdate
 
     Private Sub Button1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         SqldenIndir()
+        If blnIndirHata Then Exit Sub
         Dim frm As New frm_DepoSayimPLR
         frm.Show()
         Me.Close()
