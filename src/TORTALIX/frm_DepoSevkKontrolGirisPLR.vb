@@ -165,6 +165,7 @@ Public Class frm_DepoSevkKontrolGirisPLR
     Private Function TeslimAlinacak(ByVal intKaynakDepo As Integer, ByVal intHedefDepo As Integer) As Boolean
 
         Dim ds As DataSet = DepoOnayParametreler(intKaynakDepo, True)
+        If ds Is Nothing OrElse ds.Tables.Count = 0 OrElse ds.Tables(0).Rows.Count = 0 Then Return True
 
         Dim OtoSevkDepolariStr As String = ds.Tables(0).Rows(0).Item("OTOSEVKDEPOLARI").ToString
         Dim arrOtoSevkDepolari() As String = OtoSevkDepolariStr.Split(",")
