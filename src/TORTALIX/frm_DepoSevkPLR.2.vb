@@ -125,8 +125,7 @@ Partial Public Class frm_DepoSevkPLR
 
         If (txtBelgeNo.Text <> "") Then
             blnFormLoaded = True
-            EvrakGetir()
-            FormDurumu_EvrakGetir()
+            If (EvrakGetir() = True) Then FormDurumu_EvrakGetir()
 
         Else
             blnFormLoaded = True
@@ -175,7 +174,7 @@ Partial Public Class frm_DepoSevkPLR
         dtpTmp = ServerTarihi()
         ' A default Date from ServerTarihi means the server date could not be read. Otherwise only
         ' the date part is kept.
-        If (dtpTmp = CDate(Nothing)) Then Me.Close() Else dtpTmp = dtpTmp.Date
+        If (dtpTmp = CDate(Nothing)) Then Me.Close() : Exit Sub Else dtpTmp = dtpTmp.Date
 
         mblnNeden = False
         mblnDegisiklikVar = False
@@ -388,13 +387,13 @@ EvrakGetir_Err:
 
                 If (blnTeslimEdildi = True) Then
                     ' For these three source warehouses the check ignores parti and lot and passes
-                    ' mdblStokMiktar1 as both quantities. Other sources check by parti when the
+                    ' the line's MIKTAR1 as both quantities. Other sources check by parti when the
                     ' line has one.
                     If ((cmbKaynakDepo.SelectedValue = 19) Or (cmbKaynakDepo.SelectedValue = 54) Or (cmbKaynakDepo.SelectedValue = 20)) Then
 
                         '***************************************
                         'EVRAK SİLİNDİĞİNDE ÇIKACAK MİKTAR KADAR STOK VAR MI? KONTROL EDİYOR...
-                        If (DepodakiMiktarKontrol(True, False, mstrStokKodu, mstrStokAdi, cmbHedefDepo.SelectedValue, CDate(dtpTarih.Value.Date), CDate(dtpTarih.Value.Date), mdblStokMiktar1, mdblStokMiktar1) = True) Then
+                        If (DepodakiMiktarKontrol(True, False, CStr(.Item("STOK KODU")), CStr(.Item("STOK ADI")), cmbHedefDepo.SelectedValue, CDate(dtpTarih.Value.Date), CDate(dtpTarih.Value.Date), CDbl(.Item("MIKTAR1")), CDbl(.Item("MIKTAR1"))) = True) Then
                         Else
                             blnTmp = False
                             ' One failing line stops the whole delete before the service call.
@@ -406,7 +405,7 @@ EvrakGetir_Err:
 
                             '***************************************
                             'EVRAK SİLİNDİĞİNDE ÇIKACAK MİKTAR KADAR STOK VAR MI? KONTROL EDİYOR...
-                            If (DepodakiPartiliMiktarKontrol(True, False, mstrStokKodu, mstrStokAdi, cmbHedefDepo.SelectedValue, mstrPartiKodu, mintLotNo, CDate(dtpTarih.Value.Date), CDate(dtpTarih.Value.Date), mdblStokMiktar1, 0) = True) Then
+                            If (DepodakiPartiliMiktarKontrol(True, False, CStr(.Item("STOK KODU")), CStr(.Item("STOK ADI")), cmbHedefDepo.SelectedValue, CStr(.Item("PARTI KODU")), CInt(.Item("LOT NO")), CDate(dtpTarih.Value.Date), CDate(dtpTarih.Value.Date), CDbl(.Item("MIKTAR1")), 0) = True) Then
                             Else
                                 blnTmp = False
                                 GoTo EvrakSil_Hata
@@ -416,7 +415,7 @@ EvrakGetir_Err:
 
                             '***************************************
                             'EVRAK SİLİNDİĞİNDE ÇIKACAK MİKTAR KADAR STOK VAR MI? KONTROL EDİYOR...
-                            If (DepodakiMiktarKontrol(True, False, mstrStokKodu, mstrStokAdi, cmbHedefDepo.SelectedValue, CDate(dtpTarih.Value.Date), CDate(dtpTarih.Value.Date), mdblStokMiktar1, 0) = True) Then
+                            If (DepodakiMiktarKontrol(True, False, CStr(.Item("STOK KODU")), CStr(.Item("STOK ADI")), cmbHedefDepo.SelectedValue, CDate(dtpTarih.Value.Date), CDate(dtpTarih.Value.Date), CDbl(.Item("MIKTAR1")), 0) = True) Then
                             Else
                                 blnTmp = False
                                 GoTo EvrakSil_Hata
