@@ -92,6 +92,7 @@ Partial Public Class frm_DepoSevkPLR
 
                 End If
 
+                Cursor.Current = Cursors.Default
                 Return True
             Else
                 Cursor.Current = Cursors.Default
@@ -251,7 +252,10 @@ Partial Public Class frm_DepoSevkPLR
         End If
 
         If mblnStokPartiLotTakip = True Then
-            If StokPartiKontrol() = False Then Exit Sub
+            If StokPartiKontrol() = False Then
+                Cursor.Current = Cursors.Default
+                Exit Sub
+            End If
         End If
 
         If pblnRafTakibi And mblnRafTakip Then
