@@ -225,8 +225,8 @@ Partial Public Class frm_DepoSevkPLR
                 txtParti.Text = frmList.pstrParti
                 ' Text holds the selected party code and Tag holds its lot number.
                 txtParti.Tag = frmList.pintLot
-                NedenKontrol()
                 txtMiktar.Focus()
+                NedenKontrol()
             End If
         End Using
         Cursor.Current = Cursors.Default
