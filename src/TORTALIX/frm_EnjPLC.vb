@@ -47,6 +47,7 @@ Public Class frm_EnjPLC
     Private Sub btnUrunSil_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnUrunSil.Click
         txtUrunBarkod.Text = ""
         lblTxtUrun.Text = ""
+        lblTxtUrun.Tag = ""
     End Sub
 
     Private Sub btnPer1Sil_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnPer1Sil.Click
@@ -232,8 +233,8 @@ Public Class frm_EnjPLC
         End Try
 
         Try
-            strSonuc = ws.EndPLCVeriYaz(ar)
-        Catch ex As WebException
+            strSonuc = ws.EndPLCENJVeriYaz(ar)
+        Catch ex As Exception
             Cursor.Current = Cursors.Default
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "UYARI")
         End Try
