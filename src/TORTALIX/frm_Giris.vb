@@ -212,6 +212,7 @@ Public Class frm_Giris
                 Else
                     frmStatusMessage.Hide()
                     MsgBox("Firma bulunamadı!", MsgBoxStyle.Exclamation, "UYARI")
+                    Me.btnTamam.Enabled = True
                 End If
             Else
                 Me.btnTamam.Enabled = True
