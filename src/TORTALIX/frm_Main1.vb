@@ -422,7 +422,9 @@ Public Class frm_Main1
     Private Sub MenuListe()
 
         frmStatusMessage.Show("Menüler oluşturuluyor...")
-        pnlMenu.Controls.Clear()
+        While pnlMenu.Controls.Count > 0
+            KontrolBirak(pnlMenu.Controls(0))
+        End While
 
         Dim blnContiniu As Boolean = True
 
@@ -486,6 +488,7 @@ Public Class frm_Main1
 
             Else
                 blnContiniu = False
+                frmStatusMessage.Hide()
 
                 Using frm As New frm_Giris
                     frm.Owner = Me
@@ -495,8 +498,8 @@ Public Class frm_Main1
                     End If
                 End Using
 
-                ' Returns before frmStatusMessage.Hide, so the message is hidden only by a nested
-                ' call that completes.
+                ' The message is hidden before the sign-in dialog, and a nested call shows and
+                ' hides it again.
                 Exit Sub
 
             End If
@@ -504,6 +507,16 @@ Public Class frm_Main1
 
         frmStatusMessage.Hide()
 
+    End Sub
+
+    Private Sub KontrolBirak(ByVal ctl As Control)
+        While ctl.Controls.Count > 0
+            KontrolBirak(ctl.Controls(0))
+        End While
+        Dim fnt As Font = ctl.Font
+        Dim blnButton As Boolean = TypeOf ctl Is Button
+        ctl.Dispose()
+        If blnButton Then fnt.Dispose()
     End Sub
 #End Region
 
