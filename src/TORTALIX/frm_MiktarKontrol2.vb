@@ -217,7 +217,6 @@ Public Class frm_MiktarKontrol2
             strParamValue(4) = strAltGrupKodu
             strParamName += "|@USERNO"
             strParamValue(5) = mod_Genel.pintUserNo
-            strParamName += "|@EVRAKSERI"
             ' On False no message is shown; only the cursor is reset.
             If mod_Genel.RaporCrystal_2("rpt_StokDepoDurum.rpt", strParamName, mod_Genel.pstrParamCurrentPrinter, 1, strParamValue) = False Then
                 System.Windows.Forms.Cursor.Current = Cursors.Default
