@@ -87,6 +87,7 @@ Public Class frm_PLC
         End If
         txtIsemri.Text = ""
         lblTxtUrun.Text = ""
+        lblTxtUrun.Tag = ""
         txtIsemri.Focus()
     End Sub
 
@@ -178,10 +179,10 @@ Public Class frm_PLC
         End Try
 
         Try
-            ' On a WebException strSonuc stays empty, so IslemTamamlandi shows a warning and the
+            ' On any exception strSonuc stays empty, so IslemTamamlandi shows a warning and the
             ' form is not cleared.
             strSonuc = ws.EndPLCVeriYaz(ar)
-        Catch webex As System.Net.WebException
+        Catch webex As System.Exception
             System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
             MsgBox(webex.Message, MsgBoxStyle.Exclamation, "UYARI")
         End Try
