@@ -63,8 +63,7 @@ Public Class frm_RafSevk
 
         If lblTxtEvrakNo.Text <> "0" Then
             blnFormLoaded = True
-            EvrakGetir()
-            FormDurumu_EvrakGetir()
+            If EvrakGetir() = True Then FormDurumu_EvrakGetir()
         Else
             blnFormLoaded = True
         End If
@@ -97,6 +96,7 @@ Public Class frm_RafSevk
         ' server date was returned.
         If sTarih = Nothing Then
             Close()
+            Exit Sub
         Else
             sTarih = sTarih.Date
         End If
@@ -166,6 +166,8 @@ Public Class frm_RafSevk
                         With row
                             .Item("ID") = ds.Tables(0).Rows(k).Item("ID")
                             .Item("SEVK TIPI") = ds.Tables(0).Rows(k).Item("SEVK TIPI")
+                            .Item("GIRCIK") = IIf(CInt(ds.Tables(0).Rows(k).Item("SEVK TIPI")) <> 0, "Ç", "G")
+                            .Item("SATIR NO") = ds.Tables(0).Rows(k).Item("SATIR NO")
                             .Item("BARKOD") = ds.Tables(0).Rows(k).Item("BARKOD")
                             .Item("STOK KODU") = ds.Tables(0).Rows(k).Item("STOK KODU")
                             .Item("STOK ADI") = ds.Tables(0).Rows(k).Item("STOK ADI")
@@ -212,9 +214,9 @@ Public Class frm_RafSevk
                 CStr(.Item("STOK KODU")), _
                 CStr(.Item("STOK ADI")), _
                 CInt(cmbDepo.SelectedValue), _
-                mstrPartiKodu, _
-                mintLotNo, _
-                mstrRaf, _
+                CStr(.Item("PARTI KODU")), _
+                CInt(.Item("LOT NO")), _
+                CStr(.Item("RAF")), _
                 dtpTarih.Value.Date, _
                 dtpTarih.Value.Date, _
                 CDbl(.Item("MIKTAR1")), _
@@ -813,7 +815,7 @@ Public Class frm_RafSevk
                             lblTxtEvrakNo.Text = row.Item("EVRAKNO")
                         End If
                         If lblTxtEvrakSeri.Text = "" Then
-                            lblTxtEvrakNo.Text = row.Item("SERI")
+                            lblTxtEvrakSeri.Text = row.Item("SERI")
                         End If
                     End If
                 Else
@@ -842,7 +844,7 @@ Public Class frm_RafSevk
         pnlMiktar.Visible = True
         pnlBarkod.Visible = True
         pnlPartiLot.Visible = True
-        pnlRaf.Visible = False
+        pnlRaf.Visible = True
         pnlGirCik.Visible = True
     End Sub
 
