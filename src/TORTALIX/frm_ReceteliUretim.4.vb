@@ -575,6 +575,8 @@ Partial Public Class frm_ReceteliUretim
             mdsPlanlama.Clear()
 
             If mdsListe.Tables(0).Rows.Count = 0 Then
+                Cursor.Current = Cursors.Default
+                frmStatusMessage.Hide()
                 Exit Sub
             Else
                 Cursor.Current = Cursors.WaitCursor
@@ -606,9 +608,8 @@ Partial Public Class frm_ReceteliUretim
 #Region "UretimCallback"
     ''' <summary>
     ''' Runs on a worker thread when BeginUretim_4 finishes, so the UI work in IslemTamamlandi goes
-    ''' through Invoke. Mesaj stays "*" when the call fails with a WebException, and IslemTamamlandi
-    ''' receives "*" in that case. Only WebException is caught here; any other exception from
-    ''' EndUretim_4 escapes the callback.
+    ''' through Invoke. When EndUretim_4 throws, IslemTamamlandi receives "*" followed by the
+    ''' error message and shows it.
     ''' </summary>
     Private Sub UretimCallback(ByVal ar As IAsyncResult)
 
@@ -624,9 +625,8 @@ Partial Public Class frm_ReceteliUretim
 
         Try
             Mesaj = myWebService.EndUretim_4(ar)
-        Catch err As Net.WebException
-            frmStatusMessage.Hide()
-            MsgBox(err.Message, MsgBoxStyle.Exclamation, "UYARI")
+        Catch err As Exception
+            Mesaj = "*" & err.Message
         End Try
 
 IslemBitti:
