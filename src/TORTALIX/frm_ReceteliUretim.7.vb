@@ -225,7 +225,7 @@ Partial Public Class frm_ReceteliUretim
                         Dim dblFark As Double
                         ' Both sides are rounded to 3 decimals before subtracting. A positive
                         ' difference goes to the credit rounding account, negated. A negative
-                        ' difference goes to the debit rounding account as it is. A zero
+                        ' difference goes to the debit rounding account, negated too. A zero
                         ' difference writes nothing. These rows have quantity 0.
                         dblFark = CDbl(FormatNumber(dblMuhTutar, 3)) - CDbl(FormatNumber(dblToplam, 3))
 
@@ -234,7 +234,7 @@ Partial Public Class frm_ReceteliUretim
                                                   dblFark * -1, dr.Item("@STOKKODU")) Then Return False
                         ElseIf dblFark < 0 Then
                             If Not MuhFisHazirlik(mstrBorcYuvarlama, mintUrunGirisFisSiraNo, 0, _
-                                                  dblFark, dr.Item("@STOKKODU")) Then Return False
+                                                  dblFark * -1, dr.Item("@STOKKODU")) Then Return False
                         End If
                     End If
                 End With
@@ -394,13 +394,17 @@ Partial Public Class frm_ReceteliUretim
 
             ' The list key is (row no, lot code, lot no). Without lot tracking the key uses "" and
             ' 0, so only rows stored with those values match. If nothing matches, Find returns
-            ' Nothing, the exception is swallowed and the form is just cleared.
+            ' Nothing, the exception is reported and the form is cleared.
             mdsListe.Tables(0).Rows.Find(ArrPrimaryKey).Delete()
             ' AcceptChanges removes the deleted row for good, so the row count used when building
             ' the rows no longer includes it.
             mdsListe.AcceptChanges()
+            lblToplam.Text = ToplamMiktar()
             MsgBox(strStokAdi & " silindi!", MsgBoxStyle.OkOnly + MsgBoxStyle.Information, "BİLGİ")
         Catch ex As Exception
+            Cursor.Current = Cursors.Default
+            MsgBox("Hata! Blok:Button_SatirSil" & vbNewLine & _
+                   "Mesaj:" & ex.Message, MsgBoxStyle.Critical, "HATA")
         End Try
 
         BarkodTemizle()
@@ -423,7 +427,11 @@ Partial Public Class frm_ReceteliUretim
             If pblnPartiLotTakip Then
                 txtParti.Text = CStr(grdListe.Item(intIndex, 7))
                 txtLot.Text = CStr(grdListe.Item(intIndex, 8))
+                mstrPartiKodu = txtParti.Text
+                mintLotNo = CInt(txtLot.Text)
             End If
+            BarkoddanStokGetir()
+            If Not mblnDuzelt Then Exit Try
             pnlMiktar.Visible = True
             btnEkle.Text = "Gncll"
             txtMiktar.Focus()
