@@ -232,6 +232,10 @@ Partial Public Class frm_ReceteliUretim
         strDegerler(2) = cmbRecete.SelectedIndex
 
         dsTemp = WebServisIslem(0, "sp_EB_UrunReceteGetirCinseGore", strExec, strDegerler)
+        If dsTemp Is Nothing Then
+            Cursor.Current = Cursors.Default
+            Exit Sub
+        End If
         If dsTemp.Tables(0).Rows.Count = 0 Then
             Cursor.Current = Cursors.Default
             MsgBox(mstrUrunKodu + " kodlu ürüne ait " + cmbRecete.GetItemText(cmbRecete.SelectedItem) + " reçete bulunamadı!", MsgBoxStyle.Exclamation, "UYARI")
