@@ -134,7 +134,7 @@ Partial Public Class frm_ReceteliUretimOnayli_MINEVAN
             cmbSevkDepo.SelectedValue = CType(pintSevkDepo, Integer)
 
             'Paketleme vs depo
-            If pstrGnParUrtSureTkpDepo.IndexOf(cmbSevkDepo.SelectedValue.ToString() & ",") <> -1 Then
+            If ("," & pstrGnParUrtSureTkpDepo).IndexOf("," & cmbSevkDepo.SelectedValue.ToString() & ",") <> -1 Then
 
                 ' The warehouse number is searched with a trailing comma, so every entry in
                 ' pstrGnParUrtSureTkpDepo, the last one included, must end with a comma. For
