@@ -186,7 +186,11 @@ Partial Public Class frm_ReceteliUretimOnayli_MINEVAN
         Dim dtSistem As Date = ServerTarihi()
         ' A zero date from ServerTarihi means the server time could not be read, and the form is
         ' closed. Otherwise only the date part is kept, so the slip date has no time.
-        If dtSistem = #12:00:00 AM# Then Me.Close() Else dtSistem = dtSistem.Date
+        If dtSistem = #12:00:00 AM# Then
+            Me.Close()
+            Exit Sub
+        End If
+        dtSistem = dtSistem.Date
         dtpTarih.Value = dtSistem
         ' Start and end dates take the slip date at midnight.
         dtpBasTarih.Value = dtpTarih.Value.Date
