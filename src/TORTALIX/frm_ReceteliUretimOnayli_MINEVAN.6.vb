@@ -187,10 +187,11 @@ SonBarkodTemizle:
         End If
 
         mblnKontrolEvrakAnaBaslik = KontrolEvrakAnaBaslik()
+        If mblnKontrolEvrakAnaBaslik = False Then Exit Sub
 
         ' The depot list is comma-separated, with a comma after each code. Those depots need at
         ' least one time, machine or personnel record before saving.
-        If pstrGnParUrtSureTkpDepo.IndexOf(cmbSevkDepo.SelectedValue.ToString & ",") <> -1 Then
+        If ("," & pstrGnParUrtSureTkpDepo).IndexOf("," & cmbSevkDepo.SelectedValue.ToString & ",") <> -1 Then
             If mdsUretimBilgi.Tables(0).Rows.Count = 0 Then
                 MsgBox("Zaman, makine, personel bilgilerini giriniz! ", MsgBoxStyle.Exclamation, "UYARI")
                 Exit Sub
@@ -213,9 +214,13 @@ SonBarkodTemizle:
             mdsStokHar.Clear()
             mdsPlanlama.Clear()
 
-            If mdsListe.Tables(0).Rows.Count = 0 Then Exit Sub
+            If mdsListe.Tables(0).Rows.Count = 0 Then
+                frmStatusMessage.Hide()
+                Exit Sub
+            End If
 
             If Not IsEmriHazirlik() Then
+                frmStatusMessage.Hide()
                 Exit Sub
             End If
 
@@ -240,7 +245,7 @@ SonBarkodTemizle:
 
     Private Sub UretimCallback(ByVal ar As IAsyncResult)
         ' "*" is treated as a failure, so a web error in either step below reaches IslemTamamlandi
-        ' as an error result.
+        ' as an error result, with the message of a failed End call after the "*".
         Dim Sonuc As String = "*"
         Dim asyncService As New EWS.Service
 
@@ -254,9 +259,8 @@ SonBarkodTemizle:
 
         Try
             Sonuc = asyncService.EndOnayliUretim_3(ar)
-        Catch webex As Net.WebException
-            frmStatusMessage.Hide()
-            MsgBox(webex.Message, MsgBoxStyle.Exclamation, "UYARI")
+        Catch ex As Exception
+            Sonuc = "*" & ex.Message
         End Try
 
 DevamEt:
@@ -327,7 +331,7 @@ DevamEt:
                 MsgBox(strSonuc.Split("|").GetValue(0), MsgBoxStyle.Exclamation, "UYARI")
                 Dim Indis As Integer = CInt(strSonuc.Split("|").GetValue(1))
 
-                If grdListe.CurrentRowIndex <> 0 AndAlso grdListe.CurrentRowIndex > -1 Then grdListe.UnSelect(grdListe.CurrentRowIndex)
+                If grdListe.CurrentRowIndex > -1 Then grdListe.UnSelect(grdListe.CurrentRowIndex)
                 grdListe.Select(Indis)
                 grdListe.CurrentRowIndex = Indis
             Else
@@ -450,6 +454,7 @@ SonBarkodTemizle:
         Cursor.Current = Cursors.WaitCursor
 
         If Me.dtpTarih.Value.Year < CInt(pstrYil) Then
+            Cursor.Current = Cursors.Default
             MsgBox("Geçmiş yıla veri girilemez.", MsgBoxStyle.Exclamation, "UYARI")
             TabControl1.SelectedIndex = 0
             dtpTarih.Focus()
