@@ -58,6 +58,16 @@ Partial Public Class frm_ReceteliUretimOnayli_MINEVAN
             If StokPartiGetir() = False Then
                 Exit Sub
             End If
+            If mblnDuzelt = False Then
+                Dim drListe As DataRow = mdsListe.Tables(0).Rows.Find(New Object() {txtBarkod.Text, mstrPartiKodu, mintLotNo})
+                If drListe Is Nothing Then
+                    mdblOncekiMiktar = 0
+                    mdblKayitliMiktar = 0
+                Else
+                    mdblOncekiMiktar = drListe.Item("MIKTAR")
+                    mdblKayitliMiktar = drListe.Item("KAYITLIMIKTAR")
+                End If
+            End If
         End If
 
         ' When editing, the new amount replaces the row, so only it is checked. When adding, the
@@ -190,13 +200,16 @@ Partial Public Class frm_ReceteliUretimOnayli_MINEVAN
 
             Dim key() As Object = {strStokKodu, mstrPartiKodu, mintLotNo}
             ' The list table's key must be these three columns in this order. If no row matches,
-            ' the exception is swallowed and only the barcode input is reset.
+            ' an error message is shown and the barcode input is reset.
             mdsListe.Tables(0).Rows.Find(key).Delete()
 
             ' AcceptChanges drops the row outright, so it is not kept as a pending deletion.
             mdsListe.AcceptChanges()
+            lblToplam.Text = ToplamMiktar()
             MsgBox(strStokAdi & " silindi!", 64, "BİLGİ")
         Catch ex As Exception
+            Cursor.Current = Cursors.Default
+            MsgBox("Hata! Blok:Button_SatirSil" + vbNewLine + "Mesaj:" + ex.Message, 16, "HATA")
         End Try
         BarkodTemizle()
         Cursor.Current = Cursors.Default
@@ -217,6 +230,8 @@ Partial Public Class frm_ReceteliUretimOnayli_MINEVAN
             intSatirNo = grdListe.CurrentRowIndex
             cmbCikisDepo.SelectedValue = grdListe.Item(intSatirNo, 0)
             txtBarkod.Text = grdListe.Item(intSatirNo, 1)
+            mstrPartiKodu = grdListe.Item(intSatirNo, 7)
+            mintLotNo = grdListe.Item(intSatirNo, 8)
             BarkoddanStokGetir()
 
             txtMiktar.Text = grdListe.Item(intSatirNo, 5)
@@ -273,7 +288,10 @@ Partial Public Class frm_ReceteliUretimOnayli_MINEVAN
         KullaniciParametreAl()
         ' An automatic call with immediate printing switched off counts as success without
         ' printing.
-        If blnOtomatik = True And pblnParamHemenYazdir = False Then Return True
+        If blnOtomatik = True And pblnParamHemenYazdir = False Then
+            Cursor.Current = Cursors.Default
+            Return True
+        End If
 
         If blnOtomatik = True Then frmStatusMessage.Show("İşlem tamamlandı." & vbNewLine & "Yazıcıya gönderiliyor...")
 
@@ -297,6 +315,7 @@ Partial Public Class frm_ReceteliUretimOnayli_MINEVAN
                 ' The outcome is logged with code 7 on failure and 6 on success.
                 EvrakHareketleri(5, 7, lblTxtIsEmri.Text, CInt(lblTxtEvrakNo.Text), lblTxtEvrakSeri.Text, "")
                 Cursor.Current = Cursors.Default
+                frmStatusMessage.Hide()
 
                 Return False
             End If
@@ -341,7 +360,7 @@ Partial Public Class frm_ReceteliUretimOnayli_MINEVAN
         If cmbSevkDepo.SelectedIndex <> -1 Then
             ' Each entry in the depot list must be followed by a comma, including the last, or it
             ' is not matched.
-            If pstrGnParUrtSureTkpDepo.IndexOf(cmbSevkDepo.SelectedValue.ToString + ",") <> -1 Then
+            If ("," + pstrGnParUrtSureTkpDepo).IndexOf("," + cmbSevkDepo.SelectedValue.ToString + ",") <> -1 Then
                 TabControl1.TabPages(2).Show()
             Else
                 TabControl1.TabPages(2).Hide()
@@ -377,11 +396,13 @@ Partial Public Class frm_ReceteliUretimOnayli_MINEVAN
 
         ' Colour and size are only required when the product has them. Otherwise 0 is sent.
         If mstrRenkKodu <> "" AndAlso cmbRenk.SelectedIndex = -1 Then
+            Cursor.Current = Cursors.Default
             MsgBox("Renk seçiniz.", 48, "UYARI")
             cmbRenk.Focus()
             Exit Sub
         End If
         If mstrBedenKodu <> "" AndAlso cmbBeden.SelectedIndex = -1 Then
+            Cursor.Current = Cursors.Default
             MsgBox("Beden seçiniz.", 48, "UYARI")
             cmbBeden.Focus()
             Exit Sub
@@ -419,6 +440,10 @@ Partial Public Class frm_ReceteliUretimOnayli_MINEVAN
         aParamValue(3) = IIf(mstrRenkKodu <> "", cmbRenk.SelectedValue, 0)
         aParamValue(4) = IIf(mstrBedenKodu <> "", cmbBeden.SelectedValue, 0)
         dstRecete = WebServisIslem(0, "sp_EB_UrunReceteGetirRenkBedenCinseGore", strParamName, aParamValue)
+        If dstRecete Is Nothing Then
+            Cursor.Current = Cursors.Default
+            Exit Sub
+        End If
 
         If dstRecete.Tables(0).Rows.Count = 0 Then
             Cursor.Current = Cursors.Default
