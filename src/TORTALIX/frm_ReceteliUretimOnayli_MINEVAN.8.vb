@@ -37,8 +37,8 @@ Partial Public Class frm_ReceteliUretimOnayli_MINEVAN
         Cursor.Current = Cursors.WaitCursor
     End Sub
     Private Sub UretimBilgileriCallback(ByVal ar As IAsyncResult)
-        ' A leading "*" marks failure for IslemTamamlandiUretimBilgileri. This value stays in
-        ' place if the End call throws.
+        ' A leading "*" marks failure for IslemTamamlandiUretimBilgileri. If the End call
+        ' throws, the error message follows this marker.
         Dim strSonuc As String = "*"
         Dim TheWs As EWS.Service = New EWS.Service
         Try
@@ -46,13 +46,11 @@ Partial Public Class frm_ReceteliUretimOnayli_MINEVAN
             TheWs = CType(ar.AsyncState, EWS.Service)
             Try
                 strSonuc = TheWs.EndUretimBilgileriKaydet(ar)
-            Catch exp As System.Net.WebException
-                frmStatusMessage.Hide()
-                MsgBox(exp.Message, MsgBoxStyle.Exclamation, "UYARI")
+            Catch exp As Exception
+                strSonuc = "*" & exp.Message
             End Try
-        Catch exp As System.Net.WebException
-            frmStatusMessage.Hide()
-            MsgBox(exp.Message, MsgBoxStyle.Exclamation, "UYARI")
+        Catch exp As Exception
+            strSonuc = "*" & exp.Message
         End Try
         ' The callback runs on a worker thread, so the result goes back to the UI thread before
         ' any control is touched.
