@@ -329,20 +329,34 @@ Public Class frm_Sayim
       Cursor.Current = Cursors.WaitCursor
 
       ' CreateText overwrites an existing file of the same name.
-      Dim streamWriter As StreamWriter = File.CreateText(strFilePath)
+      Dim streamWriter As StreamWriter = Nothing
+      Try
+         streamWriter = File.CreateText(strFilePath)
 
-      For i As Integer = 0 To dsSayim.Tables(0).Rows.Count - 1
-         With dsSayim.Tables(0).Rows(i)
-            streamWriter.WriteLine(.Item("BARKOD") & ";" & .Item("MIKTAR").ToString)
-         End With
-      Next
+         For i As Integer = 0 To dsSayim.Tables(0).Rows.Count - 1
+            With dsSayim.Tables(0).Rows(i)
+               streamWriter.WriteLine(.Item("BARKOD") & ";" & .Item("MIKTAR").ToString)
+            End With
+         Next
 
-      streamWriter.Close()
+         streamWriter.Close()
+
+         ' Set only after all rows are written. An exception above leaves the count marked unsaved.
+         blnSaklandi = True
+      Catch exp As Exception
+         Cursor.Current = Cursors.Default
+         frmStatusMessage.Hide()
+         MsgBox("Hata:" & exp.Message, 16, "HATA")
+         If streamWriter IsNot Nothing Then
+            Try
+               streamWriter.Close()
+            Catch
+            End Try
+         End If
+      End Try
 
       Cursor.Current = Cursors.Default
       frmStatusMessage.Hide()
-      ' Set only after all rows are written. An exception above leaves the count marked unsaved.
-      blnSaklandi = True
 
    End Sub
 
