@@ -393,6 +393,9 @@ Public Class frm_SiparisIrsaliyeFark
                     End If
                 End If
             Next
+        Else
+            Me.btnUygula.Enabled = False
+            Return False
         End If
 
         ' With blnUyar the user confirms, and posting then runs at once without repeating the
@@ -431,6 +434,7 @@ Public Class frm_SiparisIrsaliyeFark
 
         chkMiktar.Checked = False
         txtMiktar.Focus()
+        Call ListedeVarYok()
         Cursor.Current = Cursors.Default
     End Sub
 
@@ -470,7 +474,7 @@ Public Class frm_SiparisIrsaliyeFark
                 End If
             Catch ex As Exception
                 MsgBox("error: " + ex.Message, MsgBoxStyle.Information, "HATA")
-                DialogResult = System.Windows.Forms.DialogResult.OK
+                strMesaj = "Hata: " & ex.Message
             End Try
 
 
@@ -556,8 +560,8 @@ Public Class frm_SiparisIrsaliyeFark
             End If
 
             ' Spreads the new counted total over the matching rows in table order. Each row is
-            ' filled up to its delivered quantity, and the rest goes on the row where the loop
-            ' stops. Example: rows delivered 6 and 4 with a new total of 8 give the first row 6
+            ' filled up to its delivered quantity, the rest goes on the first row not filled up,
+            ' and later rows get zero. Example: rows delivered 6 and 4 with a new total of 8 give the first row 6
             ' and the second 2. With a single row the whole total goes there.
             If Not objSatir Is Nothing Then
                 For R = 0 To objSatir.GetUpperBound(0)
@@ -567,7 +571,7 @@ Public Class frm_SiparisIrsaliyeFark
                         Arow.Item("KARSILANAN MIKTAR") = Arow.Item("IRSALIYE MIKTAR")
                     Else
                         Arow.Item("KARSILANAN MIKTAR") = dblSonuc
-                        Exit For
+                        dblSonuc = 0
                     End If
                 Next
 
@@ -667,6 +671,7 @@ Yeni:
 
         strStokKodu = ""
         strBarkod = ""
+        dsBirim.Tables(0).Rows.Clear()
 
         Dim intFonk As String = "@BARKOD"
         Dim Ara(0) As Object
@@ -727,6 +732,9 @@ Hata:
         blnVeri = False
         intIndis = -1
         objSatir = Nothing
+        dblIrsaliyeMiktar = 0
+        dblKarsilananMiktar = 0
+        dblSiparisMiktar = 0
 
         For R = 0 To dsListe.Tables(0).Rows.Count - 1
             Arow = dsListe.Tables(0).Rows(R)
@@ -736,8 +744,7 @@ Hata:
                 ReDim Preserve objSatir(intIndis)
                 objSatir(intIndis) = dsListe.Tables(0).Rows(R)
                 blnDurum = True
-                ' Adds onto the running totals instead of resetting them. They are right only if
-                ' they were zero on entry, as BarkodTemizle leaves them.
+                ' Adds onto the running totals, which are zeroed before the loop.
                 dblIrsaliyeMiktar = dblIrsaliyeMiktar + Arow.Item("IRSALIYE MIKTAR")
                 dblKarsilananMiktar = dblKarsilananMiktar + Arow.Item("KARSILANAN MIKTAR")
                 dblSiparisMiktar = dblSiparisMiktar + Arow.Item("SIPARIS MIKTAR")
