@@ -27,6 +27,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaDagitim
 
                 'sipariş silinmişse ___________________________________________________________________
                 If blnSiparisSilindi Then
+                    Cursor.Current = Cursors.Default
                     MsgBox("Sipariş silinmiştir. İşlem yapılamaz!", 64, "BİLGİ")
                     Temizle()
                     Exit Sub
@@ -79,6 +80,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaDagitim
                             Case 0
                                 'ok
                             Case 3 'Hayır
+                                Cursor.Current = Cursors.Default
                                 Exit Sub
                         End Select
                     End If
