@@ -186,7 +186,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaDagitim
             dtClone.Merge(dsListe.Tables(0))
             Dim dvClone As DataView = dtClone.DefaultView
 
-            dvClone.RowFilter = "ANAGRUP='" & strStokAnaGrup & "' AND ALTGRUP='" & strStokAltGrup & "'"
+            dvClone.RowFilter = "ANAGRUP='" & strStokAnaGrup.Replace("'", "''") & "' AND ALTGRUP='" & strStokAltGrup.Replace("'", "''") & "'"
 
             ' This is the last index, so it is -1 when no row matches and the loop does not run.
             Dim iAdet As Integer = dvClone.ToTable.Rows.Count - 1
@@ -290,13 +290,16 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaDagitim
         Next
 
         If (bytOkutmaParam = 0 Or bytOkutmaParam = 2) Then
-            ' A failed conversion is swallowed, so that unit adds nothing to dblMiktar.
+            ' A failed conversion stops the process, so nothing is saved or deleted.
             Try
                 If intPaketPntr <> 0 Then
                     dblMiktar += MiktarHesapla2(strStokKodu, intPaketPntr, dr.Item("PAKET"), 1)
                 End If
             Catch ex As Exception
-
+                MsgBox("Miktar hesaplanamadı. Stok silinemedi!", 48, "STOK SİL")
+                Call BarkodTemizle()
+                System.Windows.Forms.Cursor.Current = Cursors.Default
+                Exit Sub
             End Try
         End If
 
@@ -306,7 +309,10 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaDagitim
                     dblMiktar += MiktarHesapla2(strStokKodu, intKoliPntr, dr.Item("KOLI"), 1)
                 End If
             Catch ex As Exception
-
+                MsgBox("Miktar hesaplanamadı. Stok silinemedi!", 48, "STOK SİL")
+                Call BarkodTemizle()
+                System.Windows.Forms.Cursor.Current = Cursors.Default
+                Exit Sub
             End Try
         End If
 
