@@ -191,7 +191,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaDagitim
             drNewStokHar("@FIYATLISTENO") = dsBarkod.Tables(0).Rows(0).Item("FIYATLISTENO")
             drNewStokHar("@PLASIYERKODU") = dsBarkod.Tables(0).Rows(0).Item("SATICIKODU")
             drNewStokHar("@EXIMKODU") = strEximKodu
-            drNewStokHar("@HARTARIH") = dtpIrsTarih.Value
+            drNewStokHar("@HARTARIH") = dtpIrsTarih.Value.Date
             drNewStokHar("@KAYNAKDEPO") = cmbIrsDepo.SelectedValue
             drNewStokHar("@HEDEFDEPO") = cmbIrsDepo.SelectedValue
             drNewStokHar("@CARIKODU") = txtIrsCariKodu.Text
