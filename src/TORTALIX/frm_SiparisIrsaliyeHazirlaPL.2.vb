@@ -80,10 +80,11 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPL
         txtSipSeri.Text = ""
         txtSipNo.Text = ""
         Dim tarih As DateTime = mod_Genel.ServerTarihi
-        ' Close does not end this method. The remaining resets still run, and the date pickers
-        ' receive this value.
+        ' Close does not end this method by itself, so it returns right after, before the date
+        ' pickers would receive this value.
         If tarih = CDate("00:00:00") Then
             Me.Close()
+            Exit Sub
         Else
             tarih = tarih.Date
         End If
@@ -238,7 +239,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPL
             Dim dsDoviz As DataSet
             dsDoviz = mod_Genel.WebServisIslem(0, "sp_EB_DovizGetir_1", "", Nothing)
             If dsDoviz Is Nothing = False Then
-                ' Both currency combos are bound to the same DataTable instance.
+                ' Each currency combo is bound to its own copy of the currency table.
                 With cmbSipDoviz
                     .DataSource = dsDoviz.Tables(0)
                     .DisplayMember = "ADI"
@@ -246,7 +247,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPL
                     .SelectedIndex = -1
                 End With
                 With cmbIrsDoviz
-                    .DataSource = dsDoviz.Tables(0)
+                    .DataSource = dsDoviz.Tables(0).Copy()
                     .DisplayMember = "ADI"
                     .ValueMember = "DOVIZNO"
                     .SelectedIndex = -1
