@@ -219,6 +219,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPL
                             Exit Sub
                         Case 0
                         Case 3
+                            Cursor.Current = Cursors.Default
                             Exit Sub
                     End Select
                 End If
