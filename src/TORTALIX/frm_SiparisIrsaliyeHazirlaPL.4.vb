@@ -115,7 +115,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPL
                 ' With chkMiktar checked, problems are sent through RaporEkle instead of being
                 ' shown in a message box.
                 If chkMiktar.Checked = True Then
-                    RaporEkle(strStokKodu, strPartiKodu, intLotNo, Convert.ToDouble(txtMiktar.Text), strStokBarkodu, "Miktar sıfır hesaplandı!", "Ekle")
+                    RaporEkle(strStokKodu, strPartiKodu, intLotNo, dblMiktar, strStokBarkodu, "Miktar sıfır hesaplandı!", "Ekle")
                 Else
                     MsgBox("Miktar sıfır hesaplandı!", MsgBoxStyle.Exclamation, "UYARI")
                 End If
@@ -392,7 +392,7 @@ Tamamlandi:
                         Dim dt As New DataTable
                         dt.Merge(dsListe.Tables(0))
                         dv = dt.DefaultView
-                        dv.RowFilter = "ANAGRUP='" + mstrStokAnaGrup + "' AND ALTGRUP='" + mstrStokAltGrup + "'"
+                        dv.RowFilter = "ANAGRUP='" + mstrStokAnaGrup.Replace("'", "''") + "' AND ALTGRUP='" + mstrStokAltGrup.Replace("'", "''") + "'"
                         Dim intSayac As Integer
                         For intSayac = 0 To dv.ToTable.Rows.Count - 1
                             Dim datakey(4) As Object
