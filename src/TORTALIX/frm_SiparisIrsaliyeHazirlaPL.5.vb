@@ -55,13 +55,16 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPL
             If pbytParamSipOkutma = 0 Or pbytParamSipOkutma = 2 Then
                 Try
                     ' An Integer compared with Nothing is compared with 0, so a missing PAKET unit
-                    ' skips the conversion. A failed conversion is swallowed and simply leaves
-                    ' that part out of the total.
+                    ' skips the conversion. A failed conversion is reported and stops the
+                    ' delete.
                     If Not intPaketBirimNo = Nothing Then
                         pdbl1PntrMiktar += (MiktarHesapla2(Me.mstrStokKodu, intPaketBirimNo, CDbl(dr("PAKET")), 1))
                     End If
                 Catch ex As Exception
-
+                    MsgBox("Hata! Blok:Button_Sil" & vbNewLine & "Mesaj:" & ex.Message, MsgBoxStyle.Critical, "HATA")
+                    Me.BarkodTemizle()
+                    Cursor.Current = Cursors.Default
+                    Exit Sub
                 End Try
             End If
             If pbytParamSipOkutma = 0 Or pbytParamSipOkutma = 3 Then
@@ -70,7 +73,10 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPL
                         pdbl1PntrMiktar += (MiktarHesapla2(Me.mstrStokKodu, intKoliBirimNo, CDbl(dr("KOLI")), 1))
                     End If
                 Catch ex As Exception
-
+                    MsgBox("Hata! Blok:Button_Sil" & vbNewLine & "Mesaj:" & ex.Message, MsgBoxStyle.Critical, "HATA")
+                    Me.BarkodTemizle()
+                    Cursor.Current = Cursors.Default
+                    Exit Sub
                 End Try
             End If
 
@@ -97,7 +103,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPL
         End If
 
         ' This runs on every path after the list check, including a "No" answer and a failed stock
-        ' check.
+        ' check. A failed unit conversion does the same cleanup in its own Catch.
         Me.BarkodTemizle()
         Cursor.Current = Cursors.Default
     End Sub
