@@ -162,7 +162,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPL
             dr.Item("@FIYATLISTENO") = dsBarkod.Tables(0).Rows(0)("FIYATLISTENO")
             dr.Item("@PLASIYERKODU") = dsBarkod.Tables(0).Rows(0)("SATICIKODU")
             dr.Item("@EXIMKODU") = strEximKodu
-            dr.Item("@HARTARIH") = dtpIrsTarih.Value
+            dr.Item("@HARTARIH") = dtpIrsTarih.Value.Date
             ' Source and target are both the note's warehouse, so this movement does not move
             ' stock between warehouses.
             dr.Item("@KAYNAKDEPO") = cmbIrsDepo.SelectedValue
@@ -259,11 +259,10 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPL
                         dr.Item("@KAYNAKDEPO") = intDepoFirma
                         dr.Item("@HEDEFDEPO") = intDepoHedef
                         dr.Item("@ISEMRIKOD") = ""
-                        ' Every row carries the stock code, batch and lot passed in; only the
-                        ' quantity comes from the list line.
-                        dr.Item("@STOKKODU") = strStokKodu
-                        dr.Item("@PARTI") = strPartiKodu
-                        dr.Item("@LOT") = intLotNo
+                        ' Every row carries the stock code, batch, lot and quantity of its list line.
+                        dr.Item("@STOKKODU") = .Item("STOK KODU")
+                        dr.Item("@PARTI") = .Item("PARTI")
+                        dr.Item("@LOT") = .Item("LOT")
                         dr.Item("@MIKTAR") = .Item("IRSALIYE MIKTAR")
                         dr.Item("@TUTAR") = 0
                         dr.Item("@USERNO") = pintUserNo
@@ -441,6 +440,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPL
     ''' checks run in order, the tab of the last failure is the one left shown.
     ''' </summary>
     Private Function KayitKontrol() As Boolean
+        blnIlkKontrol = True
         If txtSipCariKodu.Text = "" Then
             MsgBox("Sipariş cari kaydı okunamadı!", MsgBoxStyle.Exclamation, "UYARI")
             TabControl1.SelectedIndex = 0
@@ -471,7 +471,6 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPL
             TabControl1.SelectedIndex = 1
             blnIlkKontrol = False
         End If
-        blnIlkKontrol = True
         Return blnIlkKontrol
     End Function
 
