@@ -44,7 +44,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPL
         If MsgBox("İrsaliye tarihi güncellensin mi?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "TARİH GÜNCELLEME") = MsgBoxResult.Yes Then
             blnIrsTarihGuncelle = True
             Cursor.Current = Cursors.WaitCursor
-            If Not DatasetTabloHazirlaStokHarTarih() Then Return False 'sipariş stok hareketlerini tabloya doldur
+            If Not DatasetTabloHazirlaStokHarTarih() Then Cursor.Current = Cursors.Default : Return False 'sipariş stok hareketlerini tabloya doldur
             Dim Sonuc As String = mod_Genel.SiparisIrsaliyeTarihGuncelle(dsTarih)
             Cursor.Current = Cursors.Default
             ' The update reports failure through a result text starting with "Hata" rather than an
@@ -339,7 +339,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPL
                 ' Only the first returned row is used, so a batch code matching several lots
                 ' yields the first lot.
                 If ds.Tables(0).Rows.Count > 0 Then
-                    strPartiKodu = txtParti.Text
+                    strPartiKodu = txtParti.Text.Trim
                     intLotNo = ds.Tables(0).Rows(0)("LOT")
                     mintLotNo = intLotNo
                     txtParti.Tag = ds.Tables(0).Rows(0)("LOT")
