@@ -260,7 +260,8 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPL_2
             dsDoviz = WebServisIslem(0, "sp_EB_DovizGetir_1", "", Nothing)
             If dsDoviz IsNot Nothing Then
                 With cmbSipDoviz
-                    ' Both currency combos are bound to the same DataTable from one service call.
+                    ' Both currency combos show the same DataTable from one service call, each
+                    ' through its own binding so their selections are independent.
                     .DataSource = dsDoviz.Tables(0)
                     .DisplayMember = "ADI"
                     .ValueMember = "DOVIZNO"
@@ -268,7 +269,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPL_2
                 End With
 
                 With cmbIrsDoviz
-                    .DataSource = dsDoviz.Tables(0)
+                    .DataSource = New DataView(dsDoviz.Tables(0))
                     .DisplayMember = "ADI"
                     .ValueMember = "DOVIZNO"
                     .SelectedIndex = -1
