@@ -502,7 +502,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPL_2
                         Dim dv As DataView = dt.DefaultView
                         ' Only rows of the scanned item's main group and subgroup are selected for
                         ' deletion.
-                        dv.RowFilter = "ANAGRUP='" & mstrStokAnaGrup & "' AND ALTGRUP='" & mstrStokAltGrup & "'"
+                        dv.RowFilter = "ANAGRUP='" & mstrStokAnaGrup.Replace("'", "''") & "' AND ALTGRUP='" & mstrStokAltGrup.Replace("'", "''") & "'"
 
                         For i As Integer = 0 To dv.ToTable.Rows.Count - 1
                             Dim drSil As DataRow
