@@ -66,7 +66,10 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPL_2
                                 mdblMiktar = mdblMiktar + MiktarHesapla2(mstrStokKodu, mintPktBrmPntr, dr("PAKET"), 1)
                             End If
                         Catch ex As Exception
-
+                            MsgBox("Hata! Blok:Button_Sil" & ControlChars.CrLf & "Mesaj:" & ex.Message, 16, "HATA")
+                            Call BarkodTemizle()
+                            System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
+                            Exit Sub
                         End Try
                     End If
 
@@ -77,12 +80,15 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPL_2
                                 mdblMiktar = mdblMiktar + MiktarHesapla2(mstrStokKodu, mintKliBrmPntr, dr("KOLI"), 1)
                             End If
                         Catch ex As Exception
-
+                            MsgBox("Hata! Blok:Button_Sil" & ControlChars.CrLf & "Mesaj:" & ex.Message, 16, "HATA")
+                            Call BarkodTemizle()
+                            System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
+                            Exit Sub
                         End Try
                     End If
 
-                    ' A zero total means no field applied to this mode, or every conversion
-                    ' failed. Nothing is removed in that case.
+                    ' A zero total means no field applied to this mode, or every applied count
+                    ' was zero. Nothing is removed in that case.
                     If mdblMiktar = 0 Then
                         MsgBox("Miktar sıfır hesaplandı. Stok silinemedi!", 48, "STOK SİL")
                     Else
