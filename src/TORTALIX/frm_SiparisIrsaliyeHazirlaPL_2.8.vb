@@ -155,7 +155,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPL_2
             drNew("@FIYATLISTENO") = dsBarkod.Tables(0).Rows(0).Item("FIYATLISTENO")
             drNew("@PLASIYERKODU") = dsBarkod.Tables(0).Rows(0).Item("SATICIKODU")
             drNew("@EXIMKODU") = strEximKodu
-            drNew("@HARTARIH") = dtpIrsTarih.Value
+            drNew("@HARTARIH") = dtpIrsTarih.Value.Date
             ' Source and target are both the note depot.
             drNew("@KAYNAKDEPO") = cmbIrsDepo.SelectedValue
             drNew("@HEDEFDEPO") = cmbIrsDepo.SelectedValue
@@ -188,8 +188,6 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPL_2
 
             drNew = dsDepoFis.Tables(0).NewRow
 
-            ' Only the date part is sent here, while StokHarHazirlik passes dtpIrsTarih.Value with
-            ' its time.
             drNew("@HARTARIH") = dtpIrsTarih.Value.Date
             If txtIrsNo.Text.Trim = "" Then
                 frmStatusMessage.Hide()
@@ -242,8 +240,8 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPL_2
                 intEvrakNo = 2
             End If
 
-            ' One row per list line with a positive IRSALIYE MIKTAR. Stock code, lot and parti
-            ' come from the parameters; only the quantity comes from the line.
+            ' One row per list line with a positive IRSALIYE MIKTAR. Stock code, lot, parti and
+            ' quantity come from the line.
             For intT = 0 To dsListe.Tables(0).Rows.Count - 1
                 With dsListe.Tables(0).Rows(intT)
                     ' Lines with zero or negative quantity are skipped. If none qualify, the table
@@ -263,9 +261,9 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPL_2
                         drNew("@KAYNAKDEPO") = intKaynakDepo
                         drNew("@HEDEFDEPO") = intHedefDepo
                         drNew("@ISEMRIKOD") = ""
-                        drNew("@STOKKODU") = strStokKodu
-                        drNew("@PARTI") = strPartiKodu
-                        drNew("@LOT") = intLotNo
+                        drNew("@STOKKODU") = .Item("STOK KODU")
+                        drNew("@PARTI") = .Item("PARTI")
+                        drNew("@LOT") = .Item("LOT")
                         drNew("@MIKTAR") = .Item("IRSALIYE MIKTAR")
                         drNew("@TUTAR") = 0
                         drNew("@USERNO") = pintUserNo
