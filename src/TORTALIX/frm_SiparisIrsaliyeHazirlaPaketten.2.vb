@@ -71,6 +71,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPaketten
         ' no server date was returned.
         If dtm = Nothing Then
             Me.Close()
+            Exit Sub
         Else
             dtm = dtm.Date
         End If
@@ -407,6 +408,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPaketten
                 ' The deleted check comes before any field is filled, so a deleted order is never
                 ' shown on screen.
                 If blnSiparisSilindi = True Then
+                    Cursor.Current = Cursors.Default
                     MsgBox("Sipariş silinmiştir. İşlem yapılamaz!", MsgBoxStyle.Information, "BİLGİ")
                     Temizle()
                     Exit Sub
