@@ -54,15 +54,15 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPaketten
             Next
             Select Case pbytParamSipOkutma
                 Case 0, 2
-                    ' A DBNull or non-numeric PAKET value, or a failing conversion, is swallowed
-                    ' here and adds nothing, so the total can come from the other counts alone.
-                    ' For example, in mode 2 with ADET 4 and a failed package conversion, 4 is
-                    ' removed.
+                    ' A DBNull or non-numeric PAKET value, or a failing conversion, shows the error
+                    ' and ends the removal, so nothing is saved and the row is kept.
                     Try
                         If intPaketPntr <> 0 Then
                             dblSilMiktar += MiktarHesapla2(strStokKodu, intPaketPntr, CDbl(dr.Item("PAKET")), 1)
                         End If
                     Catch ex As Exception
+                        MsgBox("Hata! Blok:Button_Sil" & vbCrLf & "Mesaj:" & ex.Message, MsgBoxStyle.Critical, "HATA")
+                        Exit Sub
                     End Try
             End Select
             Select Case pbytParamSipOkutma
@@ -72,6 +72,8 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPaketten
                             dblSilMiktar += MiktarHesapla2(strStokKodu, intKoliPntr, CDbl(dr.Item("KOLI")), 1)
                         End If
                     Catch ex As Exception
+                        MsgBox("Hata! Blok:Button_Sil" & vbCrLf & "Mesaj:" & ex.Message, MsgBoxStyle.Critical, "HATA")
+                        Exit Sub
                     End Try
             End Select
             ' A zero total saves nothing and keeps the row.
@@ -86,8 +88,8 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPaketten
                 End If
             End If
         End If
-        ' This is reached after the confirmation whatever the answer. The early exits above leave
-        ' the barcode in place.
+        ' This is reached after the confirmation whatever the answer, unless a package or case
+        ' quantity conversion fails. The early exits above leave the barcode in place.
         BarkodTemizle()
         Cursor.Current = Cursors.Default
         Exit Sub
@@ -175,7 +177,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPaketten
     Private Sub cmbBirim_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles cmbBirim.KeyDown
         Select Case e.KeyCode
             Case Keys.Enter
-                Button_Ekle()
+                If btnEkle.Enabled Then Button_Ekle()
             Case Keys.F1
                 'Çýkar butonu iþlevsel ise tetikle
                 If btnCikar.Enabled Then Button_Cikar()
