@@ -77,6 +77,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPakettenParti
         ' closes the form.
         If dtpTarih = Nothing Then
             Me.Close()
+            Exit Sub
         Else
             dtpTarih = dtpTarih.Date
         End If
