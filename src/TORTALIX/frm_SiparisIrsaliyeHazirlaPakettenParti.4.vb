@@ -40,6 +40,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPakettenParti
 
                 ' A deleted order is cleared before any of its fields reach the screen.
                 If blnSiparisSilindi = True Then
+                    Cursor.Current = Cursors.Default
                     MsgBox("Sipariş silinmiştir. İşlem yapılamaz!", MsgBoxStyle.Information, "BİLGİ")
                     Temizle()
                     Exit Sub
@@ -112,6 +113,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPakettenParti
                         Case 0
 
                         Case 3
+                            Cursor.Current = Cursors.Default
                             Exit Sub
 
                     End Select
