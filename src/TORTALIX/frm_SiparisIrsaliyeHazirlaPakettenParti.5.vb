@@ -292,12 +292,13 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPakettenParti
                 End With
             Next
             If pbytParamSipOkutma = 0 Or pbytParamSipOkutma = 2 Then
-                ' A failed conversion is swallowed, so that unit adds nothing to the total.
+                ' A failed conversion stops the deletion, so the row and its amount stay.
                 Try
                     If intBirimPkt <> 0 Then
                         dblMiktar += MiktarHesapla2(strStokKodu, intBirimPkt, CDbl(dr.Item("PAKET")), 1)
                     End If
                 Catch Exc As Exception
+                    MsgBox("Miktar hesaplanamadı. Stok silinemedi!", 48, "STOK SİL") : BarkodTemizle() : Exit Sub
                 End Try
             End If
             If pbytParamSipOkutma = 0 Or pbytParamSipOkutma = 3 Then
@@ -306,6 +307,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPakettenParti
                         dblMiktar += MiktarHesapla2(strStokKodu, intBirimKoli, CDbl(dr.Item("KOLI")), 1)
                     End If
                 Catch Exc As Exception
+                    MsgBox("Miktar hesaplanamadı. Stok silinemedi!", 48, "STOK SİL") : BarkodTemizle() : Exit Sub
                 End Try
             End If
             ' A zero total saves nothing and keeps the row.
@@ -416,7 +418,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPakettenParti
 
     Private Sub cmbBirim_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles cmbBirim.KeyDown
         Select Case e.KeyCode
-            Case System.Windows.Forms.Keys.Enter : Button_Ekle(strStokBarkodu, strStokKodu, strStokAdi, intBirimPntr, blnStokPartiLotTakip, strPartiKodu, intLotNo, strRaf, strStokAnaGrup, strStokAltGrup)
+            Case System.Windows.Forms.Keys.Enter : If Me.btnEkle.Enabled = True Then Button_Ekle(strStokBarkodu, strStokKodu, strStokAdi, intBirimPntr, blnStokPartiLotTakip, strPartiKodu, intLotNo, strRaf, strStokAnaGrup, strStokAltGrup)
             Case System.Windows.Forms.Keys.F1 : If Me.btnCikar.Enabled = True Then Button_Cikar()
             Case System.Windows.Forms.Keys.F2 : If Me.btnSil.Enabled = True Then Button_Sil()
         End Select
