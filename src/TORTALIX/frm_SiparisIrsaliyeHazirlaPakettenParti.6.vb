@@ -348,7 +348,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPakettenParti
             drYeni("@PLASIYERKODU") = dsBarkod.Tables(0).Rows(0).Item("SATICIKODU")
             drYeni("@EXIMKODU") = strEximKodu
 
-            drYeni("@HARTARIH") = dtpIrsTarih.Value
+            drYeni("@HARTARIH") = dtpIrsTarih.Value.Date
             drYeni("@KAYNAKDEPO") = cmbIrsDepo.SelectedValue
             drYeni("@HEDEFDEPO") = cmbIrsDepo.SelectedValue
             drYeni("@CARIKODU") = txtIrsCariKodu.Text
