@@ -234,6 +234,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPakettenParti
     ''' stays selected. Tab 0 holds the order fields and tab 1 the note fields.
     ''' </summary>
     Private Function KayitKontrol() As Boolean
+        blnIlkKontrol = True
         If txtSipCariKodu.Text = "" Then
             MsgBox("Sipariş cari kaydı okunamadı!", 48, "UYARI")
             TabControl1.SelectedIndex = 0
@@ -268,7 +269,6 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPakettenParti
         End If
 
 
-        blnIlkKontrol = True
         Return blnIlkKontrol
     End Function
 
