@@ -106,7 +106,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPakettenParti
                 If Not ds Is Nothing Then
                     ' If the batch matches several rows, only the first row's LOT is used.
                     If ds.Tables(0).Rows.Count > 0 Then
-                        strPartiKodu = txtParti.Text
+                        strPartiKodu = txtParti.Text.Trim
                         intLotNo = ds.Tables(0).Rows(0)("LOT")
                         intLotNo = intLotNo
                         txtParti.Tag = ds.Tables(0).Rows(0)("LOT")
