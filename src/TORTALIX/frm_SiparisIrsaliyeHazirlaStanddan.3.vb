@@ -88,11 +88,12 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaStanddan
         dteSunucuTarihi = ServerTarihi()
 
         ' Comparing a DateTime with Nothing tests for the default DateTime value, which is how a
-        ' failed server date shows here. Me.Close does not return, so the rest of this method
-        ' still runs and fills the pickers with that default date.
+        ' failed server date shows here. The method exits after Me.Close, so the pickers are
+        ' never filled with that default date.
         If dteSunucuTarihi = Nothing Then
 
             Me.Close()
+            Exit Sub
         Else
 
             dteSunucuTarihi = dteSunucuTarihi.Date
