@@ -51,13 +51,15 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaStanddan
             Next
 
             If pbytParamSipOkutma = 0 Or pbytParamSipOkutma = 2 Then
-                ' If MiktarHesapla2 fails, that unit adds nothing to the total, and the deletion
-                ' still goes ahead with the remaining amount.
+                ' If MiktarHesapla2 fails, a message is shown and the deletion is cancelled.
                 Try
                     If Not lngPaketPntr = 0 Then
                         lngMiktar += MiktarHesapla2(strStokKodu, lngPaketPntr, dr("PAKET"), 1)
                     End If
                 Catch ex As Exception
+                    Cursor.Current = Cursors.Default
+                    MsgBox("Miktar hesaplanamadı. Stok silinemedi!" & vbNewLine & "Mesaj:" & ex.Message, MsgBoxStyle.Critical, "STOK SİL")
+                    Exit Sub
                 End Try
             End If
 
@@ -67,11 +69,14 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaStanddan
                         lngMiktar += MiktarHesapla2(strStokKodu, lngKoliPntr, dr("KOLI"), 1)
                     End If
                 Catch ex As Exception
+                    Cursor.Current = Cursors.Default
+                    MsgBox("Miktar hesaplanamadı. Stok silinemedi!" & vbNewLine & "Mesaj:" & ex.Message, MsgBoxStyle.Critical, "STOK SİL")
+                    Exit Sub
                 End Try
             End If
 
-            ' A zero total, for example when no unit is defined or every conversion failed, stops
-            ' the deletion before the stock check.
+            ' A zero total, for example when no unit is defined, stops the deletion before the
+            ' stock check.
             If lngMiktar = 0 Then
                 MsgBox("Miktar sıfır hesaplandı. Stok silinemedi!", MsgBoxStyle.Exclamation, "STOK SİL")
             Else
@@ -178,7 +183,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaStanddan
     Private Sub cmbBirim_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles cmbBirim.KeyDown
         Select Case e.KeyCode
             Case Keys.Enter
-                Button_Ekle()
+                If btnEkle.Enabled Then Button_Ekle()
             ' F1 and F2 work here the same way as in the quantity box.
             Case Keys.F1
                 If btnCikar.Enabled Then Button_Cikar()
