@@ -332,6 +332,7 @@ Public Class frm_SiparisKabul2
         Me.cmbOdeme.Items.Clear()
 
         ds = WebServisIslem(0, "sp_EB_OdemePlaniSec", pstrProcName, pObjParam)
+        If IsNothing(ds) Then Exit Sub
         row = ds.Tables(0).NewRow
         row(0) = -1
         row(1) = ""
@@ -372,6 +373,7 @@ Public Class frm_SiparisKabul2
         Dim dtTempDate As DateTime = ServerTarihi()
         If dtTempDate = Nothing Then
             Me.Close()
+            Exit Sub
         Else
             dtTempDate = dtTempDate.Date
         End If
@@ -563,7 +565,7 @@ Public Class frm_SiparisKabul2
             pnlMiktar.Enabled = True
             Dim intRow As Integer = grdListe.CurrentRowIndex
             ' dr is the row Button_Tamam later writes back into.
-            dr = dsListe.Tables(0).Rows(intRow)
+            dr = dsListe.Tables(0).DefaultView(intRow).Row
             ' Grid cells are read by position in the order GridKolonHazirla adds them: 0 is STOK
             ' KODU, 3 is MIKTAR and 4 is PARTI.
             txtStokKodu.Text = grdListe(intRow, 0)
@@ -621,8 +623,8 @@ Public Class frm_SiparisKabul2
                             MsgBoxStyle.Exclamation, "UYARI")
                 End If
                 MiktarTemizle()
-                ' The edited row is found again in the table so the grid can return to it.
-                Dim intIndex As Integer = dsListe.Tables(0).Rows.IndexOf(dr)
+                ' The edited row is found again in the grid's view so the grid can return to it.
+                Dim intIndex As Integer = GorunumSatirBul(dsListe.Tables(0).DefaultView, dr)
                 grdListe.Focus()
                 If grdListe.CurrentRowIndex > -1 Then
                     grdListe.UnSelect(grdListe.CurrentRowIndex)
@@ -1180,9 +1182,9 @@ SipTeslimHazırlik:
         If IsNothing(dsListe) = False Then
             With dsListe.Tables(0)
                 .TableName = "IRSALIYE"
-                ' Keying on STOK KODU makes the load throw if the same stock code appears on two
+                ' Keyed on STOK KODU with SATIR NO, so the same stock code may appear on two
                 ' lines of one note.
-                .PrimaryKey = New DataColumn() {.Columns("STOK KODU")}
+                .PrimaryKey = New DataColumn() {.Columns("STOK KODU"), .Columns("SATIR NO")}
             End With
             ' An empty result leaves the form as it was and shows no message.
             If dsListe.Tables(0).Rows.Count > 0 Then

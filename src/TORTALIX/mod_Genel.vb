@@ -2291,6 +2291,14 @@ Module mod_Genel
 
         Return strDepolar
     End Function
+    ' The position of a table row in a (sorted) view, or -1 when the view does not show it.
+    Public Function GorunumSatirBul(ByVal dv As DataView, ByVal row As DataRow) As Integer
+        Dim k As Integer
+        For k = 0 To dv.Count - 1
+            If dv(k).Row Is row Then Return k
+        Next
+        Return -1
+    End Function
     Public Function BirimFiyatHesapla(ByVal strStokKodu As String, ByVal dTarih As Date, Optional ByVal strDepo As String = "") As Double
         Dim dsTemp As DataSet
         Dim objParam(1) As Object
