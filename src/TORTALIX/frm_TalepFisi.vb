@@ -316,6 +316,7 @@ Public Class frm_TalepFisi
         ' A midnight value is taken as the server date not being available, and the form closes.
         If dtTarih = #12:00:00 AM# Then
             Me.Close()
+            Exit Sub
         Else
             dtTarih = dtTarih.Date
         End If
@@ -324,6 +325,7 @@ Public Class frm_TalepFisi
         lblDurum.Text = "Yeni Fiş"
         mblnDegisiklikVar = False
         mintSatirNo = -1
+        mintFlag = 0
         txtEvrakNo.Text = ""
         lblTxtEvrakNo.Text = ""
         lblTxtEvrakSeri.Text = pstrGnParTalepSeri
@@ -575,6 +577,10 @@ Public Class frm_TalepFisi
                 Exit Sub
             End If
 
+            If mblnStokPartiLotTakip Then
+                mstrPartiKodu = txtParti.Text
+                mintLotNo = CInt(txtLot.Text)
+            End If
             ' The values must follow the primary key order: barcode, parti, lot.
             Dim object2() As Object = {txtBarkod.Text, mstrPartiKodu, mintLotNo}
 
