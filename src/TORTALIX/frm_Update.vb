@@ -92,7 +92,8 @@ Public Class frm_Update
         Try
             UpdateUrl = FenbedorWebService.GetUpdateUrl
         Catch ex As Exception
-            MsgBox(ex.Message & vbCrLf & "URL:" & UpdateUrl)
+            MsgBox(ex.Message & vbCrLf & "URL:" & FenbedorWebService.Url)
+            Me.Close()
             Exit Sub
         End Try
         StartUpdate()
@@ -161,6 +162,11 @@ Public Class frm_Update
     End Sub
 
 
+    Private Sub CloseForm(ByVal sender As Object, ByVal e As EventArgs)
+        Cursor.Current = Cursors.Default
+        Me.Close()
+    End Sub
+
     Private Sub StartUpdate()
         Try
             m_req = CType(HttpWebRequest.Create(UpdateUrl & UpdateFile), HttpWebRequest)
@@ -180,6 +186,7 @@ Public Class frm_Update
                 m_resp = CType(m_req.EndGetResponse(res), HttpWebResponse)
             Catch webex As WebException
                 MsgBox(webex.Message)
+                Me.Invoke(New EventHandler(AddressOf CloseForm))
                 Exit Sub
             End Try
 
@@ -190,6 +197,9 @@ Public Class frm_Update
             m_resp.GetResponseStream().BeginRead(dataBuffer, 0, DataBlockSize, New AsyncCallback(AddressOf OnDataRead), Me)
         Catch er As Exception
             MsgBox(er.Message)
+            If m_fs IsNot Nothing Then m_fs.Close() : File.Delete(DownloadDir & "\" & UpdateFile)
+            If m_resp IsNot Nothing Then m_resp.Close()
+            Me.Invoke(New EventHandler(AddressOf CloseForm))
         End Try
     End Sub
 
@@ -214,6 +224,20 @@ Public Class frm_Update
             End If
         Catch ex As Exception
             MsgBox(ex.Message)
+            Try
+                If m_fs IsNot Nothing Then m_fs.Close()
+            Catch
+            End Try
+            m_fs = Nothing
+            Try
+                m_resp.Close()
+            Catch
+            End Try
+            Try
+                File.Delete(DownloadDir & "\" & UpdateFile)
+            Catch
+            End Try
+            Me.Invoke(New EventHandler(AddressOf CloseForm))
         End Try
     End Sub
 End Class
