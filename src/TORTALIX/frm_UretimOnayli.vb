@@ -465,6 +465,7 @@ Public Class frm_UretimOnayli
         ' is dropped so the limit checks compare whole days.
         If dMerkezTarihi = Nothing Then
             Me.Close()
+            Exit Sub
         Else
             dMerkezTarihi = dMerkezTarihi.Date
         End If
@@ -786,7 +787,10 @@ Public Class frm_UretimOnayli
 
             mdsIsEmri.Clear()
 
-            If mdsListe.Tables(0).Rows.Count = 0 Then Exit Sub
+            If mdsListe.Tables(0).Rows.Count = 0 Then
+                frmStatusMessage.Hide()
+                Exit Sub
+            End If
 
             Cursor.Current = Cursors.WaitCursor
 
@@ -807,8 +811,9 @@ Public Class frm_UretimOnayli
     End Sub
     ''' <summary>
     ''' This runs on a worker thread when the asynchronous call ends. strSonuc starts as "*", so a
-    ''' failed EndOnayliUretim is handled as an error further on. Controls may only be touched on
-    ''' the UI thread, which is why IslemTamamlandi is reached through Invoke.
+    ''' failed EndOnayliUretim is handled as an error further on, with its message after the "*".
+    ''' Controls may only be touched on the UI thread, which is why IslemTamamlandi is reached
+    ''' through Invoke.
     ''' </summary>
     Private Sub UretimCallback(ByVal ar As IAsyncResult)
         Dim strSonuc As String = "*"
@@ -818,9 +823,8 @@ Public Class frm_UretimOnayli
 
             Try
                 strSonuc = wsTemp.EndOnayliUretim(ar)
-            Catch ex As System.Net.WebException
-                frmStatusMessage.Hide()
-                MsgBox(ex.Message, MsgBoxStyle.Exclamation, "UYARI")
+            Catch ex As Exception
+                strSonuc = "*" & ex.Message
             End Try
         Catch ex As System.Net.WebException
             frmStatusMessage.Hide()
@@ -869,7 +873,7 @@ Public Class frm_UretimOnayli
                 Dim intIndex As Integer = CInt(strSonuc.Split("|"c).GetValue(1))
                 ' The previous selection is cleared before the row named by the server is
                 ' selected.
-                If grdListe.CurrentRowIndex <> 0 AndAlso grdListe.CurrentRowIndex > -1 Then grdListe.UnSelect(grdListe.CurrentRowIndex)
+                If grdListe.CurrentRowIndex > -1 Then grdListe.UnSelect(grdListe.CurrentRowIndex)
                 grdListe.Select(intIndex)
                 grdListe.CurrentRowIndex = intIndex
             Else
@@ -951,6 +955,7 @@ Public Class frm_UretimOnayli
         Cursor.Current = Cursors.WaitCursor
         ' A date in a year before the working year pstrYil is rejected.
         If dtpTarih.Value.Year < CInt(pstrYil) Then
+            Cursor.Current = Cursors.Default
             MsgBox("Geçmiş yıla veri girilemez.", MsgBoxStyle.Exclamation, "UYARI")
             TabControl1.SelectedIndex = 0
             dtpTarih.Focus()
@@ -1109,6 +1114,20 @@ Public Class frm_UretimOnayli
         ' txtParti and its Tag, so mstrPartiKodu and mintLotNo are set here.
         If mblnStokPartiLotTakip Then
             If Not StokPartiGetir() Then Exit Sub
+            If Not mblnDuzelt Then
+                Dim varKey(2) As Object
+                varKey(0) = txtBarkod.Text
+                varKey(1) = mstrPartiKodu
+                varKey(2) = mintLotNo
+                Dim drTemp As DataRow = mdsListe.Tables(0).Rows.Find(varKey)
+                If drTemp Is Nothing Then
+                    mdblOncekiMiktar = 0
+                    mdblKayitliMiktar = 0
+                Else
+                    mdblOncekiMiktar = CDbl(drTemp("MIKTAR"))
+                    mdblKayitliMiktar = CDbl(drTemp("KAYITLIMIKTAR"))
+                End If
+            End If
         End If
 
         ' When editing, the typed amount replaces the row, so only that amount is stock-checked.
@@ -1199,7 +1218,7 @@ Public Class frm_UretimOnayli
     End Sub
     Private Sub Button_SatirSil()
         Cursor.Current = Cursors.Default
-        ' Any failure is ignored, such as having no current row, and the entry area is still
+        ' Any failure, such as having no current row, is reported, and the entry area is still
         ' cleared afterwards.
         Try
             Cursor.Current = Cursors.WaitCursor
@@ -1217,8 +1236,11 @@ Public Class frm_UretimOnayli
             varKey(2) = mintLotNo
             mdsListe.Tables(0).Rows.Find(varKey).Delete()
             mdsListe.AcceptChanges()
+            lblToplam.Text = ToplamMiktar()
             MsgBox(strUrunAdi & " silindi!", MsgBoxStyle.Information, "BİLGİ")
         Catch ex As Exception
+            Cursor.Current = Cursors.Default
+            MsgBox("Hata! Blok:Button_SatirSil" & ControlChars.NewLine & "Mesaj:" & ex.Message, MsgBoxStyle.Critical, "HATA")
         End Try
         BarkodTemizle()
         Cursor.Current = Cursors.Default
@@ -1235,6 +1257,10 @@ Public Class frm_UretimOnayli
             ' kept apart from txtParti so ListeyeEkle can still find the original row after the
             ' batch is changed.
             txtBarkod.Text = CStr(grdListe.Item(varIndex, 1))
+            mstrPartiKodu = CStr(grdListe.Item(varIndex, 6))
+            mintLotNo = CInt(grdListe.Item(varIndex, 7))
+            BarkoddanStokGetir()
+            If Not mblnDuzelt Then Exit Try
             cmbCikisDepo.SelectedValue = grdListe.Item(varIndex, 0)
             txtMiktar.Text = CStr(grdListe.Item(varIndex, 5))
             mstrKayitliPartiKodu = CStr(grdListe.Item(varIndex, 6))
