@@ -124,6 +124,7 @@ Public Class frm_UretimOnayliGiris
                     ' Exit Sub skips the box clearing at the end, which is not needed once this
                     ' form is closed.
                     Me.Close()
+                    System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
                     Exit Sub
                 Catch exp As Exception
                     System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
