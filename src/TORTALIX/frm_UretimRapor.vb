@@ -68,6 +68,7 @@ Public Class frm_UretimRapor
         ' be read, so the form is closed.
         If dtTarih = CDate(Nothing) Then
             Me.Close()
+            Exit Sub
         Else
             dtTarih = dtTarih.Date
         End If
