@@ -129,7 +129,10 @@ Public Class frm_UrunBozmaGiris
     Private Sub txtEvrakNo_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtEvrakNo.KeyDown
         If txtEvrakNo.Text <> "" Then
             If e.KeyCode = Keys.Enter Then
-                EvrakGetir(txtEvrakSeri.Text, CInt(txtEvrakNo.Text))
+                Dim intEvrakNo As Integer
+                If Integer.TryParse(txtEvrakNo.Text, intEvrakNo) Then
+                    EvrakGetir(txtEvrakSeri.Text, intEvrakNo)
+                End If
             End If
         End If
     End Sub
@@ -144,7 +147,10 @@ Public Class frm_UrunBozmaGiris
                 ' A 13-character barcode is read as a two-character prefix, ten digits of document
                 ' number and one final character that is ignored. For example, "26" + "0000001234"
                 ' + one more character yields 1234.
-                EvrakGetir(txtEvrakSeri.Text, CInt(txtBarkod.Text.Substring(2, 10)))
+                Dim intEvrakNo As Integer
+                If Integer.TryParse(txtBarkod.Text.Substring(2, 10), intEvrakNo) Then
+                    EvrakGetir(txtEvrakSeri.Text, intEvrakNo)
+                End If
             End If
         End If
     End Sub
@@ -165,7 +171,10 @@ Public Class frm_UrunBozmaGiris
     End Sub
 
     Private Sub btnTamam_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTamam.Click
-        EvrakGetir(txtEvrakSeri.Text, CInt(txtEvrakNo.Text))
+        Dim intEvrakNo As Integer
+        If Integer.TryParse(txtEvrakNo.Text, intEvrakNo) Then
+            EvrakGetir(txtEvrakSeri.Text, intEvrakNo)
+        End If
     End Sub
 End Class
 End Namespace
