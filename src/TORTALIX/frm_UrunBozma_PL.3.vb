@@ -245,8 +245,8 @@ Partial Public Class frm_UrunBozma_PL
             primaryKeyValues(2) = mintLotNo
 
             ' Find needs the list table's primary key to be column 1, lot code and lot number, in
-            ' that order. If no row matches, Delete throws, the empty Catch swallows it, and the
-            ' line stays without a message.
+            ' that order. If no row matches, Delete throws, the Catch shows the error, and the
+            ' line stays.
             mdsListe.Tables(0).Rows.Find(primaryKeyValues).Delete()
             ' AcceptChanges right after Delete removes the row from Rows. Otherwise an unchanged
             ' row would stay as Deleted, Rows.Count would still include it, and BarkodTemizle
@@ -257,6 +257,8 @@ Partial Public Class frm_UrunBozma_PL
          End If
 
       Catch ex As Exception
+         Cursor.Current = Cursors.Default
+         MsgBox("Hata! Blok:Button_SatirSil " & vbNewLine & "Mesaj:" & ex.Message, MsgBoxStyle.Critical, "HATA")
       End Try
       BarkodTemizle()
       Cursor.Current = Cursors.Default
