@@ -101,9 +101,10 @@ Partial Public Class frm_UrunBozma_PL
         dtpTarih.Enabled = pblnParamUrtTarihEnabled
 
         Dim dTarih As DateTime = ServerTarihi()
-        ' Me.Close does not end this method, so the remaining reset steps still run.
+        ' Me.Close does not end this method, so the method exits right after it.
         If dTarih = Nothing Then
             Me.Close()
+            Exit Sub
         Else
             dTarih = dTarih.Date
         End If
