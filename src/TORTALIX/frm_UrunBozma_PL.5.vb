@@ -59,6 +59,11 @@ Partial Public Class frm_UrunBozma_PL
             'Bozulacak ürünlerin maliyetlerini buluyoruz
             For y = 0 To mdsListe.Tables(0).Rows.Count - 1
                 dblStokFiyat = BirimFiyatHesapla(mdsListe.Tables(0).Rows(y).Item("STOK KODU"), dtpTarih.Value.Date) 'bozulacak ürünün birim fiyatını al
+                If dblStokFiyat = -1 Then
+                    Cursor.Current = Cursors.Default
+                    frmStatusMessage.Hide()
+                    Return False
+                End If
 
                 dblBirimFiyat(y) = 0
                 ' dblBirimFiyat holds prices kept as they are. dblCinsMaliyet holds per-unit
@@ -571,6 +576,11 @@ Partial Public Class frm_UrunBozma_PL
         strServis(1) = txtUrunParti.Text.Trim
         strServis(2) = mdblUrunMiktar
         dsUretim = WebServisIslem(0, "sp_EB_UrunBozmaUretimGetir_1", strParam, strServis)
+
+        If dsUretim Is Nothing Then
+            Cursor.Current = Cursors.Default
+            Exit Sub
+        End If
 
         If dsUretim.Tables(0).Rows.Count = 0 Then
             Cursor.Current = Cursors.Default
