@@ -102,7 +102,7 @@ Partial Public Class frm_UrunBozma_PL
     ''' </summary>
     Private Sub Button_UrunParti()
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
-        Me.txtParti.Focus()
+        Me.txtUrunParti.Focus()
         Using parti_liste As New frm_PartiListe
 
             parti_liste.pstrStok = Me.txtUrunKodu.Text.Trim
