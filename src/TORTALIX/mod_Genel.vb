@@ -247,7 +247,7 @@ Module mod_Genel
                 Else
                     sDecimalPart = sZero.Substring(lDotPos)
                     If sDecimalPart.Length < bytDecimalNo + 1 Then
-                        sDecimalPart = sDecimalPart & "0"
+                        sDecimalPart = sDecimalPart.PadRight(bytDecimalNo + 1, "0"c)
                     End If
 
                     If sDecimalPart.Length > bytDecimalNo + 1 Then
@@ -273,10 +273,6 @@ Module mod_Genel
             End If
         End While
 
-
-        If sZero.Length > 6 Then
-            sZero = sZero.Substring(0, 6)
-        End If
 
         'Format the numbers until the decimal part
         For i = 0 To Math.Floor((sZero.Length - (1 + i)) / 3) - 1
@@ -471,7 +467,7 @@ Module mod_Genel
 
             EanWithCheckSum = str13
         Catch ex As Exception
-            EanWithCheckSum = str12 & "9"
+            Throw
         End Try
     End Function
     Public Function getAB(ByVal FirstFlag As Integer, ByVal datachar As String, ByVal position As Integer) As String
@@ -556,9 +552,9 @@ Module mod_Genel
 
             strParam = "@NO"
             objParam(0) = pintUserNo
-            strParam += "@FIRMA"
+            strParam += "|@FIRMA"
             objParam(1) = pstrDb.Split("_").GetValue(1)
-            strParam += "@PASIF"
+            strParam += "|@PASIF"
             objParam(2) = bytAktifPAsif
 
             dsTemp = WebServisIslem(1, "sp_EB_KullaniciFirmaGuncelle", strParam, objParam)
@@ -1262,7 +1258,6 @@ Module mod_Genel
                 Exit Function
             End If
         End Try
-        MsgBox("TRUE")
         Return True
     End Function
     Public Function MailGonder_2(ByVal strFrom As String, ByVal strTo As String, ByVal strSubject As String, ByVal strMessage As String, ByVal fileList() As String) As Boolean
