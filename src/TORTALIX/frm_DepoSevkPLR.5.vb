@@ -374,8 +374,7 @@ Partial Public Class frm_DepoSevkPLR
                     mblnDegisiklikVar = True
                     txtBelgeNo.Text = mdsSonuc.Tables(0).Rows(0).Item("EVRAK NO")
                     mblnDegistir = True
-                    EvrakGetir()
-                    FormDurumu_EvrakGetir()
+                    If EvrakGetir() = True Then FormDurumu_EvrakGetir()
                 End If
             End If
         End If
