@@ -72,9 +72,8 @@ Partial Public Class frm_ReceteliUretim
                 ' The second part is used as a grid row index, so the failing row becomes the
                 ' current one.
                 Dim intSatirNo As Integer = CInt(strSonuc.Split("|"c).GetValue(1))
-                ' The previous current row is unselected first, except when it is row 0 or there
-                ' is none.
-                If grdListe.CurrentRowIndex <> 0 AndAlso grdListe.CurrentRowIndex > -1 Then
+                ' The previous current row is unselected first, unless there is none.
+                If grdListe.CurrentRowIndex > -1 Then
                     grdListe.UnSelect(grdListe.CurrentRowIndex)
                 End If
                 grdListe.Select(intSatirNo)
