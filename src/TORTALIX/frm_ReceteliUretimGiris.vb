@@ -100,6 +100,7 @@ Public Class frm_ReceteliUretimGiris
                     ' The recipe kind goes to the form's combo after its Load (Temizle sets it to Normal).
                     frm.cmbRecete.SelectedIndex = CInt(ds.Tables(0).Rows(0).Item("CINS"))
                     Me.Close()
+                    Windows.Forms.Cursor.Current = Cursors.Default
                     Exit Sub
 
                 Catch ex As Exception

@@ -111,6 +111,7 @@ Public Class frm_ReceteliUretimOnayliGiris_PL
                     frm.pstrIsEmriKodu = strIsEmriNo
                     frm.Show()
                     Me.Close()
+                    Windows.Forms.Cursor.Current = Cursors.Default
                     ' Returns here so the closed form's boxes are not cleared.
                     Exit Sub
 
