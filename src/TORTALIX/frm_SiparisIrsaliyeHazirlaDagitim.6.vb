@@ -142,7 +142,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaDagitim
         If MsgBox("İrsaliye tarihi güncellensin mi?", 36, "TARİH GÜNCELLEME") = 6 Then
             blnIrsTarihGuncelle = True
             Cursor.Current = Cursors.WaitCursor
-            If Not DatasetTabloHazirlaStokHarTarih() Then Return False
+            If Not DatasetTabloHazirlaStokHarTarih() Then Cursor.Current = Cursors.Default : Return False
 
             Dim strSonuc As String = ""
             strSonuc = SiparisIrsaliyeTarihGuncelle(dsTarih)
