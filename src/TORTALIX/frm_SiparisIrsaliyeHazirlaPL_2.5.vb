@@ -158,6 +158,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPL_2
 
                 ' A deleted order is cleared before any of its fields are copied onto the form.
                 If blnSiparisSilindi Then
+                    Cursor.Current = Cursors.Default
                     MsgBox("Sipariş silinmiştir. İşlem yapılamaz!", MsgBoxStyle.Information, "BİLGİ")
                     Temizle()
                     Exit Sub
@@ -213,6 +214,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPL_2
                     ' FarkTamamlandi leaves the order loaded and skips the screen setup and status update
                     ' that follow.
                     Case FarkSonuc.FarkTamamlandi
+                        Cursor.Current = Cursors.Default
                         Exit Sub
                 End Select
             End If

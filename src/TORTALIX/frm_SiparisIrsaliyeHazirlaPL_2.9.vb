@@ -78,6 +78,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPL_2
             Cursor.Current = Cursors.WaitCursor
 
             If Not DatasetTabloHazirlaStokHarTarih() Then
+                Cursor.Current = Cursors.Default
                 Return False
             End If
 
@@ -398,7 +399,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPL_2
             If Not dsPartiLot Is Nothing Then
                 With dsPartiLot.Tables(0)
                     If .Rows.Count > 0 Then
-                        strPartiKodu = txtParti.Text
+                        strPartiKodu = txtParti.Text.Trim
                         ' Only the first row's lot is taken when several rows come back.
                         intLotNo = .Rows(0).Item("LOT")
                         mintLotNo = intLotNo
