@@ -68,7 +68,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPaketten
             Row.Item("@FIYATLISTENO") = dsBarkod.Tables(0).Rows(0).Item("FIYATLISTENO")
             Row.Item("@PLASIYERKODU") = dsBarkod.Tables(0).Rows(0).Item("SATICIKODU") '10
             Row.Item("@EXIMKODU") = strEximKodu
-            Row.Item("@HARTARIH") = dtpIrsTarih.Value
+            Row.Item("@HARTARIH") = dtpIrsTarih.Value.Date
             ' Stock movement uses the note depot as both source and target. The transfer between
             ' depots is carried by the depot slip instead.
             Row.Item("@KAYNAKDEPO") = cmbIrsDepo.SelectedValue
@@ -96,8 +96,6 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPaketten
             Dim Row As DataRow
 
             Row = dsDepoFis.Tables(0).NewRow
-            ' Only the date part is stored here, while the stock movement row takes the picker's
-            ' full value.
             Row.Item("@HARTARIH") = dtpIrsTarih.Value.Date
             If txtIrsNo.Text.Trim = "" Then
                 frmStatusMessage.Hide()

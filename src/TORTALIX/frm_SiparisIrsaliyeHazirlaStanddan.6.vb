@@ -86,7 +86,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaStanddan
             drSH.Item("@FIYATLISTENO") = dsBarkod.Tables(0).Rows(0).Item("FIYATLISTENO")
             drSH.Item("@PLASIYERKODU") = dsBarkod.Tables(0).Rows(0).Item("SATICIKODU")
             drSH.Item("@EXIMKODU") = strEximKodu
-            drSH.Item("@HARTARIH") = dtpIrsTarih.Value
+            drSH.Item("@HARTARIH") = dtpIrsTarih.Value.Date
             drSH.Item("@KAYNAKDEPO") = cmbIrsDepo.SelectedValue
             ' Source and target are both the note depot; the depot-to-depot move is prepared
             ' separately by DepoFisHazirlik.
