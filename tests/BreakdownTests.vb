@@ -96,6 +96,11 @@ Public Class BreakdownTests
         Okut(Kontrol(frm, "txtPer1"), "2980000000010")
         Tus(Kontrol(frm, "txtPer2"), Keys.F4)
         Assert.Equal("Göndermeden önce makine seçiniz!", Mesajlar.Last())
+        CType(Kontrol(frm, "cmbMakine"), ComboBox).SelectedValue = "127.0.0.2"
+        Okut(Kontrol(frm, "txtIsemri"), "2626010000991")                   ' an order that is not planned
+        Assert.Equal("İşemrine ait ürün bulunmadı!", Mesajlar.Last())
+        Tus(Kontrol(frm, "txtPer2"), Keys.F4)
+        Assert.Equal("Lütfen işemri giriniz!", Mesajlar.Last())
     End Sub
 
     <Fact>
@@ -112,6 +117,15 @@ Public Class BreakdownTests
         Assert.Equal("*ENJEKSİYON 1 (127.0.0.1) PLC'ye yazıldı.", Mesajlar.Last())
         Dim dt As DataTable = Sorgu("SELECT ip, machine_code, item_code, status_address, staff1, staff2, total_cavities, working_cavities FROM plc_writes")
         Assert.Equal({"127.0.0.1", "11", "150.02.001", "200", "101", "102", "8", "6"}, dt.Rows.Cast(Of DataRow).Single().ItemArray.Select(Function(v) CStr(v)))
+        Kontrol(frm, "txtMakine").Text = "2970000000011"                   ' the next job: its product looked up, then cleared
+        Kontrol(frm, "txtUrunBarkod").Text = "8690001000035"
+        Kontrol(frm, "txtPer1").Text = "2980000000010"
+        Kontrol(frm, "txtTopGoz").Text = "8"
+        Kontrol(frm, "txtCalGoz").Text = "6"
+        Tikla(Kontrol(frm, "btnUrunSil"))
+        Tikla(Kontrol(frm, "btnGonder"))
+        Assert.Equal("Lütfen ürün giriniz!", Mesajlar.Last())
+        Assert.Equal(1, Sorgu("SELECT id FROM plc_writes").Rows.Count)
     End Sub
 
     <Fact>

@@ -74,7 +74,7 @@ Public Class CountingTests
         Assert.Equal(6.0, CDbl(dtYerel.Rows(0)(1)))
 
         Tikla(Kontrol(frm, "btnSakla"))
-        Assert.Equal("1 no'lu sayım kaydedildi.", Mesajlar.Last())
+        Assert.Equal({"1 no'lu sayım kaydedildi.", "1 no'lu sayım tamamlanmıştır."}, Mesajlar.Skip(Mesajlar.Count - 2))   ' the finished count stays shown
         Dim dt As DataTable = Sorgu("SELECT item_code, qty, depot_no FROM count_results WHERE doc_no = 1 ORDER BY line_no")
         Assert.Equal({"150.01.001", "150.01.001", "150.02.001"}, dt.Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))))
         Assert.Equal({6.0, 12.0, 3.0}, dt.Rows.Cast(Of DataRow).Select(Function(r) CDbl(r(1))))
@@ -120,7 +120,7 @@ Public Class CountingTests
         Assert.Equal(3, dtYerel.Rows.Count)
 
         Tikla(Kontrol(frm, "btnSakla"))
-        Assert.Equal("1 no'lu sayım kaydedildi.", Mesajlar.Last())
+        Assert.Equal({"1 no'lu sayım kaydedildi.", "1 no'lu sayım tamamlanmıştır."}, Mesajlar.Skip(Mesajlar.Count - 2))   ' the finished count stays shown
         Dim dt As DataTable = Sorgu("SELECT r.item_code, r.lot_code, r.shelf_code, r.qty FROM count_results r JOIN count_lines l ON l.doc_no = r.doc_no AND l.source = 'PLR' AND l.barcode = '8690001000011' ORDER BY r.line_no")
         Assert.Equal({"150.01.001", "NK2601", "R-01-01", "4"}, dt.Rows(0).ItemArray.Select(Function(v) CStr(v)))
         Assert.Equal({4.0, 6.0, 40.0}, dt.Rows.Cast(Of DataRow).Select(Function(r) CDbl(r("qty"))))

@@ -50,6 +50,10 @@ Public Class Picking2Tests
         Dim dt As DataTable = Irsaliye(902)
         Assert.Equal({"ISP", "150.01.001", "NK2602", "2", "12", "3"}, dt.Rows(0).ItemArray.Select(Function(v) CStr(v)))
         Assert.Equal({"ISP", "150.01.001", "NK2602", "2", "12", "19"}, dt.Rows(1).ItemArray.Select(Function(v) CStr(v)))
+        Okut(Kontrol(frm, "txtBarkod"), "8690002000010")               ' the same lot again, typed with a trailing space
+        Okut(Kontrol(frm, "txtParti"), "NK2602 ")
+        Okut(Kontrol(frm, "txtMiktar"), "1")
+        Assert.Equal({"ISP", "150.01.001", "NK2602", "2", "18", "3"}, Irsaliye(902).Rows(0).ItemArray.Select(Function(v) CStr(v)))
 
         Okut(Kontrol(frm, "txtBarkod"), "8690001000042")              ' DUŞ JELİ: not on the order
         Okut(Kontrol(frm, "txtMiktar"), "1")
@@ -143,6 +147,10 @@ Public Class Picking2Tests
         Dim dt As DataTable = Sorgu("SELECT line_no, first_box, last_box, invoice_code, qty, box_count, width FROM packing_list_lines WHERE order_no = 904 AND list_type = 2 ORDER BY line_no")
         Assert.Equal({"1", "1", "1", "3304.99", "24", "1", "60"}, dt.Rows(0).ItemArray.Select(Function(v) CStr(v)))
         Assert.Equal({"2", "1", "1", "3305.10", "48", "0", "60"}, dt.Rows(1).ItemArray.Select(Function(v) CStr(v)))
+        CType(Kontrol(frm, "grdListe"), DataGrid).CurrentCell = New DataGridCell(0, 0)   ' the crème's line, saved again
+        Tikla(Kontrol(frm, "btnSec"))
+        Tus(Kontrol(frm, "txtMiktar"), Keys.Enter)
+        Assert.Equal("1", CStr(Sorgu("SELECT box_count FROM packing_list_lines WHERE order_no = 904 AND list_type = 2 AND line_no = 1").Rows(0)(0)))
 
         Tikla(Kontrol(frm, "btnYazdir"))
         Assert.Contains("RAPOR: rpt_CekiListesi.rpt", Ciktilar("print").Last())

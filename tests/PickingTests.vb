@@ -34,6 +34,12 @@ Public Class PickingTests
         Assert.Contains("Hata! 150.02.002 kodlu stok siparişte yok.", Mesajlar.Last())
         Assert.Equal(2, Irsaliye("ISP", 101).Rows.Count)
 
+        Okut(Kontrol(frm, "txtBarkod"), "8690001000011")              ' batch typed with a trailing space
+        Okut(Kontrol(frm, "txtParti"), "NK2601 ")
+        Okut(Kontrol(frm, "txtMiktar"), "1")
+        Assert.Equal({"150.01.001", "NK2601", "1", "4"}, Irsaliye("ISP", 101).Rows(0).ItemArray.Select(Function(v) CStr(v)))
+        Assert.Equal(2, Irsaliye("ISP", 101).Rows.Count)
+
         Tikla(Kontrol(frm, "btnFark"))
         Assert.Contains("RAPOR: rpt_SiparisIrsaliyeFark.rpt", Ciktilar("print").Last())
         Tikla(Kontrol(frm, "btnIrsaliyeSil"))
@@ -63,6 +69,12 @@ Public Class PickingTests
         Okut(Kontrol(frm, "txtBarkod"), "8690001000042")
         Okut(Kontrol(frm, "txtMiktar"), "1")
         Assert.Contains("Hata! 150.02.002 kodlu stok siparişte yok.", Mesajlar.Last())
+
+        Okut(Kontrol(frm, "txtBarkod"), "8690001000011")              ' batch typed with a trailing space
+        Okut(Kontrol(frm, "txtParti"), "NK2601 ")
+        Okut(Kontrol(frm, "txtMiktar"), "1")
+        Assert.Equal({"150.01.001", "NK2601", "1", "3"}, Irsaliye("ISP", 102).Rows(0).ItemArray.Select(Function(v) CStr(v)))
+        Assert.Equal(2, Irsaliye("ISP", 102).Rows.Count)
 
         Tikla(Kontrol(frm, "btnFark"))
         Assert.Contains("PARAMETRE @SIPNO = 102", Ciktilar("print").Last())

@@ -25,6 +25,14 @@ Public Class ProductionTests
         Assert.Equal("NEMLENDİRİCİ KREM 50 ML", Kontrol(frm, "txtUrunAdi").Text)
         Assert.Equal(4, frm.grdListe.VisibleRowCount) ' the three recipe lines and the new-line row are drawn
         Assert.Equal("", frm.lblDurum.Text) ' nothing sent yet, so no approval status
+        Okut(Kontrol(frm, "txtBarkod"), "8690001000073GL2601")            ' 398 KG more of the listed lot: 400 > 399,04 in stock
+        CType(Kontrol(frm, "cmbCikisDepo"), ComboBox).SelectedValue = 2
+        Okut(frm.txtMiktar, "398")
+        Assert.Contains("depoda yeterli miktar bulunmuyor", Mesajlar.Last())
+        Assert.Equal(2.0, CDbl(frm.grdListe(0, 5)))
+        Tikla(Kontrol(frm, "btnDuzelt"))                                  ' the listed line is edited as it is
+        Okut(frm.txtMiktar, "0,05")
+        Assert.Equal(0.05, CDbl(frm.grdListe(0, 5)), 6)
         Tikla(Kontrol(frm, "btnDuzelt"))                                  ' GLİSERİN 2 KG → 0,05 KG, in the device's culture
         Okut(Kontrol(frm, "txtBarkod"), Kontrol(frm, "txtBarkod").Text)
         Okut(Kontrol(frm, "txtParti"), "GL2601")
@@ -81,6 +89,7 @@ Public Class ProductionTests
         Dim frmMain As frm_Main1 = GirisYap()
         Okut(Kontrol(MenudenAc(frmMain, "ReceteliUretimOnayliPL"), "txtIsEmriNo"), "2602000012")
         Dim frm As frm_ReceteliUretimOnayli_MINEVAN = Ekran(Of frm_ReceteliUretimOnayli_MINEVAN)()
+        Sorgu("UPDATE general_params SET production_follow_depot = '12,28'") ' depot 12's time is tracked too
         frm.cmbSevkDepo.SelectedValue = 2                                   ' ÜRETİM DEPO: its time/machine/staff is not tracked
         Tikla(frm.btnSakla)
         Bekle(Function() Mesajlar.Contains("Üretim onaya gönderildi!"))

@@ -75,6 +75,10 @@ Public Class SalesTests
         Okut(Kontrol(frm, "txtBarkod"), "8690002000041")                 ' ŞAMPUAN PAKET (4 pieces)
         Okut(Kontrol(frm, "txtMiktar"), "3")
         Assert.Equal(12.0, CDbl(SiparisSatirlari("SS").Rows(0)("qty")))
+        CType(Kontrol(frm, "grdListe"), DataGrid).CurrentRowIndex = 0
+        Tikla(Kontrol(frm, "btnSec"))                                    ' the line picked from the list, 1 more PAKET
+        Okut(Kontrol(frm, "txtMiktar"), "1")
+        Assert.Equal(16.0, CDbl(SiparisSatirlari("SS").Rows(0)("qty")))
         Tikla(Kontrol(frm, "btnEvrakSil"))
         Assert.Contains("Evrak silindi.", Mesajlar)
         Assert.Equal(0, SiparisSatirlari("SS").Rows.Count)
@@ -105,7 +109,7 @@ Public Class SalesTests
         CType(Kontrol(frm, "TabControl1"), TabControl).SelectedIndex = 1
         Okut(Kontrol(frm, "txtBarkod"), "8690001000035")
         Okut(Kontrol(frm, "txtMiktar"), "5")
-        Assert.Contains("*120.09.999 kodlu cari bulunamadı!", Mesajlar)
+        Assert.Contains("Cari seçiniz.", Mesajlar)
         Assert.Equal(0, SiparisSatirlari("ST").Rows.Count)
 
         Tikla(Kontrol(frm, "btnYeni"))

@@ -119,6 +119,22 @@ Public Class ShelfTests
     End Sub
 
     <Fact>
+    Public Sub J5NewSlipAfterASentOneLetsALineBeDeleted()
+        Dim frm As frm_TalepFisi = YeniTalep(GirisYap(), 1, 2)
+        Satir(frm, "8690001000066", "10")
+        Tikla(Kontrol(frm, "btnGonder"))
+        Tikla(Kontrol(frm, "btnYeni"))
+        CType(Kontrol(frm, "cmbHedefDepo"), ComboBox).SelectedValue = 1
+        CType(Kontrol(frm, "cmbKaynakDepo"), ComboBox).SelectedValue = 2
+        CType(Kontrol(frm, "TabControl1"), TabControl).SelectedIndex = 1
+        Satir(frm, "8690001000066", "5")
+        Satir(frm, "8690001000080", "1")
+        CType(Kontrol(frm, "grdListe"), DataGrid).CurrentRowIndex = 1
+        Assert.True(Kontrol(frm, "btnSatirSil").Enabled)
+        frm.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub J5RequestIsNotPrintedWithoutTheDepotsPrinter()
         Dim frm As frm_TalepFisi = YeniTalep(GirisYap(), 1, 3)
         Satir(frm, "8690001000035", "12")
@@ -218,6 +234,20 @@ Public Class ShelfTests
         Assert.Equal("RAF-A01-002", Kontrol(frmFis, "txtRaf").Text)
         Assert.False(Kontrol(frmFis, "btnBitir").Enabled)
         frmFis.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub J7ShelfCountAddsABatchScanOnceWithAutomaticQuantity()
+        Dim frmMain As frm_Main1 = GirisYap()
+        Tikla(Kontrol(MenudenAc(frmMain, "RafSayim"), "btnYeni"))
+        Dim frm As frm_DepoPLRSayim = Application.OpenForms.OfType(Of frm_DepoPLRSayim)().Single()
+        CType(Kontrol(frm, "cmbKaynakDepo"), ComboBox).SelectedValue = 1
+        Okut(Kontrol(frm, "txtRaf"), "RAF-A01-002")
+        Tus(Kontrol(frm, "chkMiktar"), Keys.Enter)                   ' automatic quantity: each scan counts 1
+        Okut(Kontrol(frm, "txtBarkod"), "8690001000028GK2601")       ' lot item: barcode + batch
+        Assert.Equal(1, GridSatirSayisi(frm, "grdListe"))
+        Assert.Equal({"150.01.002", "GK2601", "1"}, Sorgu("SELECT item_code, lot_code, qty FROM shelf_doc_lines").Rows.Cast(Of DataRow).Single().ItemArray.Select(Function(v) CStr(v)))
+        frm.Dispose()
     End Sub
 
     <Fact>
