@@ -669,6 +669,7 @@ Public Class frm_MalKabul
         Dim dtGnTarihi As Date = ServerTarihi()
         If dtGnTarihi = Nothing Then
             Me.Close()
+            Exit Sub
         Else
             dtGnTarihi = dtGnTarihi.Date
         End If

@@ -286,6 +286,7 @@ Public Class frm_VerilenSiparis
         ' Without a server date the form closes.
         If strServerTarihi = Nothing Then
             Close()
+            Exit Sub
         Else
             strServerTarihi = strServerTarihi.Date
         End If
@@ -719,7 +720,7 @@ Public Class frm_VerilenSiparis
                     dsListe.Tables(0).Rows.Add(dr)
                 End If
                 lblToplam.Text = ToplamMiktar()
-                If dsListe.Tables(0).Rows.Count = 0 Then
+                If dsListe.Tables(0).Rows.Count = 1 And blnListedeVar = False Then
                     EvrakHareketleri(4, 0, "", CStr(intEvrakSiraNo), txtEvrakSeri.Text.Trim, "")
                 End If
             Else
@@ -778,7 +779,7 @@ Public Class frm_VerilenSiparis
             Else
                 ' The row is deleted from the table by its barcode key. The view blocks deletes
                 ' only through the grid, not through the table.
-                dsListe.Tables(0).Rows.Find(dr.Item("BARKOD")).Delete()
+                dsListe.Tables(0).Rows.Remove(dsListe.Tables(0).Rows.Find(dr.Item("BARKOD")))
                 dr = Nothing
                 ' Clears the highlight left on the removed row.
                 If grdListe.CurrentRowIndex >= 0 Then
