@@ -335,6 +335,7 @@ Public Class frm_SiparisKabul
         cmbOdeme.Items.Clear()
 
         ds = WebServisIslem(0, "sp_EB_OdemePlaniSec", strParam, oYetki)
+        If IsNothing(ds) Then Exit Sub
 
         ' Two fixed entries go ahead of the service rows: index 0 PEŞİN (NO -1) and index 1 GÜN
         ' (NO 0). Columns are set by position, so the result must hold NO first and ADI third.
@@ -380,6 +381,7 @@ Public Class frm_SiparisKabul
         dtTarih = ServerTarihi()
         If dtTarih = Nothing Then
             Me.Close()
+            Exit Sub
         Else
             ' Only the date part is kept, so the note carries no time of day.
             dtTarih = dtTarih.Date
@@ -656,7 +658,7 @@ Public Class frm_SiparisKabul
                 MiktarTemizle()
                 ' The position is taken from dr after clearing, to put the grid selection back on
                 ' the edited row.
-                intSatir = dsListe.Tables(0).Rows.IndexOf(dr)
+                intSatir = GorunumSatirBul(dsListe.Tables(0).DefaultView, dr)
                 grdListe.Focus()
                 If grdListe.CurrentRowIndex > -1 Then
                     grdListe.UnSelect(grdListe.CurrentRowIndex)
@@ -1250,9 +1252,10 @@ Public Class frm_SiparisKabul
         If Not IsNothing(dsListe) Then
             With dsListe.Tables(0)
                 .TableName = "IRSALIYE"
-                Dim pk(0) As DataColumn
+                Dim pk(1) As DataColumn
                 pk(0) = .Columns("STOK KODU")
-                ' Setting the primary key throws if the note holds the same stock code twice.
+                pk(1) = .Columns("SATIR NO")
+                ' Keyed on STOK KODU with SATIR NO, so the same stock code may appear on two lines.
                 .PrimaryKey = pk
             End With
             ' An empty result leaves the form as it was, with no message.
