@@ -290,7 +290,7 @@ CikisYap:
     Private Sub cmbBirim_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles cmbBirim.KeyDown
         Select Case e.KeyCode
             Case Keys.Enter
-                Button_Ekle()
+                If Me.btnEkle.Enabled Then Button_Ekle()
             Case Keys.F1
                 If Me.btnCikar.Enabled Then Button_Cikar()
 

@@ -204,8 +204,7 @@ yazdir:
         Select Case e.KeyCode
 
             Case Keys.Enter
-                ' Unlike the quantity box, Enter here does not check btnEkle.Enabled.
-                Button_Ekle()
+                If btnEkle.Enabled Then Button_Ekle()
 
             Case Keys.F1
                 If btnCikar.Enabled Then Button_Cikar()

@@ -174,7 +174,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaDagitim
                 ' txtMiktar. In manual mode staff enter the quantity and press Ekle.
                 If ListedeVarYok() Then
                     If blnMiktarOtomatik Then
-                        ListeyeEkle()
+                        Button_Ekle()
                     End If
                 End If
             End If

@@ -460,7 +460,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaDagitim
 
         Select Case e.KeyCode
             Case Keys.Enter
-                Call Button_Ekle()
+                If btnEkle.Enabled Then Call Button_Ekle()
 
             Case Keys.F1
                 ' (F1) Çıkar butonunu işlet

@@ -193,7 +193,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPL
     Private Sub cmbBirim_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles cmbBirim.KeyDown
         Select Case e.KeyCode
             Case Keys.Enter
-                Button_Ekle(mstrStokBarkodu, mstrStokKodu, mstrStokAdi, mintBirimPntr, mblnStokPartiLotTakip, mstrPartiKodu, mintLotNo, mstrRaf, mstrStokAnaGrup, mstrStokAltGrup)
+                If Me.btnEkle.Enabled Then Button_Ekle(mstrStokBarkodu, mstrStokKodu, mstrStokAdi, mintBirimPntr, mblnStokPartiLotTakip, mstrPartiKodu, mintLotNo, mstrRaf, mstrStokAnaGrup, mstrStokAltGrup)
             Case Keys.F1
                 If Me.btnCikar.Enabled Then Button_Cikar()
             Case Keys.F2

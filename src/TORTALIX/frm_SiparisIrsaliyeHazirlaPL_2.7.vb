@@ -214,7 +214,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPL_2
     Private Sub cmbBirim_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles cmbBirim.KeyDown
         Select Case e.KeyCode
             Case Windows.Forms.Keys.Enter
-                Call Button_Ekle(mstrStokBarkodu, mstrStokKodu, mstrStokAdi, mintBirimPntr, mblnStokPartiLotTakip, mstrPartiKodu, mintLotNo, mstrRaf, mstrStokAnaGrup, mstrStokAltGrup)
+                If btnEkle.Enabled Then Call Button_Ekle(mstrStokBarkodu, mstrStokKodu, mstrStokAdi, mintBirimPntr, mblnStokPartiLotTakip, mstrPartiKodu, mintLotNo, mstrRaf, mstrStokAnaGrup, mstrStokAltGrup)
             Case Windows.Forms.Keys.F1
                 If btnCikar.Enabled Then Call Button_Cikar()
             Case Windows.Forms.Keys.F2

@@ -83,7 +83,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPaketten
                 If ListedeVarYok() Then
                     If blnMiktarOtomatik Then
                         'stoğu otomatik listeye ekle (altta ListeyeEkle yapılmamalıdır!)
-                        ListeyeEkle()
+                        Button_Ekle()
                     End If
                 End If
 

@@ -63,7 +63,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaStanddan
                     ' In automatic mode the scan is added at once. In manual mode the user enters
                     ' a quantity and presses Ekle.
                     If blnMiktarOtomatik = True Then
-                        ListeyeEkle()
+                        Button_Ekle()
                     End If
                 End If
             End If
