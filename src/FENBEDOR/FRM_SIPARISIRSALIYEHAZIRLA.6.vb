@@ -288,7 +288,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirla
                 blnIrsTarihGuncelle = True
 
                 Cursor.Current = Cursors.WaitCursor
-                If Not DatasetTabloHazirlaStokHarTarih() Then Return False
+                If Not DatasetTabloHazirlaStokHarTarih() Then Cursor.Current = Cursors.Default : Return False
 
                 Dim pstrSonuc As String = ""
                 pstrSonuc = mod_Genel.SiparisIrsaliyeTarihGuncelle(dsTarih)

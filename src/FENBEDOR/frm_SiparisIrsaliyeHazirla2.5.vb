@@ -421,6 +421,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirla2
             blnIrsTarihGuncelle = True
             Windows.Forms.Cursor.Current = Cursors.WaitCursor
             If Not DatasetTabloHazirlaStokHarTarih() Then
+                Windows.Forms.Cursor.Current = Cursors.Default
                 Return False
             End If
             Dim strSonuc As String = mod_Genel.SiparisIrsaliyeTarihGuncelle(dsTarih)

@@ -450,6 +450,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPaketten
 
             Cursor.Current = Cursors.WaitCursor
             If Not DatasetTabloHazirlaStokHarTarih() Then
+                Cursor.Current = Cursors.Default
                 Return False
             End If
 

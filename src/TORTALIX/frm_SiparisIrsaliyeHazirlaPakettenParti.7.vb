@@ -370,6 +370,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPakettenParti
 
             If Not DatasetTabloHazirlaStokHarTarih() Then
                 'hata!
+                Windows.Forms.Cursor.Current = Cursors.Default
                 Return False
             End If
 

@@ -446,8 +446,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaStanddan
             blnIrsTarihGuncelle = True
 
             Cursor.Current = Cursors.WaitCursor
-            ' A failed preparation returns while the wait cursor is still set.
-            If Not DatasetTabloHazirlaStokHarTarih() Then Return False
+            If Not DatasetTabloHazirlaStokHarTarih() Then Cursor.Current = Cursors.Default : Return False
 
             Dim strHata As String = TORTALIX.mod_Genel.SiparisIrsaliyeTarihGuncelle(dsTarih)
             Cursor.Current = Cursors.Default
