@@ -36,8 +36,13 @@ Public Class frm_UretimPlanli
         If txtIsEmri.TextLength = 13 Then
             ' The barcode is accepted only when recomputing the check digit from the first 12
             ' characters reproduces all 13. Clearing the text re-raises this event with length 0,
-            ' which does nothing.
-            If EanWithCheckSum(txtIsEmri.Text.Substring(0, 12)) = txtIsEmri.Text Then
+            ' which does nothing. A code with a non-digit gives no check digit and is refused.
+            Dim strKontrol As String = ""
+            Try
+                strKontrol = EanWithCheckSum(txtIsEmri.Text.Substring(0, 12))
+            Catch ex As Exception
+            End Try
+            If strKontrol = txtIsEmri.Text Then
                 If IsEmriKontrol() Then PlanliReceteGetir()
             Else
                 MsgBox("Girilen barkod hatalı!", MsgBoxStyle.Exclamation, "UYARI")
@@ -336,7 +341,12 @@ Public Class frm_UretimPlanli
     Private Sub txtKomut_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtKomut.TextChanged
         If txtKomut.TextLength = 13 Then
 
-            If EanWithCheckSum(txtKomut.Text.Substring(0, 12)) = txtKomut.Text Then
+            Dim strKontrol As String = ""
+            Try
+                strKontrol = EanWithCheckSum(txtKomut.Text.Substring(0, 12))
+            Catch ex As Exception
+            End Try
+            If strKontrol = txtKomut.Text Then
                 KomutGerceklestir()
             Else
                 MsgBox("Girilen barkod hatalı!", MsgBoxStyle.Exclamation, "UYARI")
@@ -466,9 +476,8 @@ Public Class frm_UretimPlanli
 
         Try
             strSonuc = MyService.EndUretim_3(ar)
-        Catch MyEx As System.Net.WebException
-            frmStatusMessage.Hide()
-            MsgBox(MyEx.Message, MsgBoxStyle.Exclamation, "UYARI")
+        Catch MyEx As Exception
+            strSonuc = "*" & MyEx.Message
         End Try
 
 Sonuc:
