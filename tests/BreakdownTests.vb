@@ -1,4 +1,4 @@
-' Product breakdown and PLC data (issue 12, jobs J27, J29, J30): frm_UrunBozmaGiris → frm_UrunBozma_PL (picker
+' Product breakdown and PLC data (jobs J27, J29, J30): frm_UrunBozmaGiris → frm_UrunBozma_PL (picker
 ' frm_UrunBozmaListe), frm_PLC and frm_EnjPLC, opened from the menu. Seed: production slip 0302-1 (48 × 150.01.001 lot
 ' NK2610 in depot 1), breakdown slip VRM-1 (6 of it), filling-line PLCs 127.0.0.1 / 127.0.0.2, injection machine
 ' 2970000000011 (127.0.0.1, status address 200), staff badges 2980000000010 (101) / 2980000000027 (102), planned work

@@ -1,4 +1,4 @@
-' Production (issue 11): approved production, approved recipe production, recipe production, the production list and
+' Production: approved production, approved recipe production, recipe production, the production list and
 ' the production report, through the program's own menu and screens against the stand-in service.
 Public Class ProductionTests
 
