@@ -685,7 +685,7 @@ Public Class frm_DepoSevkFisi
             If mstrStokKodu = "" Then Exit Sub
             If mblnStokPartiLotTakip = True Then
                 mstrPartiKodu = txtParti.Text
-                mintLotNo = Convert.ToInt32(txtLot.Text)
+                mintLotNo = CInt(txtLot.Text)
             End If
             Dim objKey(2) As Object
             objKey(0) = txtBarkod.Text

@@ -797,7 +797,7 @@ Public Class frm_KarantinaOnay
 
             If mblnStokPartiLotTakip Then
                 mstrPartiKodu = txtParti.Text
-                mintLotNo = CType(txtLot.Text, Integer)
+                mintLotNo = CInt(txtLot.Text)
             End If
 
             Dim objFindTemp(2) As Object
@@ -816,12 +816,10 @@ Public Class frm_KarantinaOnay
             Else
                 ' A new row takes one more than the highest line number in the list, or 0 when the
                 ' list is empty.
-                Dim objMaxSatir As Object = mdsListe.Tables(0).Compute("MAX([SATIR NO])", "")
-                If objMaxSatir Is DBNull.Value Then
-                    mintSatirNo = 0
-                Else
-                    mintSatirNo = CType(objMaxSatir, Integer) + 1
-                End If
+                mintSatirNo = 0
+                For Each drSatir As DataRow In mdsListe.Tables(0).Rows
+                    If CInt(drSatir("SATIR NO")) >= mintSatirNo Then mintSatirNo = CInt(drSatir("SATIR NO")) + 1
+                Next
             End If
 
             'sevk nedeni alinacak

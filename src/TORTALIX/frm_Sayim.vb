@@ -329,17 +329,14 @@ Public Class frm_Sayim
       Cursor.Current = Cursors.WaitCursor
 
       ' CreateText overwrites an existing file of the same name.
-      Dim streamWriter As StreamWriter = Nothing
       Try
-         streamWriter = File.CreateText(strFilePath)
-
-         For i As Integer = 0 To dsSayim.Tables(0).Rows.Count - 1
-            With dsSayim.Tables(0).Rows(i)
-               streamWriter.WriteLine(.Item("BARKOD") & ";" & .Item("MIKTAR").ToString)
-            End With
-         Next
-
-         streamWriter.Close()
+         Using streamWriter As StreamWriter = File.CreateText(strFilePath)
+            For i As Integer = 0 To dsSayim.Tables(0).Rows.Count - 1
+               With dsSayim.Tables(0).Rows(i)
+                  streamWriter.WriteLine(.Item("BARKOD") & ";" & .Item("MIKTAR").ToString)
+               End With
+            Next
+         End Using
 
          ' Set only after all rows are written. An exception above leaves the count marked unsaved.
          blnSaklandi = True
@@ -347,12 +344,6 @@ Public Class frm_Sayim
          Cursor.Current = Cursors.Default
          frmStatusMessage.Hide()
          MsgBox("Hata:" & exp.Message, 16, "HATA")
-         If streamWriter IsNot Nothing Then
-            Try
-               streamWriter.Close()
-            Catch
-            End Try
-         End If
       End Try
 
       Cursor.Current = Cursors.Default

@@ -561,8 +561,8 @@ Public Class frm_SiparisIrsaliyeFark
 
             ' Spreads the new counted total over the matching rows in table order. Each row is
             ' filled up to its delivered quantity, the rest goes on the first row not filled up,
-            ' and later rows get zero. Example: rows delivered 6 and 4 with a new total of 8 give the first row 6
-            ' and the second 2. With a single row the whole total goes there.
+            ' and later rows get zero. Example: rows delivered 6 and 4 with a new total of 8 give
+            ' the first row 6 and the second 2. With a single row the whole total goes there.
             If Not objSatir Is Nothing Then
                 For R = 0 To objSatir.GetUpperBound(0)
                     Arow = objSatir(R)

@@ -239,7 +239,8 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPL
             Dim dsDoviz As DataSet
             dsDoviz = mod_Genel.WebServisIslem(0, "sp_EB_DovizGetir_1", "", Nothing)
             If dsDoviz Is Nothing = False Then
-                ' Each currency combo is bound to its own copy of the currency table.
+                ' Both currency combos show the same table, each through its own binding so their
+                ' selections are independent.
                 With cmbSipDoviz
                     .DataSource = dsDoviz.Tables(0)
                     .DisplayMember = "ADI"
@@ -247,7 +248,7 @@ Partial Public Class frm_SiparisIrsaliyeHazirlaPL
                     .SelectedIndex = -1
                 End With
                 With cmbIrsDoviz
-                    .DataSource = dsDoviz.Tables(0).Copy()
+                    .DataSource = New DataView(dsDoviz.Tables(0))
                     .DisplayMember = "ADI"
                     .ValueMember = "DOVIZNO"
                     .SelectedIndex = -1

@@ -162,7 +162,14 @@ Public Class frm_Update
     End Sub
 
 
+    ' Closes the form after a failed download, releasing the response and the partial file.
     Private Sub CloseForm(ByVal sender As Object, ByVal e As EventArgs)
+        Try
+            If m_resp IsNot Nothing Then m_resp.Close()
+            If m_fs IsNot Nothing Then m_fs.Close() : File.Delete(DownloadDir & "\" & UpdateFile)
+        Catch
+        End Try
+        m_fs = Nothing
         Cursor.Current = Cursors.Default
         Me.Close()
     End Sub
@@ -197,8 +204,6 @@ Public Class frm_Update
             m_resp.GetResponseStream().BeginRead(dataBuffer, 0, DataBlockSize, New AsyncCallback(AddressOf OnDataRead), Me)
         Catch er As Exception
             MsgBox(er.Message)
-            If m_fs IsNot Nothing Then m_fs.Close() : File.Delete(DownloadDir & "\" & UpdateFile)
-            If m_resp IsNot Nothing Then m_resp.Close()
             Me.Invoke(New EventHandler(AddressOf CloseForm))
         End Try
     End Sub
@@ -224,19 +229,6 @@ Public Class frm_Update
             End If
         Catch ex As Exception
             MsgBox(ex.Message)
-            Try
-                If m_fs IsNot Nothing Then m_fs.Close()
-            Catch
-            End Try
-            m_fs = Nothing
-            Try
-                m_resp.Close()
-            Catch
-            End Try
-            Try
-                File.Delete(DownloadDir & "\" & UpdateFile)
-            Catch
-            End Try
             Me.Invoke(New EventHandler(AddressOf CloseForm))
         End Try
     End Sub
