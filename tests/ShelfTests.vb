@@ -182,7 +182,7 @@ Public Class ShelfTests
         Assert.Equal("Raf sistemde tanımlı değil!", Mesajlar.Last())
         Assert.Equal("", Kontrol(frm, "txtRaf").Text)
 
-        RafSatiri(frm, "RAF-A01-001", "300")                         ' only 240 wait for a shelf
+        RafSatiri(frm, "RAF-A01-001", "300")                         ' the depot holds 276
         Assert.Equal("Depoda yeterli miktar yok!", Mesajlar.Last())
         CType(Kontrol(frm, "optCikis"), RadioButton).Checked = True
         RafSatiri(frm, "RAF-A01-001", "1")                           ' the shelf is empty
@@ -213,6 +213,8 @@ Public Class ShelfTests
         Okut(Kontrol(frm, "txtRaf"), "RAF-U01-001")                  ' not a shelf of MERKEZ DEPO
         Assert.Equal("Raf sistemde tanımlı değil!", Mesajlar.Last())
         Okut(Kontrol(frm, "txtRaf"), "RAF-A01-002")
+        Satir(frm, "8690001000097", "1000")                          ' more than the 276 the depot holds
+        Assert.Equal("Depoda yeterli miktar yok!", Mesajlar.Last())
         Satir(frm, "8690002000096", "2")                             ' 2 PAKET = 24
         Satir(frm, "8690001000097", "6")
         Assert.Equal(36.0, RafMiktari("RAF-A01-002"))               ' counted lines wait for Bitir

@@ -949,7 +949,7 @@ stokbulunamadi:
         End If
 
         ' When this check returns False, the scan is cleared and nothing is posted.
-        If MiktarKontrol(mdblStokMiktar1 <> 0) Then
+        If MiktarKontrol(mdblStokMiktar1) Then
             Call ListeyeEkle()
         Else
             Call BarkodTemizle()
@@ -961,7 +961,7 @@ stokbulunamadi:
 
 #Region "MIKTAR KONTROL"
 
-    Private Function MiktarKontrol(ByVal dblMiktar As Boolean) As Boolean
+    Private Function MiktarKontrol(ByVal dblMiktar As Double) As Boolean
         Dim values(3) As Object
         values(0) = mstrStokKodu
         values(1) = cmbKaynakDepo.SelectedValue
