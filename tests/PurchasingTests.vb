@@ -214,6 +214,13 @@ Public Class PurchasingTests
     Public Sub J18GoodsReceiptWithoutOrderIsSavedAndDeleted()
         Dim frm As Form = MenudenAc(GirisYap(), "MalKabul")
         Dim dblStok As Double = Miktar("150.02.002", 1)
+        Sorgu("ALTER TABLE goods_receipt_lines RENAME TO goods_receipt_lines_x")  ' the note can't be read
+        Kontrol(frm, "txtEvrakSeri").Text = "MK"
+        Kontrol(frm, "txtEvrakNo").Text = "3"
+        Kontrol(frm, "txtEvrakNo").Focus()
+        Kontrol(frm, "txtCariKodu").Focus()
+        Assert.Equal("Evrak okunamadı!", Mesajlar.Last())
+        Sorgu("ALTER TABLE goods_receipt_lines_x RENAME TO goods_receipt_lines")
         Kontrol(frm, "txtEvrakSeri").Text = "MK"
         Kontrol(frm, "txtEvrakNo").Text = "3"
         Modal("frm_CariListe", Sub(f)
@@ -256,8 +263,9 @@ Public Class PurchasingTests
         Okut(Kontrol(frm, "txtBarkod"), "8690001000042")
         Tus(Kontrol(frm, "txtMiktar"), Keys.F2)
         Assert.Equal("150.02.002 silindi!", Mesajlar.Last())
+        MiktarGir(frm, 0, "2")                                              ' the line chosen with Seç gets 2 more
         Tikla(Kontrol(frm, "btnSakla"))
-        Assert.Equal({"151.01.001", "7", "0"}, IrsaliyeSatirlari(4).Rows(0).ItemArray.Select(Function(v) CStr(v)))
+        Assert.Equal({"151.01.001", "9", "0"}, IrsaliyeSatirlari(4).Rows(0).ItemArray.Select(Function(v) CStr(v)))
         Assert.Equal(1, IrsaliyeSatirlari(4).Rows.Count)
         frm.Dispose()
     End Sub

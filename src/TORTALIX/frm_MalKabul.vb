@@ -715,7 +715,6 @@ Public Class frm_MalKabul
         btnSakla.Enabled = True
 
         TabControl1.SelectedIndex = 0
-        ' dsListe is Nothing when EvrakGetir's fetch failed and called this method.
         If Not dsListe Is Nothing Then
             dsListe.Tables(0).Rows.Clear()
         End If
@@ -1112,6 +1111,9 @@ Public Class frm_MalKabul
         ' Unchecking raises CheckedChanged, which shows the quantity panels and focuses the
         ' barcode box. Focus is moved to the quantity afterwards.
         chkMiktar.Checked = False
+        ' The row is read as a scan of its barcode is, so its units and list row are loaded.
+        BarkoddanStokGetir()
+        If strStokKodu <> "" Then ListedeVarYok()
         txtMiktar.Focus()
 
         Cursor.Current = Cursors.Default
@@ -1486,6 +1488,7 @@ Public Class frm_MalKabul
             grdListe.DataSource = dv
         Else
             MsgBox("Evrak okunamadı!", MsgBoxStyle.Critical, "UYARI")
+            DatasetTabloHazirla()
             Temizle()
 
         End If
