@@ -91,6 +91,7 @@ Public Class ProductionTests
         Dim frm As frm_ReceteliUretimOnayli_MINEVAN = Ekran(Of frm_ReceteliUretimOnayli_MINEVAN)()
         Sorgu("UPDATE general_params SET production_follow_depot = '12,28'") ' depot 12's time is tracked too
         frm.cmbSevkDepo.SelectedValue = 2                                   ' ÜRETİM DEPO: its time/machine/staff is not tracked
+        Assert.False(frm.TabControl1.TabPages.Contains(frm.tbPgMakine))     ' so its tab is gone
         Tikla(frm.btnSakla)
         Bekle(Function() Mesajlar.Contains("Üretim onaya gönderildi!"))
         Assert.Equal(2, CInt(Sorgu("SELECT depot_no FROM production_slips WHERE work_order_code = '2602000012' AND approval = 1").Rows(0)(0)))

@@ -258,8 +258,7 @@ Partial Public Class frm_ReceteliUretimOnayli_MINEVAN
         '*************************************
         'Ürün Kayıt tablomuzu gizleyen bir Yapı
         btnUrtKaydet.Visible = False
-        ' Assumes the tab control has at least three pages; fewer pages throw here.
-        TabControl1.TabPages.Item(2).Hide()
+        TabControl1.TabPages.Remove(tbPgMakine)
         TabControl1.Invalidate()
         '*********************************************
 

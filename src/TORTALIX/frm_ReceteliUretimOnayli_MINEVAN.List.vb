@@ -361,9 +361,9 @@ Partial Public Class frm_ReceteliUretimOnayli_MINEVAN
             ' Each entry in the depot list must be followed by a comma, including the last, or it
             ' is not matched.
             If ("," + pstrGnParUrtSureTkpDepo).IndexOf("," + cmbSevkDepo.SelectedValue.ToString + ",") <> -1 Then
-                TabControl1.TabPages(2).Show()
+                If Not TabControl1.TabPages.Contains(tbPgMakine) Then TabControl1.TabPages.Insert(2, tbPgMakine)
             Else
-                TabControl1.TabPages(2).Hide()
+                TabControl1.TabPages.Remove(tbPgMakine)
             End If
         End If
     End Sub

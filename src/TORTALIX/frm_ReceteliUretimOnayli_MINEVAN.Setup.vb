@@ -139,11 +139,11 @@ Partial Public Class frm_ReceteliUretimOnayli_MINEVAN
                 ' The warehouse number is searched with a trailing comma, so every entry in
                 ' pstrGnParUrtSureTkpDepo, the last one included, must end with a comma. For
                 ' example, with "28,30," and warehouse 30, the text "30," is found.
-                TabControl1.TabPages(2).Show()
+                If Not TabControl1.TabPages.Contains(tbPgMakine) Then TabControl1.TabPages.Insert(2, tbPgMakine)
 
             Else
 
-                TabControl1.TabPages(2).Hide()
+                TabControl1.TabPages.Remove(tbPgMakine)
 
             End If
 
