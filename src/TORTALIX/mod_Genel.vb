@@ -755,7 +755,7 @@ Module mod_Genel
     Public Sub WebServiceTanimla()
         Try
             FenbedorWebService = New EWS.Service
-            FenbedorWebService.Credentials = New System.Net.NetworkCredential("administrator", "YOUR_PASSWORD")
+            FenbedorWebService.Credentials = New System.Net.NetworkCredential(System.Configuration.ConfigurationManager.AppSettings("ServisKullanici"), System.Configuration.ConfigurationManager.AppSettings("ServisSifre"))
             FenbedorWebService.Timeout = 1800000
 
             Select Case pintEWS
