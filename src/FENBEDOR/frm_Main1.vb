@@ -253,27 +253,22 @@ Public Class frm_Main1
         pnlParent.Controls.Add(pnlChild)
     End Sub
 
-    Private Sub MenuKontrolTemizle(ByVal ctl As Control)
-        Dim i As Integer
-        For i = ctl.Controls.Count - 1 To 0 Step -1
-            MenuKontrolTemizle(ctl.Controls(i))
-        Next
-        If TypeOf ctl Is Button Then
-            Dim fnt As Font = ctl.Font
-            ctl.Dispose()
-            fnt.Dispose()
-        Else
-            ctl.Dispose()
-        End If
+    Private Sub KontrolBirak(ByVal ctl As Control)
+        While ctl.Controls.Count > 0
+            KontrolBirak(ctl.Controls(0))
+        End While
+        Dim fnt As Font = ctl.Font
+        Dim blnButton As Boolean = TypeOf ctl Is Button
+        ctl.Dispose()
+        If blnButton Then fnt.Dispose()
     End Sub
 
     Private Sub MenuListe()
         frmStatusMessage.Show("Menüler oluşturuluyor...")
 
-        Dim intEski As Integer
-        For intEski = pnlMenu.Controls.Count - 1 To 0 Step -1
-            MenuKontrolTemizle(pnlMenu.Controls(intEski))
-        Next
+        While pnlMenu.Controls.Count > 0
+            KontrolBirak(pnlMenu.Controls(0))
+        End While
         pnlMenu.Controls.Clear()
 
         Dim Sonuc As Boolean = True
@@ -316,7 +311,7 @@ Public Class frm_Main1
                         ' first group row, pnlAnaMenu is the placeholder panel and was never added
                         ' to pnlMenu.
                         If pnlTemp.Controls.Count = 0 Then
-                            MenuKontrolTemizle(pnlAnaMenu)
+                            KontrolBirak(pnlAnaMenu)
                         End If
 
                         pnlAnaMenu = New Panel
@@ -345,7 +340,7 @@ Public Class frm_Main1
                 ' The last group gets the same empty check, because no later header row triggers
                 ' it.
                 If pnlTemp.Controls.Count = 0 Then
-                    MenuKontrolTemizle(pnlAnaMenu)
+                    KontrolBirak(pnlAnaMenu)
                 End If
 
                 ' A non-null result ends the loop after one pass.
